@@ -1,0 +1,243 @@
+' Stand-in for the DevExpress grid (not served here): a grid control that shows its main view's
+' visible columns over its DataSource in a DataGridView, with the view's focus, cell and editing
+' members and events.
+Imports DevExpress.Utils
+Imports DevExpress.XtraEditors.Repository
+
+Namespace DevExpress.XtraGrid
+
+  Public Enum ColumnFilterMode
+    Value
+    DisplayText
+  End Enum
+
+  Public Class EmbeddedNavigatorInfo
+    Public Name As String = ""
+  End Class
+
+  Public Class GridControl
+    Inherits UserControl
+    Implements System.ComponentModel.ISupportInitialize
+    Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+    End Sub
+    Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+    End Sub
+
+    Public Const NewItemRowHandle As Integer = -2147483647
+    Public Const InvalidRowHandle As Integer = -2147483648
+    Public ReadOnly Grid As New DataGridView
+    Public ReadOnly ViewCollection As New List(Of Views.Base.BaseView)
+    Public ReadOnly EmbeddedNavigator As New EmbeddedNavigatorInfo
+    Public ReadOnly LookAndFeel As New LookAndFeel.UserLookAndFeel
+    Private oView As Views.Grid.GridView
+    Private oDataSource As Object
+
+    Public Sub New()
+      Grid.Dock = DockStyle.Fill
+      Grid.AutoGenerateColumns = False
+      Grid.AllowUserToAddRows = False
+      Grid.AllowUserToDeleteRows = False
+      Grid.RowHeadersWidth = 24
+      Grid.SelectionMode = DataGridViewSelectionMode.CellSelect
+      Grid.MultiSelect = False
+      Controls.Add(Grid)
+      AddHandler Grid.DataError, Sub(s, e) e.ThrowException = False
+    End Sub
+
+    Public Property MainView As Views.Base.BaseView
+      Get
+        Return oView
+      End Get
+      Set(ByVal value As Views.Base.BaseView)
+        oView = TryCast(value, Views.Grid.GridView)
+        If oView IsNot Nothing Then oView.Attach(Me)
+      End Set
+    End Property
+
+    Public Property DataSource As Object
+      Get
+        Return oDataSource
+      End Get
+      Set(ByVal value As Object)
+        oDataSource = value
+        If oView IsNot Nothing Then oView.BuildColumns()
+        Grid.DataSource = value
+      End Set
+    End Property
+  End Class
+
+End Namespace
+
+Namespace DevExpress.XtraGrid.Columns
+
+  Public Class OptionsColumn
+    Friend Owner As GridColumn
+    Private bAllowEdit As Boolean = True
+    Private bReadOnly As Boolean
+    Public AllowSort As DefaultBoolean = DefaultBoolean.Default
+    Public Property AllowEdit As Boolean
+      Get
+        Return bAllowEdit
+      End Get
+      Set(ByVal value As Boolean)
+        bAllowEdit = value
+        Owner.Sync()
+      End Set
+    End Property
+    Public Property [ReadOnly] As Boolean
+      Get
+        Return bReadOnly
+      End Get
+      Set(ByVal value As Boolean)
+        bReadOnly = value
+        Owner.Sync()
+      End Set
+    End Property
+  End Class
+
+  Public Class OptionsColumnFilter
+    Public AllowFilter As Boolean = True
+  End Class
+
+  Public Class GridColumn
+    Inherits System.ComponentModel.Component
+    Public Name As String = ""
+    Public FieldName As String = ""
+    Public FilterMode As ColumnFilterMode
+    Public ReadOnly AppearanceCell As New AppearanceObject
+    Public ReadOnly OptionsColumn As New OptionsColumn With {.Owner = Me}
+    Public ReadOnly OptionsFilter As New OptionsColumnFilter
+    Public View As Views.Grid.GridView
+    ' The DataGridView column that shows this column.
+    Public GridColumn As DataGridViewColumn
+    Private strCaption As String = ""
+    Private bVisible As Boolean = True
+    Private bEnabled As Boolean = True
+    Private nVisibleIndex As Integer = -1
+    Private nWidth As Integer = 75
+    Private oEdit As RepositoryItem
+
+    Public Property Caption As String
+      Get
+        Return strCaption
+      End Get
+      Set(ByVal value As String)
+        strCaption = value
+        Sync()
+      End Set
+    End Property
+    Public Property Visible As Boolean
+      Get
+        Return bVisible
+      End Get
+      Set(ByVal value As Boolean)
+        bVisible = value
+        Sync()
+      End Set
+    End Property
+    Public Property VisibleIndex As Integer
+      Get
+        Return If(bVisible, nVisibleIndex, -1)
+      End Get
+      Set(ByVal value As Integer)
+        nVisibleIndex = value
+        If value < 0 Then bVisible = False
+        Sync()
+      End Set
+    End Property
+    Public Property Enabled As Boolean
+      Get
+        Return bEnabled
+      End Get
+      Set(ByVal value As Boolean)
+        bEnabled = value
+        Sync()
+      End Set
+    End Property
+    Public Property Width As Integer
+      Get
+        Return nWidth
+      End Get
+      Set(ByVal value As Integer)
+        nWidth = value
+        Sync()
+      End Set
+    End Property
+    ' The editor of the column's cells; a new editor gives the column a new cell type.
+    Public Property ColumnEdit As RepositoryItem
+      Get
+        Return oEdit
+      End Get
+      Set(ByVal value As RepositoryItem)
+        oEdit = value
+        If View IsNot Nothing AndAlso GridColumn IsNot Nothing Then View.BuildColumns()
+      End Set
+    End Property
+
+    Public ReadOnly Property IsEditable As Boolean
+      Get
+        Return bEnabled AndAlso OptionsColumn.AllowEdit AndAlso Not OptionsColumn.ReadOnly
+      End Get
+    End Property
+
+    Friend Sub Sync()
+      If GridColumn Is Nothing Then Return
+      GridColumn.HeaderText = strCaption
+      GridColumn.Visible = bVisible
+      GridColumn.ReadOnly = Not IsEditable
+      GridColumn.DefaultCellStyle.BackColor = If(IsEditable, Color.Empty, SystemColors.Control)
+    End Sub
+
+    Friend Function CreateGridColumn() As DataGridViewColumn
+      Dim c As DataGridViewColumn
+      If TypeOf oEdit Is RepositoryItemComboBox Then
+        Dim r As RepositoryItemComboBox = DirectCast(oEdit, RepositoryItemComboBox)
+        Dim cc As New DataGridViewComboBoxColumn With {.DisplayMember = r.DisplayMember, .ValueMember = r.ValueMember, _
+                                                       .DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing, .MaxDropDownItems = Math.Max(1, r.DropDownRows)}
+        If r.DataSource IsNot Nothing Then cc.DataSource = r.DataSource
+        r.Views.Add(cc)
+        c = cc
+      ElseIf TypeOf oEdit Is RepositoryItemCheckEdit Then
+        Dim r As RepositoryItemCheckEdit = DirectCast(oEdit, RepositoryItemCheckEdit)
+        c = New DataGridViewCheckBoxColumn With {.TrueValue = r.ValueChecked, .FalseValue = r.ValueUnchecked}
+      Else
+        c = New DataGridViewTextBoxColumn
+        If TypeOf oEdit Is RepositoryItemTextEdit Then
+          Dim r As RepositoryItemTextEdit = DirectCast(oEdit, RepositoryItemTextEdit)
+          c.DefaultCellStyle.Format = r.DisplayFormat
+          If TypeOf oEdit Is RepositoryItemMemoEdit Then c.DefaultCellStyle.WrapMode = DataGridViewTriState.True
+          If r.Appearance.TextOptions.HAlignment = HorzAlignment.Far Then c.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+        End If
+      End If
+      c.Name = Name
+      c.DataPropertyName = FieldName
+      c.Width = nWidth
+      c.SortMode = DataGridViewColumnSortMode.NotSortable
+      c.Tag = Me
+      GridColumn = c
+      Sync()
+      Return c
+    End Function
+  End Class
+
+  Public Class GridColumnCollection
+    Inherits List(Of GridColumn)
+    Private ReadOnly oView As Views.Grid.GridView
+    Public Sub New(ByVal v As Views.Grid.GridView)
+      oView = v
+    End Sub
+    Public Overloads Sub AddRange(ByVal cols As GridColumn())
+      For Each c As GridColumn In cols
+        c.View = oView
+      Next
+      MyBase.AddRange(cols)
+    End Sub
+    Default Public Overloads ReadOnly Property Item(ByVal strField As String) As GridColumn
+      Get
+        Return Find(Function(c) String.Equals(c.FieldName, strField, StringComparison.OrdinalIgnoreCase) _
+                                OrElse String.Equals(c.Name, strField, StringComparison.OrdinalIgnoreCase))
+      End Get
+    End Property
+  End Class
+
+End Namespace

@@ -1,0 +1,259 @@
+' Stand-in for the ERP host framework's grid view and columns: the column set-ups (caption,
+' format, range, combo, check values, zoom table) and the row protocol the programs rely on.
+Imports DevExpress.XtraGrid.Columns
+Imports DevExpress.XtraGrid.Views.Base
+Imports DevExpress.XtraEditors.Controls
+
+Public Class NTSGridColumn
+  Inherits GridColumn
+
+  Public NTSZoom As String = ""
+  Public NTSTabella As Integer
+  Public ArtiPerFase As NTSGridColumn
+  Public NTSRepositoryComboBox As NTSRepositoryItemComboBox
+  Public NTSRepositoryItemCheck As NTSRepositoryItemCheck
+  Public NTSRepositoryItemMemo As NTSRepositoryItemMemo
+  Public NTSRepositoryItemText As NTSRepositoryItemText
+
+  Public Property SOLNONEXRepositoryComboBox As NTSRepositoryItemComboBox
+    Get
+      Return NTSRepositoryComboBox
+    End Get
+    Set(ByVal value As NTSRepositoryItemComboBox)
+      NTSRepositoryComboBox = value
+    End Set
+  End Property
+  Public Property SOLNONEXRepositoryItemCheck As NTSRepositoryItemCheck
+    Get
+      Return NTSRepositoryItemCheck
+    End Get
+    Set(ByVal value As NTSRepositoryItemCheck)
+      NTSRepositoryItemCheck = value
+    End Set
+  End Property
+  Public Property SOLNONEXRepositoryItemMemo As NTSRepositoryItemMemo
+    Get
+      Return NTSRepositoryItemMemo
+    End Get
+    Set(ByVal value As NTSRepositoryItemMemo)
+      NTSRepositoryItemMemo = value
+    End Set
+  End Property
+  Public Property SOLNONEXRepositoryItemText As NTSRepositoryItemText
+    Get
+      Return NTSRepositoryItemText
+    End Get
+    Set(ByVal value As NTSRepositoryItemText)
+      NTSRepositoryItemText = value
+    End Set
+  End Property
+
+  Private Sub SetText(ByVal strCaption As String, ByVal strFormat As String, ByVal nLen As Integer, ByVal bNum As Boolean, _
+                      ByVal dMin As Decimal, ByVal dMax As Decimal)
+    Caption = strCaption
+    NTSRepositoryItemText = New NTSRepositoryItemText With {.DisplayFormat = strFormat, .bNumerico = bNum, .dMin = dMin, .dMax = dMax}
+    NTSRepositoryItemText.MaxLength = nLen
+    If bNum Then NTSRepositoryItemText.Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Far
+    ColumnEdit = NTSRepositoryItemText
+  End Sub
+
+  Public Sub SOLNONEXSetParamSTR(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nLen As Integer, ByVal bVuoto As Boolean)
+    SetText(strCaption, "", nLen, False, 0, 0)
+  End Sub
+
+  Public Sub SOLNONEXSetParamNUM(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strFormat As String, _
+                                 ByVal nLen As Integer, Optional ByVal dMin As Decimal = Decimal.MinValue, _
+                                 Optional ByVal dMax As Decimal = Decimal.MaxValue)
+    SetText(strCaption, strFormat, nLen, True, dMin, dMax)
+  End Sub
+
+  Public Sub SOLNONEXSetParamDATA(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal bVuoto As Boolean, _
+                                  Optional ByVal strTipo As String = "", Optional ByVal dtMin As Date = Nothing, _
+                                  Optional ByVal dtMax As Date = Nothing)
+    SetText(strCaption, "d", 10, False, 0, 0)
+    NTSRepositoryItemText.bData = True
+  End Sub
+
+  Public Sub SOLNONEXSetParamNUMTabe(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nTabella As Integer)
+    SetText(strCaption, "0", 9, True, Decimal.MinValue, Decimal.MaxValue)
+    NTSTabella = nTabella
+  End Sub
+
+  Public Sub SOLNONEXSetParamSTRTabe(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nTabella As Integer, ByVal bVuoto As Boolean)
+    SetText(strCaption, "", 0, False, 0, 0)
+    NTSTabella = nTabella
+  End Sub
+
+  Public Sub SOLNONEXSetParamCMB(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal dtt As DataTable, _
+                                 ByVal strDisplay As String, ByVal strValue As String)
+    Caption = strCaption
+    NTSRepositoryComboBox = New NTSRepositoryItemComboBox With {.DisplayMember = strDisplay, .ValueMember = strValue, .DataSource = dtt}
+    ColumnEdit = NTSRepositoryComboBox
+  End Sub
+
+  Public Sub SOLNONEXSetParamCHK(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strCheck As String, ByVal strUnCheck As String)
+    Caption = strCaption
+    NTSRepositoryItemCheck = New NTSRepositoryItemCheck With {.ValueChecked = strCheck, .ValueUnchecked = strUnCheck}
+    ColumnEdit = NTSRepositoryItemCheck
+  End Sub
+
+  Public Sub SOLNONEXSetParamZoom(ByVal strZoom As String)
+    NTSZoom = strZoom
+  End Sub
+End Class
+
+' List shown over the grid (the units of the focused article).
+Public Class NTSListCmb
+  Inherits ListBox
+  Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
+    Dim bs As BindingSource = TryCast(DataSource, BindingSource)
+    Dim dtt As DataTable = If(bs IsNot Nothing, TryCast(bs.DataSource, DataTable), TryCast(DataSource, DataTable))
+    If dtt IsNot Nothing AndAlso dtt.Columns.Count > 0 Then DisplayMember = dtt.Columns(0).ColumnName
+    MyBase.OnDataSourceChanged(e)
+  End Sub
+End Class
+
+Public Class NTSGridView
+  Inherits DevExpress.XtraGrid.Views.Grid.GridView
+
+  Public oMenu As CLE__MENU
+  Public NTSCaption As String = ""
+  Public NTSAllowInsert As Boolean = True
+  Public NTSAllowUpdate As Boolean = True
+  Public NTSAllowDelete As Boolean = True
+  Public Enabled As Boolean = True
+  Public NTSMenuContext As NTSBarSubItem
+  Private oList As NTSListCmb
+
+  Public Event NTSBeforeRowUpdate(ByVal sender As Object, ByVal e As RowAllowEventArgs)
+  Public Event NTSFocusedRowChanged(ByVal sender As Object, ByVal e As FocusedRowChangedEventArgs)
+  Public Event NTSFocusedColumnChanged(ByVal sender As Object, ByVal e As FocusedColumnChangedEventArgs)
+  Public Event NTSCellEnter(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+  Public Event NTSCellLeave(ByVal sender As Object, ByVal e As BaseContainerValidateEditorEventArgs)
+
+  Public Sub SOLNONEXSetParam(ByVal Menu As CLE__MENU, ByVal strCaption As String)
+    oMenu = Menu
+    NTSCaption = strCaption
+  End Sub
+
+  Protected Overrides Sub OnAttach(ByVal g As DataGridView)
+    AddHandler g.CellEnter, Sub(s, e) RaiseEvent NTSCellEnter(Me, New System.ComponentModel.CancelEventArgs)
+    AddHandler g.CellValidating, AddressOf Grid_CellValidating
+  End Sub
+
+  Private ReadOnly Property App As CLE__APP
+    Get
+      Return If(oMenu Is Nothing, CLE__APP.Corrente, oMenu.App)
+    End Get
+  End Property
+
+  Public ReadOnly Property liListCmb As NTSListCmb
+    Get
+      If oList Is Nothing Then
+        oList = New NTSListCmb With {.Visible = False, .Width = 80, .Height = 90}
+        GridControl.Controls.Add(oList)
+        oList.BringToFront()
+      End If
+      Return oList
+    End Get
+  End Property
+
+  Public Function NTSGetCurrentDataRow() As DataRow
+    Return GetDataRow(FocusedRowHandle)
+  End Function
+
+  ' A new row at the end of the list, focused on its first editable column.
+  Public Sub NTSNuovo(ByVal strPar As String)
+    If Not NTSAllowInsert Then Return
+    Dim bs As BindingSource = TryCast(GridControl.DataSource, BindingSource)
+    If bs Is Nothing Then Return
+    PostEditor()
+    bs.EndEdit()
+    bs.AddNew()
+    GridControl.Grid.Focus()
+    Dim c As DevExpress.XtraGrid.Columns.GridColumn = Columns.Find(Function(x) x.GridColumn IsNot Nothing AndAlso x.GridColumn.Visible AndAlso x.IsEditable)
+    If c IsNot Nothing Then FocusedColumn = c
+  End Sub
+
+  ' Abort when the row did not change; otherwise Yes, or the answer to the question when bAsk.
+  Public Function NTSSalvaRigaCorrente(ByVal dc As BindingSource, ByVal bChanged As Boolean, ByVal bAsk As Boolean) As DialogResult
+    PostEditor()
+    dc.EndEdit()
+    If Not bChanged Then Return DialogResult.Abort
+    If Not bAsk Then Return DialogResult.Yes
+    Return App.MsgBoxInfoYesNoCancel(App.Tr(Me, 0, "Salvare le modifiche apportate alla riga?"))
+  End Function
+
+  ' Deletes the current row, asking first when bAsk; False when declined.
+  Public Function NTSDeleteRigaCorrente(ByVal dc As BindingSource, ByVal bAsk As Boolean, Optional ByRef dr As DataRow = Nothing) As Boolean
+    If Not NTSAllowDelete OrElse dc.Current Is Nothing Then Return False
+    If bAsk AndAlso App.MsgBoxInfoYesNo_DefYes(App.Tr(Me, 0, "Cancellare la riga corrente?")) <> DialogResult.Yes Then Return False
+    PostEditor()
+    dr = DirectCast(dc.Current, DataRowView).Row
+    dc.RemoveCurrent()
+    Return True
+  End Function
+
+  ' Asks before the current row is restored; False when declined.
+  Public Function NTSRipristinaRigaCorrenteBefore(ByVal dc As BindingSource, ByVal bAsk As Boolean) As Boolean
+    If dc.Current Is Nothing Then Return False
+    If bAsk AndAlso App.MsgBoxInfoYesNo_DefYes(App.Tr(Me, 0, "Ripristinare la riga corrente?")) <> DialogResult.Yes Then Return False
+    GridControl.Grid.CancelEdit()
+    dc.CancelEdit()
+    Return True
+  End Function
+
+  Public Sub NTSRipristinaRigaCorrenteAfter()
+    GridControl.Grid.Refresh()
+  End Sub
+
+  Protected Overrides Sub OnFocusedRowChanged(ByVal e As FocusedRowChangedEventArgs)
+    MyBase.OnFocusedRowChanged(e)
+    RaiseEvent NTSFocusedRowChanged(Me, e)
+  End Sub
+
+  Protected Overrides Sub OnFocusedColumnChanged(ByVal e As FocusedColumnChangedEventArgs)
+    MyBase.OnFocusedColumnChanged(e)
+    RaiseEvent NTSFocusedColumnChanged(Me, e)
+  End Sub
+
+  Protected Overrides Sub OnBeforeLeaveRow(ByVal e As RowAllowEventArgs)
+    MyBase.OnBeforeLeaveRow(e)
+    If e.Allow Then RaiseEvent NTSBeforeRowUpdate(Me, e)
+  End Sub
+
+  ' Numbers outside the column's range and text that is not a number or a date are refused.
+  Protected Overrides Sub OnValidatingEditor(ByVal e As BaseContainerValidateEditorEventArgs)
+    Dim r As NTSRepositoryItemText = TryCast(FocusedColumn.ColumnEdit, NTSRepositoryItemText)
+    Dim strVal As String = NTSCStr(e.Value).Trim()
+    If r IsNot Nothing AndAlso strVal <> "" Then
+      Dim d As Decimal, dt As Date
+      If r.bNumerico AndAlso (Not Decimal.TryParse(strVal, d) OrElse d < r.dMin OrElse d > r.dMax) Then
+        e.Valid = False
+        e.ErrorText = App.Tr(Me, 0, "Valore non valido per il campo " & FocusedColumn.Caption)
+      ElseIf r.bData AndAlso Not Date.TryParse(strVal, dt) Then
+        e.Valid = False
+        e.ErrorText = App.Tr(Me, 0, "Data non valida per il campo " & FocusedColumn.Caption)
+      End If
+      If Not e.Valid Then App.MsgBoxErr(e.ErrorText)
+    End If
+    MyBase.OnValidatingEditor(e)
+  End Sub
+
+  ' Leaving a cell: NTSCellLeave may change the value the cell keeps.
+  Private Sub Grid_CellValidating(ByVal sender As Object, ByVal e As DataGridViewCellValidatingEventArgs)
+    Dim g As DataGridView = GridControl.Grid
+    If e.RowIndex < 0 OrElse e.RowIndex >= g.Rows.Count Then Return
+    Dim a As New BaseContainerValidateEditorEventArgs(e.FormattedValue)
+    RaiseEvent NTSCellLeave(Me, a)
+    If Not a.Valid Then
+      e.Cancel = True
+    ElseIf Not Equals(a.Value, e.FormattedValue) Then
+      If g.IsCurrentCellInEditMode AndAlso TypeOf g.EditingControl Is TextBox Then
+        g.EditingControl.Text = NTSCStr(a.Value)
+      Else
+        SetFocusedValue(a.Value)
+      End If
+    End If
+  End Sub
+End Class

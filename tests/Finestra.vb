@@ -1,0 +1,70 @@
+' Test helpers: the test database reloaded, and the window opened by the menu stand-in with an
+' application object that records messages and gives the answers a test sets.
+Imports System.IO
+
+Public Class AppDiProva
+  Inherits CLE__APP
+  Public ReadOnly Messaggi As New List(Of String)
+  Public ReadOnly Risposte As New Queue(Of DialogResult)
+
+  Public Overrides Sub MsgBoxErr(ByVal strMsg As String)
+    Messaggi.Add(strMsg)
+  End Sub
+  Public Overrides Sub MsgBoxInfo(ByVal strMsg As String)
+    Messaggi.Add(strMsg)
+  End Sub
+  Public Overrides Function MsgBoxInfoYesNo_DefYes(ByVal strMsg As String) As DialogResult
+    Messaggi.Add(strMsg)
+    Return If(Risposte.Count > 0, Risposte.Dequeue(), DialogResult.Yes)
+  End Function
+  Public Overrides Function MsgBoxInfoYesNoCancel(ByVal strMsg As String) As DialogResult
+    Return MsgBoxInfoYesNo_DefYes(strMsg)
+  End Function
+End Class
+
+Public Class Finestra
+  Implements IDisposable
+
+  Public Shared ReadOnly Radice As String = CercaRadice()
+  Public ReadOnly App As New AppDiProva
+  Public ReadOnly Menu As CLE__MENU
+  Public ReadOnly Form As FRMDBDIBA
+  Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "sytavan-" & Guid.NewGuid().ToString("N"))
+
+  Private Shared Function CercaRadice() As String
+    Dim d As String = AppDomain.CurrentDomain.BaseDirectory
+    While Not File.Exists(Path.Combine(d, "SytaVan.slnx"))
+      d = Path.GetDirectoryName(d.TrimEnd("/"c))
+    End While
+    Return d
+  End Function
+
+  ' Schema and data set loaded again into the test database.
+  Public Shared Sub RicaricaDati()
+    Dim strConn As String = File.ReadAllLines(Path.Combine(Radice, "stubs/Host/BUSNET.ini"))(0).Split(New Char() {"="c}, 2)(1).Replace("Database=sytavan", "Database=sytavan_test")
+    Using conn As New Npgsql.NpgsqlConnection(strConn)
+      conn.Open()
+      For Each strFile As String In {"src/BNDBDIBA/BNDBDIBA.sql", "stubs/DATI.sql"}
+        Using cmd As New Npgsql.NpgsqlCommand(File.ReadAllText(Path.Combine(Radice, strFile)), conn)
+          cmd.ExecuteNonQuery()
+        End Using
+      Next
+    End Using
+  End Sub
+
+  ' Opens the window as the menu does, with its settings (and extra lines) in a folder of its own.
+  Public Sub New(Optional ByVal strParam As String = "", Optional ByVal strImpostazioni As String = "")
+    Directory.CreateDirectory(Cartella)
+    Dim strIni As String = Path.Combine(Cartella, "BUSNET.ini")
+    File.WriteAllText(strIni, File.ReadAllText(Path.Combine(Radice, "stubs/Host/BUSNET.ini")).Replace("Database=sytavan", "Database=sytavan_test") & strImpostazioni)
+    Menu = New CLE__MENU(strIni, App)
+    Form = DirectCast(Menu.RunChild("SytaVan", "FRMDBDIBA", "Distinta base", App.Ditta, "", "BNDBDIBA", Nothing, strParam), FRMDBDIBA)
+    Form.Activate()
+    Application.DoEvents()
+  End Sub
+
+  Public Sub Dispose() Implements IDisposable.Dispose
+    If Form IsNot Nothing AndAlso Not Form.IsDisposed Then Form.Close()
+    Application.DoEvents()
+  End Sub
+End Class
