@@ -57,7 +57,7 @@ Public Class FRMDBDBNO
 #End Region
 
   Public Overrides Sub InitControls()
-    Dim strDtInVal As String = ""
+    Dim strInizio As String = ""
     Dim strNote As String = ""
     Try
       edDtInVal.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130600000000000501, "Versione valida dal"), False)
@@ -68,11 +68,11 @@ Public Class FRMDBDBNO
                                                          "|   Commessa: |" & NTSCStr(.lCommeca) & "|   Lotto: |" & NTSCStr(.lLottoIn) & "|")
 
         ' Without a version started by the date of the filters, a new one starts at that date.
-        .LeggiNoteVersione(strDtInVal, strNote)
-        If strDtInVal = "" Then strDtInVal = CDate(.strdtInVal).ToShortDateString
+        .LeggiNoteVersione(strInizio, strNote)
+        If strInizio = "" Then strInizio = CDate(.strdtInVal).ToShortDateString
       End With
 
-      edDtInVal.Text = strDtInVal
+      edDtInVal.Text = strInizio
       edNote.Text = strNote
     Catch ex As Exception
       Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, "", False))

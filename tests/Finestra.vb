@@ -2,6 +2,8 @@
 ' application object that records messages and gives the answers a test sets.
 Imports System.IO
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class AppDiProva
   Inherits CLE__APP
   Public ReadOnly Messaggi As New List(Of String)
@@ -62,6 +64,53 @@ Public Class Finestra
     Form.Activate()
     Application.DoEvents()
   End Sub
+
+  ' When a window of type T opens (a modal dialog), runs the action on it once.
+  Public Sub Rispondi(Of T As Form)(ByVal azione As Action(Of T))
+    Dim tm As New Timer With {.Interval = 50}
+    AddHandler tm.Tick, Sub()
+                          Dim d As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+                          If d Is Nothing Then Return
+                          tm.Stop()
+                          tm.Dispose()
+                          azione(d)
+                        End Sub
+    tm.Start()
+  End Sub
+
+  ' A key pressed on the window, as the toolbar's shortcut takes it.
+  Public Sub Tasto(ByVal k As Keys)
+    Form.NtsBarManager1.ProcessShortcut(k)
+    Application.DoEvents()
+  End Sub
+
+  ' The code of the bill given to the code dialog, confirmed.
+  Public Sub RispondiCodice(ByVal strCodice As String)
+    Rispondi(Of FRMDBCODB)(Sub(d)
+                             d.edCodice.Text = strCodice
+                             d.cmdOk.PerformClick()
+                           End Sub)
+  End Sub
+
+  Public Function Nodo(ByVal strTesto As String, Optional ByVal nodi As TreeNodeCollection = Nothing) As TreeNode
+    For Each n As TreeNode In If(nodi, Form.trDiba.Nodes)
+      If n.Text.StartsWith(strTesto) Then Return n
+      Dim f As TreeNode = Nodo(strTesto, n.Nodes)
+      If f IsNot Nothing Then Return f
+    Next
+    Return Nothing
+  End Function
+
+  ' A click on a node of the tree: selected, then the click.
+  Public Sub Clic(ByVal n As TreeNode)
+    Form.trDiba.SelectedNode = n
+    Form.trDiba_NodeMouseClick(Form.trDiba, New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
+    Application.DoEvents()
+  End Sub
+
+  Public Function Conta(ByVal strSql As String, ByVal ParamArray valori() As Object) As Integer
+    Return CInt(App.ApriQuery("SELECT count(*) FROM " & strSql, valori).Rows(0)(0))
+  End Function
 
   Public Sub Dispose() Implements IDisposable.Dispose
     If Form IsNot Nothing AndAlso Not Form.IsDisposed Then Form.Close()

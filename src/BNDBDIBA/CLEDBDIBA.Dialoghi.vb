@@ -39,13 +39,13 @@ Partial Public Class CLEDBDIBA
     Return {"@cod", strDbnoCodDB.Trim, "@padre", NTSCStr(strCodPadre).Trim, "@clie", lCodClie, "@comm", lCommeca, "@lotto", lLottoIn}
   End Function
 
-  'Nota della versione valida alla data strdtInVal (l'ultima iniziata entro quella data); strDtInVal = suo inizio, "" se non c'è.
-  Public Overridable Function LeggiNoteVersione(ByRef strDtInVal As String, ByRef strNote As String) As Boolean
+  'Nota della versione valida alla data strdtInVal (l'ultima iniziata entro quella data); strInizio = suo inizio, "" se non c'è.
+  Public Overridable Function LeggiNoteVersione(ByRef strInizio As String, ByRef strNote As String) As Boolean
     Try
       Dim dtt As DataTable = ApriQuery("select dn_dtinval, dn_note from distnote where codditt=@ditta and dn_coddb=@cod and dn_codpadre=@padre " & _
                                        "and dn_coclie=@clie and dn_commeca=@comm and dn_lottoin=@lotto and dn_dtinval<=@data " & _
                                        "order by dn_dtinval desc limit 1", ChiaveNoteVersione.Concat({"@data", CDate(strdtInVal).Date}).ToArray)
-      strDtInVal = If(dtt.Rows.Count = 0, "", CDate(dtt.Rows(0)("dn_dtinval")).ToShortDateString)
+      strInizio = If(dtt.Rows.Count = 0, "", CDate(dtt.Rows(0)("dn_dtinval")).ToShortDateString)
       strNote = If(dtt.Rows.Count = 0, "", NTSCStr(dtt.Rows(0)("dn_note")))
       Return True
     Catch ex As Exception
@@ -53,13 +53,13 @@ Partial Public Class CLEDBDIBA
     End Try
   End Function
 
-  'Scrive la nota della versione che inizia a strDtInVal.
-  Public Overridable Function SalvaNoteVersione(ByVal strDtInVal As String, ByVal strNote As String) As Boolean
+  'Scrive la nota della versione che inizia a strInizio.
+  Public Overridable Function SalvaNoteVersione(ByVal strInizio As String, ByVal strNote As String) As Boolean
     Try
       EseguiComando("insert into distnote (codditt, dn_coddb, dn_dtinval, dn_codpadre, dn_coclie, dn_commeca, dn_lottoin, dn_note) " & _
                     "values (@ditta, @cod, @data, @padre, @clie, @comm, @lotto, @note) on conflict (codditt, dn_coddb, dn_dtinval, dn_codpadre, " & _
                     "dn_coclie, dn_commeca, dn_lottoin) do update set dn_note=excluded.dn_note", _
-                    ChiaveNoteVersione.Concat({"@data", CDate(strDtInVal).Date, "@note", NTSCStr(strNote)}).ToArray)
+                    ChiaveNoteVersione.Concat({"@data", CDate(strInizio).Date, "@note", NTSCStr(strNote)}).ToArray)
       Return True
     Catch ex As Exception
       Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, "", False))

@@ -31,8 +31,19 @@ Public Class FRM__CHIL
     End Get
   End Property
 
+  ' The first activation; a window shown where no window manager activates it counts as activated
+  ' when it is shown.
   Protected Overrides Sub OnActivated(ByVal e As EventArgs)
     MyBase.OnActivated(e)
+    AttivataPrimaVolta(e)
+  End Sub
+
+  Protected Overrides Sub OnShown(ByVal e As EventArgs)
+    MyBase.OnShown(e)
+    AttivataPrimaVolta(e)
+  End Sub
+
+  Private Sub AttivataPrimaVolta(ByVal e As EventArgs)
     If bActivated Then Return
     bActivated = True
     RaiseEvent ActivatedFirst(Me, e)
