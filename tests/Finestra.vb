@@ -41,16 +41,27 @@ Public Class Finestra
     Return d
   End Function
 
+  ' The entity alone, on the test database.
+  Public Shared Function Entita() As BNDBDIBA.CLEDBDIBA
+    Dim app As New AppDiProva With {.Ditta = "DEMO", .strConnessione = Connessione()}
+    Dim e As New BNDBDIBA.CLEDBDIBA
+    e.Init(app, Nothing, Nothing, "", False, "", "")
+    Return e
+  End Function
+
+  Private Shared Function Connessione() As String
+    Return File.ReadAllLines(Path.Combine(Radice, "stubs/Host/BUSNET.ini"))(0).Split(New Char() {"="c}, 2)(1).Replace("Database=sytavan", "Database=sytavan_test")
+  End Function
+
   ' Schema and data set loaded again into the test database.
-  Public Shared Sub RicaricaDati()
-    Dim strConn As String = File.ReadAllLines(Path.Combine(Radice, "stubs/Host/BUSNET.ini"))(0).Split(New Char() {"="c}, 2)(1).Replace("Database=sytavan", "Database=sytavan_test")
-    Using conn As New Npgsql.NpgsqlConnection(strConn)
+  Public Shared Sub RicaricaDati(Optional ByVal strSqlInPiu As String = "")
+    Using conn As New Npgsql.NpgsqlConnection(Connessione())
       conn.Open()
-      For Each strFile As String In {"src/BNDBDIBA/BNDBDIBA.sql", "stubs/DATI.sql"}
-        Using cmd As New Npgsql.NpgsqlCommand(File.ReadAllText(Path.Combine(Radice, strFile)), conn)
-          cmd.ExecuteNonQuery()
-        End Using
-      Next
+      Dim strSql As String = File.ReadAllText(Path.Combine(Radice, "src/BNDBDIBA/BNDBDIBA.sql")) & ";" & _
+                             File.ReadAllText(Path.Combine(Radice, "stubs/DATI.sql")) & ";" & strSqlInPiu
+      Using cmd As New Npgsql.NpgsqlCommand(strSql, conn)
+        cmd.ExecuteNonQuery()
+      End Using
     End Using
   End Sub
 
