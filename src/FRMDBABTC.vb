@@ -176,8 +176,7 @@ Public Class FRMDBABTC
 
   Public Overridable Sub cmdNuovo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdNuovo.Click
     Try
-      grvColori.NTSNuovo("")
-      grvColori.FocusedRowHandle = dcColori.Position
+      NuovaRiga(grvColori, dcColori)
     Catch ex As Exception
       Dim strErr As String = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     End Try

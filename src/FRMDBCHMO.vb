@@ -114,8 +114,7 @@ Public Class FRMDBCHMO
 
   Public Overridable Sub cmdNuova_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdNuova.Click
     Try
-      grvChiavi.NTSNuovo("")
-      grvChiavi.FocusedRowHandle = dcChiavi.Position
+      NuovaRiga(grvChiavi, dcChiavi)
     Catch ex As Exception
       Dim strErr As String = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     End Try

@@ -101,6 +101,17 @@ Public Class FRMDBDIAL
     Return True
   End Function
 
+  ''' <summary>
+  ''' A new empty row at the end of the table shown by the grid, focused for typing.
+  ''' </summary>
+  Public Overridable Sub NuovaRiga(ByVal grv As NTSGridView, ByVal dc As BindingSource)
+    grv.PostEditor()
+    dc.EndEdit()
+    DirectCast(dc.DataSource, DataTable).Rows.Add(DirectCast(dc.DataSource, DataTable).NewRow())
+    grv.FocusedRowHandle = grv.RowCount - 1
+    grv.Focus()
+  End Sub
+
   Public Overridable Sub cmdOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOk.Click
     Try
       If Not Conferma() Then Exit Sub

@@ -42,7 +42,7 @@ Public Class DistintaTests
     Using f As New Finestra
       f.RispondiCodice("CARRELLO")
       f.Tasto(Keys.F2)
-      f.Form.edDb_fascialiv.Text = "2"
+      f.Scrivi(f.Form.edDb_fascialiv, "2")
       f.Tasto(Keys.F9)
       Assert.Equal(1, f.Conta("distbas WHERE codditt = @p0 AND db_coddb = @p1 AND db_fascialiv = 2", "DEMO", "CARRELLO"))
     End Using
@@ -51,8 +51,7 @@ Public Class DistintaTests
   <Fact>
   Public Sub RipristinoScartaLaModifica()
     Using f As New Finestra("APRI;BICI001")
-      f.Form.edDb_fascialiv.Text = "7"
-      f.Form.edDb_fascialiv.DataBindings(0).WriteValue()
+      f.Scrivi(f.Form.edDb_fascialiv, "7")
       f.Tasto(Keys.F8)
       Assert.Equal("0", f.Form.edDb_fascialiv.Text)
       Assert.False(f.Form.oCleDiba.RecordIsChanged())

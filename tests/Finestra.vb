@@ -112,6 +112,13 @@ Public Class Finestra
     Return Nothing
   End Function
 
+  ' Text typed into a field.
+  Public Sub Scrivi(ByVal c As Control, ByVal strTesto As String)
+    c.Focus()
+    c.Text = strTesto
+    Application.DoEvents()
+  End Sub
+
   ' A click on a node of the tree: selected, then the click.
   Public Sub Clic(ByVal n As TreeNode)
     Form.trDiba.SelectedNode = n

@@ -60,7 +60,7 @@ Namespace DevExpress.XtraGrid
       End Get
       Set(ByVal value As Object)
         oDataSource = value
-        If oView IsNot Nothing Then oView.BuildColumns()
+        If oView IsNot Nothing AndAlso Grid.Columns.Count = 0 Then oView.BuildColumns()
         Grid.DataSource = value
       End Set
     End Property

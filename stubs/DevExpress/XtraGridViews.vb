@@ -158,12 +158,15 @@ Namespace DevExpress.XtraGrid.Views.Grid
     ' Makes the DataGridView columns from the columns of the view, in their visible order.
     Public Overridable Sub BuildColumns()
       If Grid Is Nothing Then Return
+      Dim oSource As Object = Grid.DataSource
+      Grid.DataSource = Nothing
       Grid.Columns.Clear()
       Dim cols As New List(Of GridColumn)(Columns)
       cols.Sort(Function(a, b) If(a.VisibleIndex < 0, 9999, a.VisibleIndex).CompareTo(If(b.VisibleIndex < 0, 9999, b.VisibleIndex)))
       For Each c As GridColumn In cols
         Grid.Columns.Add(c.CreateGridColumn())
       Next
+      Grid.DataSource = oSource
     End Sub
 
     Protected Function ColumnOf(ByVal nCol As Integer) As GridColumn
@@ -198,8 +201,9 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
     Public Property FocusedColumn As GridColumn
       Get
-        If Grid Is Nothing OrElse Grid.CurrentCell Is Nothing Then Return oPrevCol
-        Return ColumnOf(Grid.CurrentCell.ColumnIndex)
+        If Grid IsNot Nothing AndAlso Grid.CurrentCell IsNot Nothing Then Return ColumnOf(Grid.CurrentCell.ColumnIndex)
+        If oPrevCol Is Nothing AndAlso Grid IsNot Nothing Then oPrevCol = ColumnOf(FirstVisibleColumn())
+        Return oPrevCol
       End Get
       Set(ByVal value As GridColumn)
         If value Is Nothing OrElse value.GridColumn Is Nothing OrElse Not value.GridColumn.Visible Then Return
@@ -323,10 +327,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
     Private Sub Grid_CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs)
       Dim nRow As Integer = FocusedRowHandle
       Dim oCol As GridColumn = If(Grid.CurrentCell Is Nothing, Nothing, ColumnOf(Grid.CurrentCell.ColumnIndex))
+      ' A grid left without rows reports no focus change.
       If nRow <> nPrevRow Then
         Dim nOld As Integer = nPrevRow
         nPrevRow = nRow
-        OnFocusedRowChanged(New Base.FocusedRowChangedEventArgs(nOld, nRow))
+        If nRow >= 0 Then OnFocusedRowChanged(New Base.FocusedRowChangedEventArgs(nOld, nRow))
       End If
       If oCol IsNot Nothing AndAlso oCol IsNot oPrevCol Then
         Dim oOld As GridColumn = oPrevCol

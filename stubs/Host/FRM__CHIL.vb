@@ -79,21 +79,23 @@ Public Class FRM__CHIL
     Next
   End Sub
 
-  ' Binds each control whose data field is "table.column" to that column of the binding source.
+  ' Binds each control whose data field is "table.column" to that column of the binding source;
+  ' the controls write what the user types or clicks as it changes.
   Public Overridable Sub NTSFormAddDataBinding(ByVal dc As BindingSource, ByVal ctrl As Control)
     For Each c As Control In Figli(ctrl)
+      Dim b As Binding = Nothing
       If TypeOf c Is NTSCheckBox Then
         Dim ck As NTSCheckBox = DirectCast(c, NTSCheckBox)
         If ck.NTSDbField = "" Then Continue For
-        Dim b As New Binding("Checked", dc, Campo(ck.NTSDbField), True)
+        b = New Binding("Checked", dc, Campo(ck.NTSDbField), True, DataSourceUpdateMode.Never)
         AddHandler b.Format, Sub(s, e) e.Value = (NTSCStr(e.Value) = ck.NTSCheckValue)
         AddHandler b.Parse, Sub(s, e) e.Value = If(CBool(e.Value), ck.NTSCheckValue, ck.NTSUnCheckValue)
-        ck.DataBindings.Add(b)
       ElseIf TypeOf c Is NTSTextBox AndAlso DirectCast(c, NTSTextBox).NTSDbField <> "" Then
-        c.DataBindings.Add("Text", dc, Campo(DirectCast(c, NTSTextBox).NTSDbField), True, DataSourceUpdateMode.OnValidation, "")
+        b = New Binding("Text", dc, Campo(DirectCast(c, NTSTextBox).NTSDbField), True, DataSourceUpdateMode.Never, "")
       ElseIf TypeOf c Is NTSLabel AndAlso DirectCast(c, NTSLabel).NTSDbField <> "" Then
-        c.DataBindings.Add("Text", dc, Campo(DirectCast(c, NTSLabel).NTSDbField), True)
+        b = New Binding("Text", dc, Campo(DirectCast(c, NTSLabel).NTSDbField), True)
       End If
+      If b IsNot Nothing Then c.DataBindings.Add(b)
     Next
   End Sub
 
@@ -101,22 +103,16 @@ Public Class FRM__CHIL
     Return strDbField.Substring(strDbField.IndexOf("."c) + 1)
   End Function
 
-  ' Writes the value of the control being edited to its data source.
+  ' Writes the value of the grid cell being edited to its row (bound fields write as they change).
   Public Overridable Sub ValidaLastControl()
     Dim c As Control = ActiveControl
     While TypeOf c Is ContainerControl AndAlso DirectCast(c, ContainerControl).ActiveControl IsNot Nothing
       c = DirectCast(c, ContainerControl).ActiveControl
     End While
-    If c Is Nothing Then Return
-    If TypeOf c.Parent Is DataGridView Then c = c.Parent
-    If TypeOf c Is DataGridView Then
-      Dim g As DataGridView = DirectCast(c, DataGridView)
-      If g.IsCurrentCellInEditMode Then g.EndEdit()
-    Else
-      For Each b As Binding In c.DataBindings
-        b.WriteValue()
-      Next
-    End If
+    While c IsNot Nothing AndAlso Not TypeOf c Is DataGridView
+      c = c.Parent
+    End While
+    If c IsNot Nothing AndAlso DirectCast(c, DataGridView).IsCurrentCellInEditMode Then DirectCast(c, DataGridView).EndEdit()
   End Sub
 #End Region
 

@@ -28,6 +28,14 @@ Public Class NTSBar
 End Class
 
 Module NTSGlyph
+  ' Writes the control's value to its bound field when it differs from the field.
+  Public Sub ScriviBinding(ByVal c As Control, ByVal strValore As String)
+    For Each b As Binding In c.DataBindings
+      Dim drv As DataRowView = TryCast(b.BindingManagerBase.Current, DataRowView)
+      If drv Is Nothing OrElse NTSCStr(drv(b.BindingMemberInfo.BindingField)) <> strValore Then b.WriteValue()
+    Next
+  End Sub
+
   ' Loads the image of a toolbar item from its path; an empty path leaves the glyph.
   Public Sub CaricaGlyph(ByVal oItem As BarItem, ByVal strPath As String)
     If strPath <> "" Then oItem.Glyph = Image.FromFile(strPath)
@@ -187,6 +195,11 @@ Public Class NTSCheckBox
       NTSUnCheckValue = value
     End Set
   End Property
+  ' A click of the user goes to the bound field.
+  Protected Overrides Sub OnCheckedChanged(ByVal e As EventArgs)
+    MyBase.OnCheckedChanged(e)
+    If Focused Then ScriviBinding(Me, If(Checked, NTSCheckValue, NTSUnCheckValue))
+  End Sub
   Public Sub SOLNONEXSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strCheck As String, ByVal strUnCheck As String)
     NTSCheckValue = strCheck
     NTSUnCheckValue = strUnCheck
@@ -237,6 +250,11 @@ Public Class NTSTextBox
   End Property
   Public Sub SOLNONEXSetParamZoom(ByVal strZoom As String)
     NTSZoom = strZoom
+  End Sub
+  ' What the user types goes to the bound field.
+  Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+    MyBase.OnTextChanged(e)
+    If Focused Then ScriviBinding(Me, Text)
   End Sub
   Public Sub SOLNONEXSetParamTabe(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nTabella As Integer, Optional ByVal bVuoto As Boolean = False)
     NTSCaption = strCaption
