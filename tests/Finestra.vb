@@ -77,16 +77,25 @@ Public Class Finestra
   End Sub
 
   ' When a window of type T opens (a modal dialog), runs the action on it once.
-  Public Sub Rispondi(Of T As Form)(ByVal azione As Action(Of T))
+  Public Sub Rispondi(Of T As Form)(ByVal azione As Action(Of T), Optional ByVal strNome As String = "")
     Dim tm As New Timer With {.Interval = 50}
     AddHandler tm.Tick, Sub()
-                          Dim d As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+                          Dim d As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso (strNome = "" OrElse x.Name = strNome))
                           If d Is Nothing Then Return
                           tm.Stop()
                           tm.Dispose()
                           azione(d)
                         End Sub
     tm.Start()
+  End Sub
+
+  ' The lookup window: the row whose code is strCodice chosen.
+  Public Sub RispondiZoom(ByVal strCodice As String)
+    Rispondi(Of Form)(Sub(z)
+                        Dim g As DataGridView = DirectCast(z.Controls("grZoom"), DataGridView)
+                        g.CurrentCell = g.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("codice").Value.ToString() = strCodice).Cells(0)
+                        z.DialogResult = DialogResult.OK
+                      End Sub, "NTSZOOM")
   End Sub
 
   ' A key pressed on the window, as the toolbar's shortcut takes it.
@@ -116,6 +125,19 @@ Public Class Finestra
   Public Sub Scrivi(ByVal c As Control, ByVal strTesto As String)
     c.Focus()
     c.Text = strTesto
+    Application.DoEvents()
+  End Sub
+
+  ' Text typed into a cell of the focused row of a grid, and the cell left for the next one.
+  Public Sub ScriviCella(ByVal v As NTSGridView, ByVal strColonna As String, ByVal strTesto As String)
+    Dim g As DataGridView = v.GridControl.Grid
+    g.Focus()
+    v.FocusedColumn = v.Columns(strColonna)
+    g.BeginEdit(True)
+    g.EditingControl.Text = strTesto
+    Dim nDa As Integer = g.CurrentCell.OwningColumn.DisplayIndex
+    Dim c As DataGridViewColumn = g.Columns.Cast(Of DataGridViewColumn).Where(Function(x) x.Visible AndAlso x.DisplayIndex > nDa).OrderBy(Function(x) x.DisplayIndex).First()
+    g.CurrentCell = g(c.Index, g.CurrentCell.RowIndex)
     Application.DoEvents()
   End Sub
 

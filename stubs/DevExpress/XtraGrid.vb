@@ -41,7 +41,6 @@ Namespace DevExpress.XtraGrid
       Grid.SelectionMode = DataGridViewSelectionMode.CellSelect
       Grid.MultiSelect = False
       Controls.Add(Grid)
-      AddHandler Grid.DataError, Sub(s, e) e.ThrowException = False
     End Sub
 
     Public Property MainView As Views.Base.BaseView
@@ -201,7 +200,7 @@ Namespace DevExpress.XtraGrid.Columns
         Dim r As RepositoryItemCheckEdit = DirectCast(oEdit, RepositoryItemCheckEdit)
         c = New DataGridViewCheckBoxColumn With {.TrueValue = r.ValueChecked, .FalseValue = r.ValueUnchecked}
       Else
-        c = New DataGridViewTextBoxColumn
+        c = New DataGridViewTextBoxColumn With {.CellTemplate = New CellaTesto}
         If TypeOf oEdit Is RepositoryItemTextEdit Then
           Dim r As RepositoryItemTextEdit = DirectCast(oEdit, RepositoryItemTextEdit)
           c.DefaultCellStyle.Format = r.DisplayFormat
@@ -217,6 +216,22 @@ Namespace DevExpress.XtraGrid.Columns
       GridColumn = c
       Sync()
       Return c
+    End Function
+  End Class
+
+  ' A text cell whose typed value passes through the view's ValidatingEditor, which may change or
+  ' refuse it, before it is converted for the row.
+  Public Class CellaTesto
+    Inherits DataGridViewTextBoxCell
+    Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, _
+                                                  ByVal formattedValueTypeConverter As System.ComponentModel.TypeConverter, _
+                                                  ByVal valueTypeConverter As System.ComponentModel.TypeConverter) As Object
+      Dim v As New XtraEditors.Controls.BaseContainerValidateEditorEventArgs(formattedValue)
+      Dim col As GridColumn = TryCast(OwningColumn.Tag, GridColumn)
+      If col IsNot Nothing AndAlso col.View IsNot Nothing Then col.View.ValidaEditor(v)
+      If Not v.Valid Then Throw New FormatException(v.ErrorText)
+      If v.Value Is Nothing OrElse IsDBNull(v.Value) OrElse (v.Value.ToString() = "" AndAlso ValueType IsNot GetType(String)) Then Return DBNull.Value
+      Return MyBase.ParseFormattedValue(v.Value.ToString(), cellStyle, formattedValueTypeConverter, valueTypeConverter)
     End Function
   End Class
 

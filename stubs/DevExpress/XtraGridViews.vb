@@ -144,7 +144,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
       Dim d As DataGridView = g.Grid
       AddHandler d.CurrentCellChanged, AddressOf Grid_CurrentCellChanged
       AddHandler d.RowValidating, AddressOf Grid_RowValidating
-      AddHandler d.CellParsing, AddressOf Grid_CellParsing
       AddHandler d.CellBeginEdit, Sub(s, e) OnShownEditor()
       AddHandler d.CellValueChanged, Sub(s, e) If e.RowIndex >= 0 Then OnCellValueChanged(New Base.CellValueChangedEventArgs(e.RowIndex, ColumnOf(e.ColumnIndex), d(e.ColumnIndex, e.RowIndex).Value))
       AddHandler d.EditingControlShowing, AddressOf Grid_EditingControlShowing
@@ -224,9 +223,19 @@ Namespace DevExpress.XtraGrid.Views.Grid
       End Set
     End Property
 
+    ' The grid has the focus of its window (the window's active control), also while a dialog of
+    ' the window is open.
     Public ReadOnly Property Focused As Boolean
       Get
-        Return GridControl IsNot Nothing AndAlso GridControl.ContainsFocus
+        If GridControl Is Nothing OrElse GridControl.FindForm() Is Nothing Then Return False
+        Dim c As Control = GridControl.FindForm().ActiveControl
+        While TypeOf c Is ContainerControl AndAlso c IsNot GridControl AndAlso DirectCast(c, ContainerControl).ActiveControl IsNot Nothing
+          c = DirectCast(c, ContainerControl).ActiveControl
+        End While
+        While c IsNot Nothing AndAlso c IsNot GridControl
+          c = c.Parent
+        End While
+        Return c IsNot Nothing
       End Get
     End Property
 
@@ -314,6 +323,10 @@ Namespace DevExpress.XtraGrid.Views.Grid
     Protected Overridable Sub OnCellValueChanged(ByVal e As Base.CellValueChangedEventArgs)
       RaiseEvent CellValueChanged(Me, e)
     End Sub
+    Friend Sub ValidaEditor(ByVal e As XtraEditors.Controls.BaseContainerValidateEditorEventArgs)
+      OnValidatingEditor(e)
+    End Sub
+
     Protected Overridable Sub OnValidatingEditor(ByVal e As XtraEditors.Controls.BaseContainerValidateEditorEventArgs)
       RaiseEvent ValidatingEditor(Me, e)
     End Sub
@@ -347,22 +360,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
       Dim a As New Base.RowAllowEventArgs(e.RowIndex, True)
       OnBeforeLeaveRow(a)
       e.Cancel = Not a.Allow
-    End Sub
-
-    ' The typed value passes through ValidatingEditor, which may change or refuse it.
-    Private Sub Grid_CellParsing(ByVal sender As Object, ByVal e As DataGridViewCellParsingEventArgs)
-      Dim v As New XtraEditors.Controls.BaseContainerValidateEditorEventArgs(e.Value)
-      OnValidatingEditor(v)
-      If Not v.Valid Then Throw New FormatException(v.ErrorText)
-      If v.Value IsNot e.Value Then
-        Dim t As Type = e.DesiredType
-        If v.Value Is Nothing OrElse IsDBNull(v.Value) OrElse (TypeOf v.Value Is String AndAlso CStr(v.Value) = "" AndAlso t IsNot GetType(String)) Then
-          e.Value = DBNull.Value
-        Else
-          e.Value = Convert.ChangeType(v.Value, If(t, GetType(String)))
-        End If
-        e.ParsingApplied = True
-      End If
     End Sub
 
     ' A combo cell shows the display text of its value.

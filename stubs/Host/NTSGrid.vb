@@ -137,6 +137,7 @@ Public Class NTSGridView
   End Sub
 
   Protected Overrides Sub OnAttach(ByVal g As DataGridView)
+    AddHandler g.DataError, AddressOf Grid_DataError
     AddHandler g.CellEnter, Sub(s, e) RaiseEvent NTSCellEnter(Me, New System.ComponentModel.CancelEventArgs)
     AddHandler g.CellValidating, AddressOf Grid_CellValidating
   End Sub
@@ -164,13 +165,14 @@ Public Class NTSGridView
 
   ' A new row at the end of the list, focused on its first editable column.
   Public Sub NTSNuovo(ByVal strPar As String)
-    If Not NTSAllowInsert Then Return
     Dim bs As BindingSource = TryCast(GridControl.DataSource, BindingSource)
-    If bs Is Nothing Then Return
+    If Not NTSAllowInsert OrElse bs Is Nothing OrElse TypeOf bs.DataSource IsNot DataTable Then Return
     PostEditor()
     bs.EndEdit()
-    bs.AddNew()
+    Dim dtt As DataTable = DirectCast(bs.DataSource, DataTable)
+    dtt.Rows.Add(dtt.NewRow())
     GridControl.Grid.Focus()
+    FocusedRowHandle = RowCount - 1
     Dim c As DevExpress.XtraGrid.Columns.GridColumn = Columns.Find(Function(x) x.GridColumn IsNot Nothing AndAlso x.GridColumn.Visible AndAlso x.IsEditable)
     If c IsNot Nothing Then FocusedColumn = c
   End Sub
@@ -222,11 +224,13 @@ Public Class NTSGridView
     If e.Allow Then RaiseEvent NTSBeforeRowUpdate(Me, e)
   End Sub
 
-  ' Numbers outside the column's range and text that is not a number or a date are refused.
+  ' The value typed in a cell: NTSCellLeave may change it; numbers outside the column's range and
+  ' text that is not a number or a date are refused.
   Protected Overrides Sub OnValidatingEditor(ByVal e As BaseContainerValidateEditorEventArgs)
+    RaiseEvent NTSCellLeave(Me, e)
     Dim r As NTSRepositoryItemText = TryCast(FocusedColumn.ColumnEdit, NTSRepositoryItemText)
     Dim strVal As String = NTSCStr(e.Value).Trim()
-    If r IsNot Nothing AndAlso strVal <> "" Then
+    If e.Valid AndAlso r IsNot Nothing AndAlso strVal <> "" Then
       Dim d As Decimal, dt As Date
       If r.bNumerico AndAlso (Not Decimal.TryParse(strVal, d) OrElse d < r.dMin OrElse d > r.dMax) Then
         e.Valid = False
@@ -240,20 +244,18 @@ Public Class NTSGridView
     MyBase.OnValidatingEditor(e)
   End Sub
 
-  ' Leaving a cell: NTSCellLeave may change the value the cell keeps.
+  ' A value the row refuses (a check of the entity) is shown and the cell stays in edit.
+  Private Sub Grid_DataError(ByVal sender As Object, ByVal e As DataGridViewDataErrorEventArgs)
+    e.ThrowException = False
+    e.Cancel = True
+    App.MsgBoxErr(If(e.Exception.InnerException, e.Exception).Message)
+  End Sub
+
+  ' A cell left without editing: NTSCellLeave may still change the value it keeps.
   Private Sub Grid_CellValidating(ByVal sender As Object, ByVal e As DataGridViewCellValidatingEventArgs)
-    Dim g As DataGridView = GridControl.Grid
-    If e.RowIndex < 0 OrElse e.RowIndex >= g.Rows.Count Then Return
+    If GridControl.Grid.IsCurrentCellInEditMode OrElse e.RowIndex < 0 Then Return
     Dim a As New BaseContainerValidateEditorEventArgs(e.FormattedValue)
     RaiseEvent NTSCellLeave(Me, a)
-    If Not a.Valid Then
-      e.Cancel = True
-    ElseIf Not Equals(a.Value, e.FormattedValue) Then
-      If g.IsCurrentCellInEditMode AndAlso TypeOf g.EditingControl Is TextBox Then
-        g.EditingControl.Text = NTSCStr(a.Value)
-      Else
-        SetFocusedValue(a.Value)
-      End If
-    End If
+    If Not Equals(a.Value, e.FormattedValue) Then SetFocusedValue(a.Value)
   End Sub
 End Class

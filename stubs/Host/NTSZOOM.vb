@@ -40,16 +40,14 @@ Public Class NTSZOOM
     Dim strSql As String = QueryZoom(strZoom)
     If strSql = "" Then Return False
     Dim dtt As DataTable = CLE__APP.Corrente.ApriQuery(strSql, strDitta, If(oPar.strTipo <> "", oPar.strTipo, oPar.strCodart))
-    Dim strScelto As String = ScegliRiga(strZoom, dtt, strIn)
-    If strScelto Is Nothing Then Return False
-    strIn = strScelto
-    Return True
+    strIn = ScegliRiga(strZoom, dtt, strIn)
+    Return strIn <> ""
   End Function
 
-  ' The lookup window; Nothing when cancelled.
+  ' The lookup window; blank when cancelled.
   Public Shared Function ScegliRiga(ByVal strTitolo As String, ByVal dtt As DataTable, ByVal strFiltro As String) As String
     Dim dv As New DataView(dtt)
-    Using frm As New Form With {.Text = strTitolo, .Width = 460, .Height = 360, .StartPosition = FormStartPosition.CenterParent}
+    Using frm As New Form With {.Name = "NTSZOOM", .Text = strTitolo, .Width = 460, .Height = 360, .StartPosition = FormStartPosition.CenterParent}
       Dim edFiltro As New TextBox With {.Dock = DockStyle.Top, .Text = NTSCStr(strFiltro).Trim()}
       Dim gr As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .DataSource = dv, _
                                         .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False, .Name = "grZoom"}
@@ -64,7 +62,7 @@ Public Class NTSZOOM
       frm.Controls.Add(cmdOk)
       frm.AcceptButton = cmdOk
       filtra()
-      If frm.ShowDialog() <> DialogResult.OK OrElse gr.CurrentRow Is Nothing Then Return Nothing
+      If frm.ShowDialog() <> DialogResult.OK OrElse gr.CurrentRow Is Nothing Then Return ""
       Return NTSCStr(DirectCast(gr.CurrentRow.DataBoundItem, DataRowView)("codice"))
     End Using
   End Function

@@ -1,0 +1,118 @@
+' Jobs 10, 11, 13 and 16: material and cycle rows, sort orders, row notes.
+Public Class RigheTests
+
+  Public Sub New()
+    Finestra.RicaricaDati()
+  End Sub
+
+  <Fact>
+  Public Sub NuovaRigaMaterialeScrittaEInAlbero()
+    Using f As New Finestra("APRI;BICI001")
+      f.Form.grMovdis.Grid.Focus()
+      f.Tasto(Keys.Shift Or Keys.F2)
+      f.ScriviCella(f.Form.grvMovdis, "md_codfigli", "zip01")
+      Assert.Empty(f.App.Messaggi)
+      Assert.Equal("Cerniera", f.Form.grvMovdis.GetFocusedRowCellValue("xx_codfigli"))
+      Assert.Equal("PZ", f.Form.grvMovdis.GetFocusedRowCellValue("md_unmis"))
+      f.Tasto(Keys.Shift Or Keys.F9)
+      Assert.Empty(f.App.Messaggi)
+      Assert.Equal(1, f.Conta("movdis WHERE codditt = @p0 AND md_coddb = @p1 AND md_codfigli = @p2", "DEMO", "BICI001", "ZIP01"))
+      Assert.NotNull(f.Nodo("ZIP01"))
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub CodiciSconosciutiEAntenatiRifiutati()
+    Using f As New Finestra("APRI;BICI001")
+      f.Clic(f.Nodo("TELAIO01"))
+      f.Form.grMovdis.Grid.Focus()
+      f.Tasto(Keys.Shift Or Keys.F2)
+      f.ScriviCella(f.Form.grvMovdis, "md_codfigli", "NONCE")
+      Assert.Single(f.App.Messaggi)
+      f.Form.grMovdis.Grid.CancelEdit()
+      f.ScriviCella(f.Form.grvMovdis, "md_codfigli", "BICI001")
+      Assert.Equal(2, f.App.Messaggi.Count)
+      Assert.NotEqual("BICI001", NTSCStr(f.Form.grvMovdis.GetFocusedRowCellValue("md_codfigli")))
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub RigheInseriteTraDueAltre()
+    Using f As New Finestra("APRI;BICI001")
+      f.Form.grMovdis.Grid.Focus()
+      f.Form.grvMovdis.FocusedRowHandle = 1
+      f.RispondiZoom("ZIP01")
+      f.Tasto(Keys.Control Or Keys.F2)
+      Dim dRiga As Decimal = CDec(f.App.ApriQuery("SELECT md_riga FROM movdis WHERE md_coddb = 'BICI001' AND md_codfigli = 'ZIP01'").Rows(0)(0))
+      Assert.InRange(dRiga, 1.0001D, 1.9999D)
+      Assert.NotNull(f.Nodo("ZIP01"))
+      f.Form.grMovdis.Grid.Focus()
+      f.Form.grvMovdis.FocusedRowHandle = 0
+      f.Form.tlbNuovaRiga.PerformClick()
+      Application.DoEvents()
+      Dim dVuota As Decimal = CDec(f.Form.grvMovdis.GetFocusedRowCellValue("md_riga"))
+      Assert.InRange(dVuota, 1.0001D, dRiga - 0.0001D)
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub RigaRipristinataECancellata()
+    Using f As New Finestra("APRI;BICI001")
+      f.Form.grMovdis.Grid.Focus()
+      f.Form.grvMovdis.FocusedRowHandle = 1
+      f.ScriviCella(f.Form.grvMovdis, "md_quant", "9")
+      f.Tasto(Keys.Shift Or Keys.F8)
+      Assert.Equal(2D, CDec(f.Form.grvMovdis.GetFocusedRowCellValue("md_quant")))
+      f.App.Risposte.Enqueue(DialogResult.No)
+      f.Tasto(Keys.Shift Or Keys.F4)
+      Assert.Equal(1, f.Conta("movdis WHERE md_coddb = 'BICI001' AND md_riga = 2"))
+      f.Tasto(Keys.Shift Or Keys.F4)
+      Assert.Equal(0, f.Conta("movdis WHERE md_coddb = 'BICI001' AND md_riga = 2"))
+      Assert.Null(f.Nodo("RUOTA01"))
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub TempiDelCiclo()
+    Using f As New Finestra("APRI;BICI001")
+      f.Form.grCicli.Grid.Focus()
+      f.Form.grvCicli.FocusedRowHandle = 0
+      f.ScriviCella(f.Form.grvCicli, "xx_tattrez", "0130")
+      Assert.Empty(f.App.Messaggi)
+      Assert.Equal(1.5D, CDec(f.Form.grvCicli.GetFocusedRowCellValue("dd_tempatt")))
+      f.ScriviCella(f.Form.grvCicli, "xx_tesec", "0175")
+      Assert.Contains(f.App.Messaggi, Function(m) m.Contains("non è valida"))
+      Assert.Equal(0D, CDec(f.Form.grvCicli.GetFocusedRowCellValue("dd_tempese")))
+      f.Tasto(Keys.Shift Or Keys.F9)
+      Assert.Equal(1, f.Conta("cicli WHERE dd_coddb = 'BICI001' AND dd_riga = 1 AND dd_tempatt = 1.5 AND dd_tempese = 0"))
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub OrdinamentoDaMenuRicordato()
+    Using f As New Finestra("APRI;BICI001")
+      f.Form.tlbOrdArt.PerformClick()
+      Application.DoEvents()
+      Assert.Equal("RUOTA01", f.Form.grvMovdis.GetRowCellValue(0, "md_codfigli"))
+      Assert.Equal("A", f.Menu.GetSettingBus("BSDBDIBA", "RECENT", ".", "Ordinamento", "", " ", ""))
+      f.Form.tlbOrdRiga.PerformClick()
+      Application.DoEvents()
+      Assert.Equal("TELAIO01", f.Form.grvMovdis.GetRowCellValue(0, "md_codfigli"))
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub NotaDellaRiga()
+    Using f As New Finestra("APRI;BICI001")
+      f.Form.grMovdis.Grid.Focus()
+      f.Form.grvMovdis.FocusedRowHandle = 2
+      f.Rispondi(Of FRMDBMSGB)(Sub(d)
+                                 d.edMess.Text = "Sella nuova"
+                                 d.cmdOk.PerformClick()
+                               End Sub)
+      f.Tasto(Keys.Control Or Keys.Z)
+      Assert.Equal("Sella nuova", f.Form.grvMovdis.GetFocusedRowCellValue("md_note"))
+    End Using
+  End Sub
+
+End Class
