@@ -18,6 +18,11 @@ Public Class RigheTests
       Assert.Empty(f.App.Messaggi)
       Assert.Equal(1, f.Conta("movdis WHERE codditt = @p0 AND md_coddb = @p1 AND md_codfigli = @p2", "DEMO", "BICI001", "ZIP01"))
       Assert.NotNull(f.Nodo("ZIP01"))
+      f.Tasto(Keys.Shift Or Keys.F2)
+      f.ScriviCella(f.Form.grvMovdis, "md_codfigli", "tubo01")
+      f.Form.grvMovdis.FocusedRowHandle = 0
+      Application.DoEvents()
+      Assert.Equal(1, f.Conta("movdis WHERE codditt = @p0 AND md_coddb = @p1 AND md_codfigli = @p2", "DEMO", "BICI001", "TUBO01"))
     End Using
   End Sub
 

@@ -143,7 +143,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
       GridControl = g
       Dim d As DataGridView = g.Grid
       AddHandler d.CurrentCellChanged, AddressOf Grid_CurrentCellChanged
-      AddHandler d.RowValidating, AddressOf Grid_RowValidating
       AddHandler d.CellBeginEdit, Sub(s, e) OnShownEditor()
       AddHandler d.CellValueChanged, Sub(s, e) If e.RowIndex >= 0 Then OnCellValueChanged(New Base.CellValueChangedEventArgs(e.RowIndex, ColumnOf(e.ColumnIndex), d(e.ColumnIndex, e.RowIndex).Value))
       AddHandler d.EditingControlShowing, AddressOf Grid_EditingControlShowing
@@ -340,6 +339,17 @@ Namespace DevExpress.XtraGrid.Views.Grid
     Private Sub Grid_CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs)
       Dim nRow As Integer = FocusedRowHandle
       Dim oCol As GridColumn = If(Grid.CurrentCell Is Nothing, Nothing, ColumnOf(Grid.CurrentCell.ColumnIndex))
+      ' Leaving a changed row asks BeforeLeaveRow; a refusal brings the focus back to the row.
+      Dim drPrec As DataRow = GetDataRow(nPrevRow)
+      If nRow <> nPrevRow AndAlso drPrec IsNot Nothing AndAlso (drPrec.RowState = DataRowState.Added OrElse drPrec.RowState = DataRowState.Modified) Then
+        Dim a As New Base.RowAllowEventArgs(nPrevRow, True)
+        OnBeforeLeaveRow(a)
+        If Not a.Allow Then
+          Dim nTorna As Integer = nPrevRow
+          Grid.BeginInvoke(New Action(Sub() FocusedRowHandle = nTorna))
+          Return
+        End If
+      End If
       ' A grid left without rows reports no focus change.
       If nRow <> nPrevRow Then
         Dim nOld As Integer = nPrevRow
@@ -351,15 +361,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
         oPrevCol = oCol
         OnFocusedColumnChanged(New Base.FocusedColumnChangedEventArgs(oOld, oCol))
       End If
-    End Sub
-
-    ' Leaving a changed row asks BeforeLeaveRow; a refusal keeps the focus on the row.
-    Private Sub Grid_RowValidating(ByVal sender As Object, ByVal e As DataGridViewCellCancelEventArgs)
-      Dim dr As DataRow = GetDataRow(e.RowIndex)
-      If dr Is Nothing OrElse dr.RowState = DataRowState.Unchanged OrElse dr.RowState = DataRowState.Detached Then Return
-      Dim a As New Base.RowAllowEventArgs(e.RowIndex, True)
-      OnBeforeLeaveRow(a)
-      e.Cancel = Not a.Allow
     End Sub
 
     ' A combo cell shows the display text of its value.
