@@ -120,4 +120,39 @@ Public Class RigheTests
     End Using
   End Sub
 
+  <Fact>
+  Public Sub NuovaRigaConDefaultENoteArticolo()
+    Dim strParam As String = "APRI;" & "BICI001".PadRight(20) & ";" & Date.Today.ToString("dd/MM/yyyy") & ";" & "1002".PadLeft(9) & ";" & "101".PadLeft(9)
+    Using f As New Finestra(strParam, "BSDBDIBA\OPZIONI\.\VisualizzaNoteArticoloFiglio=1" & vbLf)
+      Dim strNota As String = ""
+      f.Rispondi(Of FRMDBMSGB)(Sub(d)
+                                 strNota = d.edMess.Text
+                                 d.cmdOk.PerformClick()
+                               End Sub)
+      f.Form.grMovdis.Grid.Focus()
+      f.Tasto(Keys.Shift Or Keys.F2)
+      Assert.Equal(101, NTSCInt(f.Form.grvMovdis.GetFocusedRowCellValue("md_coclie")))
+      Assert.Equal(1002, NTSCInt(f.Form.grvMovdis.GetFocusedRowCellValue("md_commeca")))
+      f.ScriviCella(f.Form.grvMovdis, "md_codfigli", "VITE01")
+      Assert.Equal("Usare solo viti zincate a caldo.", strNota)
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub FormatiDeiTempi()
+    Using f As New Finestra
+      Dim strOut As String = ""
+      Dim sep As String = Threading.Thread.CurrentThread.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+      For Each c As String() In {({"01", "01" & sep & "00"}), ({"0130", "01" & sep & "30"}), ({"013015", "01" & sep & "3015"}),
+                                 ({"01,30", "01" & sep & "30"}), ({"01.3015", "01" & sep & "3015"}), ({"130,30", "130" & sep & "30"})}
+        Assert.True(f.Form.ValidaTempi("T", c(0), strOut), c(0))
+        Assert.Equal(c(1), strOut)
+      Next
+      For Each strIn As String In {"0175", "1", "01306", "0160", "01:30"}
+        Assert.False(f.Form.ValidaTempi("T", strIn, strOut), strIn)
+      Next
+      Assert.Equal(5, f.App.Messaggi.Count)
+    End Using
+  End Sub
+
 End Class
