@@ -92,15 +92,16 @@ Public Class Finestra
   ' The lookup window: the row whose code is strCodice chosen.
   Public Sub RispondiZoom(ByVal strCodice As String)
     Rispondi(Of Form)(Sub(z)
+                        z.Controls.OfType(Of TextBox).First().Text = ""
                         Dim g As DataGridView = DirectCast(z.Controls("grZoom"), DataGridView)
                         g.CurrentCell = g.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("codice").Value.ToString() = strCodice).Cells(0)
                         z.DialogResult = DialogResult.OK
                       End Sub, "NTSZOOM")
   End Sub
 
-  ' A key pressed on the window, as the toolbar's shortcut takes it.
+  ' A key pressed on the window: its KeyDown, where the toolbar takes its shortcuts.
   Public Sub Tasto(ByVal k As Keys)
-    Form.NtsBarManager1.ProcessShortcut(k)
+    GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Form, {New KeyEventArgs(k)})
     Application.DoEvents()
   End Sub
 

@@ -43,6 +43,13 @@ Namespace DevExpress.XtraGrid
       Controls.Add(Grid)
     End Sub
 
+    ' The grid has the focus when its cells have it.
+    Public Overrides ReadOnly Property Focused As Boolean
+      Get
+        Return oView IsNot Nothing AndAlso oView.Focused
+      End Get
+    End Property
+
     Public Property MainView As Views.Base.BaseView
       Get
         Return oView

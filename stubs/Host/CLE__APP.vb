@@ -16,7 +16,7 @@ Public Class CLE__APP
   ' Connection string of the company database (Npgsql), read from the settings.
   Public strConnessione As String = ""
 
-  ' Settings file of the menu (lines "section1\section2\section3\key=value").
+  ' Settings file of the menu (lines "section1\section2\section3\key=value"; a later line wins).
   Public strSettingsFile As String = ""
 
   Public Sub New()
@@ -28,7 +28,7 @@ Public Class CLE__APP
                                             ByVal strDefault2 As String) As String
     Dim strPref As String = strSez1 & "\" & strSez2 & "\" & strSez3 & "\" & strKey & "="
     If strSettingsFile <> "" AndAlso IO.File.Exists(strSettingsFile) Then
-      For Each strLine As String In IO.File.ReadAllLines(strSettingsFile)
+      For Each strLine As String In IO.File.ReadAllLines(strSettingsFile).Reverse()
         If strLine.StartsWith(strPref, StringComparison.OrdinalIgnoreCase) Then Return strLine.Substring(strPref.Length)
       Next
     End If

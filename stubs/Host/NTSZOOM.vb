@@ -15,32 +15,41 @@ Public Class NTSZOOM
 
   Public Shared strIn As String = ""
 
-  ' The query of each zoom: code and description of the rows of the company (@p0), with the
-  ' zoom's parameter (@p1) where it has one.
+  ' The query of each zoom (and of each numbered table of the standard zoom): code (as text) and description
+  ' of the rows of the company (@p0); @p1 is the zoom's type (the article of the phases, the type
+  ' of formula), @p2 its section.
   Public Shared Function QueryZoom(ByVal strZoom As String) As String
     Select Case strZoom.ToUpper()
       Case "ZOOMARTICO", "ZOOMTABE1"
         Return "SELECT ar_codart AS codice, ar_descr AS descrizione FROM artico WHERE codditt = @p0 ORDER BY 1"
       Case "ZOOMARTFASI", "ZOOMTABE2"
-        Return "SELECT af_fase AS codice, af_descr AS descrizione FROM artfasi WHERE codditt = @p0 AND af_codart = @p1 ORDER BY 1"
+        Return "SELECT af_fase::text AS codice, af_descr AS descrizione FROM artfasi WHERE codditt = @p0 AND af_codart = @p1 ORDER BY af_fase"
       Case "ZOOMPROCEDCONFIG"
-        Return "SELECT tb_codform AS codice, tb_desform AS descrizione FROM tabform WHERE codditt = @p0 ORDER BY 1"
-      Case "ZOOMTABMAGA"
-        Return "SELECT tb_codmaga AS codice, tb_desmaga AS descrizione FROM tabmaga WHERE codditt = @p0 ORDER BY 1"
+        Return "SELECT tb_codform::text AS codice, tb_desform AS descrizione FROM tabform WHERE codditt = @p0 AND tb_tipo = @p1 AND tb_tiposez = @p2 ORDER BY tb_codform"
+      Case "ZOOMTABE352"
+        Return "SELECT tb_codform::text AS codice, tb_desform AS descrizione FROM tabform WHERE codditt = @p0 ORDER BY tb_codform"
+      Case "ZOOMTABMAGA", "ZOOMTABE200"
+        Return "SELECT tb_codmaga::text AS codice, tb_desmaga AS descrizione FROM tabmaga WHERE codditt = @p0 ORDER BY tb_codmaga"
       Case "ZOOMTABE3", "ZOOMTABE4"
-        Return "SELECT an_conto AS codice, an_descr1 AS descrizione FROM anagra WHERE codditt = @p0 ORDER BY 1"
+        Return "SELECT an_conto::text AS codice, an_descr1 AS descrizione FROM anagra WHERE codditt = @p0 AND an_tipo = 'C' ORDER BY an_conto"
+      Case "ZOOMTABE5"
+        Return "SELECT an_conto::text AS codice, an_descr1 AS descrizione FROM anagra WHERE codditt = @p0 AND an_tipo = 'F' ORDER BY an_conto"
       Case "ZOOMTABE10"
-        Return "SELECT co_comme AS codice, co_descr1 AS descrizione FROM commess WHERE codditt = @p0 ORDER BY 1"
+        Return "SELECT co_comme::text AS codice, co_descr1 AS descrizione FROM commess WHERE codditt = @p0 ORDER BY co_comme"
+      Case "ZOOMTABE98"
+        Return "SELECT tb_codcent::text AS codice, tb_descent AS descrizione FROM tabcent WHERE codditt = @p0 ORDER BY tb_codcent"
+      Case "ZOOMTABE190"
+        Return "SELECT tb_codlavo::text AS codice, tb_deslavo AS descrizione FROM tablavo WHERE codditt = @p0 ORDER BY tb_codlavo"
     End Select
     Return ""
   End Function
 
-  ' Shows the rows of the zoom; True with the chosen code in strIn, False when cancelled.
+  ' Shows the rows of the zoom; True with the chosen code in strIn, False (strIn blank) when
+  ' cancelled.
   Public Shared Function ZoomStrIn(ByVal strZoom As String, ByVal strDitta As String, ByRef oPar As CLE__PATB) As Boolean
     Dim strSql As String = QueryZoom(strZoom)
     If strSql = "" Then Return False
-    Dim dtt As DataTable = CLE__APP.Corrente.ApriQuery(strSql, strDitta, If(oPar.strTipo <> "", oPar.strTipo, oPar.strCodart))
-    strIn = ScegliRiga(strZoom, dtt, strIn)
+    strIn = ScegliRiga(strZoom, CLE__APP.Corrente.ApriQuery(strSql, strDitta, oPar.strTipo, oPar.strTipoSezione), strIn)
     Return strIn <> ""
   End Function
 
@@ -52,9 +61,11 @@ Public Class NTSZOOM
       Dim gr As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .DataSource = dv, _
                                         .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False, .Name = "grZoom"}
       Dim cmdOk As New Button With {.Text = "OK", .Dock = DockStyle.Bottom, .DialogResult = DialogResult.OK}
-      Dim filtra As Action = Sub() dv.RowFilter = If(edFiltro.Text.Trim() = "", "", _
-        "CONVERT(codice, 'System.String') LIKE '" & edFiltro.Text.Trim().Replace("'", "''").Replace("[", "[[]").Replace("*", "[*]").Replace("%", "[%]") & "*' OR descrizione LIKE '*" & _
-        edFiltro.Text.Trim().Replace("'", "''").Replace("[", "[[]").Replace("*", "[*]").Replace("%", "[%]") & "*'")
+      ' The rows whose code starts with, or whose description holds, what was typed.
+      Dim filtra As Action = Sub()
+                               Dim strF As String = edFiltro.Text.Trim().Replace("'", "''").Replace("[", "[[]").Replace("*", "[*]").Replace("%", "[%]")
+                               dv.RowFilter = If(strF = "", "", "codice LIKE '" & strF & "*' OR descrizione LIKE '*" & strF & "*'")
+                             End Sub
       AddHandler edFiltro.TextChanged, Sub() filtra()
       AddHandler gr.CellDoubleClick, Sub() frm.DialogResult = DialogResult.OK
       frm.Controls.Add(gr)
