@@ -230,6 +230,7 @@ Namespace DevExpress.XtraBars
   Public Class BarManager
     Inherits System.ComponentModel.Component
     Implements System.ComponentModel.ISupportInitialize
+    Implements IMessageFilter
 
     Public ReadOnly Bars As New List(Of Bar)
     Public ReadOnly Items As New List(Of BarItem)
@@ -254,6 +255,8 @@ Namespace DevExpress.XtraBars
         If f IsNot Nothing Then
           f.KeyPreview = True
           AddHandler f.KeyDown, AddressOf Form_KeyDown
+          Application.AddMessageFilter(Me)
+          AddHandler f.FormClosed, Sub() Application.RemoveMessageFilter(Me)
         End If
       End Set
     End Property
@@ -287,6 +290,14 @@ Namespace DevExpress.XtraBars
         End If
       Next
       Return False
+    End Function
+
+    ' A key pressed in any control of the form (also an open cell editor) reaches the shortcuts.
+    Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+      If m.Msg <> &H100 AndAlso m.Msg <> &H104 Then Return False
+      Dim c As Control = Control.FromChildHandle(m.HWnd)
+      If c Is Nothing OrElse c.FindForm() IsNot oForm Then Return False
+      Return ProcessShortcut(CType(m.WParam.ToInt32(), Keys) Or Control.ModifierKeys)
     End Function
 
     Private Sub Form_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
