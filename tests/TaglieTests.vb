@@ -1,0 +1,82 @@
+' Jobs 21 and 26: size and colour pairings, configurator and size columns, the bill checks.
+Public Class TaglieTests
+
+  Public Sub New()
+    Finestra.RicaricaDati()
+  End Sub
+
+  <Fact>
+  Public Sub AbbinamentiDellaRiga()
+    Using f As New Finestra("APRI;MAGLIA01", "MENU\MODULI\DEMO\ModuliExtDitta=2097156" & vbLf)
+      Assert.True(f.Form.md_tctipo.Visible)
+      f.Form.grMovdis.Grid.Focus()
+      f.Form.grvMovdis.FocusedRowHandle = 0
+      f.Rispondi(Of FRMDBABTC)(Sub(d)
+                                 d.grvTaglie.FocusedRowHandle = 0
+                                 d.grvTaglie.SetFocusedRowCellValue("mt_indtagf", 2)
+                                 d.cmdNuovo.PerformClick()
+                                 d.grvColori.SetFocusedRowCellValue("mc_colorp", "ROSSO")
+                                 d.grvColori.SetFocusedRowCellValue("mc_colorf", "BLU")
+                                 d.cmdOk.PerformClick()
+                               End Sub)
+      f.Tasto(Keys.Control Or Keys.A)
+      Assert.Equal(1, f.Conta("movdistt WHERE mt_coddb = 'MAGLIA01' AND mt_riga = 1 AND mt_indtagp = 1 AND mt_indtagf = 2"))
+      Assert.Equal(1, f.Conta("movdistc WHERE mc_coddb = 'MAGLIA01' AND mc_riga = 1 AND mc_colorf = 'BLU'"))
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub CopiaEIncollaAbbinamenti()
+    Using f As New Finestra("APRI;MAGLIA01", "MENU\MODULI\DEMO\ModuliExtDitta=2097156" & vbLf)
+      f.Form.grMovdis.Grid.Focus()
+      f.Form.grvMovdis.FocusedRowHandle = 1
+      f.Tasto(Keys.Control Or Keys.K)
+      f.Form.grvMovdis.FocusedRowHandle = 2
+      f.Tasto(Keys.Control Or Keys.W)
+      Assert.Contains(f.App.Messaggi, Function(m) m.StartsWith("Tipo di legame che non permette di copiare abbinamenti."))
+      f.Form.grvMovdis.FocusedRowHandle = 0
+      f.Tasto(Keys.Control Or Keys.W)
+      Assert.Equal(4, f.Conta("movdistt WHERE mt_coddb = 'MAGLIA01' AND mt_riga = 1"))
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub ColonneDelConfiguratoreEDelleTaglie()
+    Using f As New Finestra("APRI;PORTA01")
+      Assert.True(f.Form.md_formqta.Visible)
+      Assert.False(f.Form.md_aggcp2.Visible)
+    End Using
+    Using f As New Finestra("APRI;MAGLIA01")
+      Assert.False(f.Form.md_formqta.Visible)
+      Assert.False(f.Form.md_tctipo.Visible)
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub ControlloDistinteMostraIlFile()
+    Using f As New Finestra
+      f.Form.tlbCkdb107.PerformClick()
+      Dim frm As Form = Application.OpenForms.Cast(Of Form).Last()
+      Assert.Contains("PORTA01", frm.Controls(0).Text)
+      frm.Close()
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub ControlliDiOgniTipo()
+    Dim e As BNDBDIBA.CLEDBDIBA = Finestra.Entita()
+    Dim aAttesi()() As String = {({"MAGLIA01", "BICI001"}), ({"TELAIO01 - 2.0000", "BICI001 - 1.0000"}),
+      ({"MAGLIA01 - 2.0000 - 20 - 10", "BICI001 - 2.0000"}), ({"MAGLIA01 - 1.0000 - 10 - 30", "BICI001 - 2.0000"}),
+      ({"TELAIO01 - 1.0000 - 10 - 10", "BICI001"}), ({"BICI001 - 1.0000 - 10 - 20", "TELAIO01 - 1.0000"}),
+      ({"BICI001 - BICI001 - 30", "TELAIO01"}), ({"PORTA01", "BICI001"}), ({"MAGLIA01 - 1.0000", "MAGLIA01 - 2.0000"}),
+      ({"MAGLIA01 - 1.0000", "MAGLIA01 - 3.0000"})}
+    For n As Integer = 0 To 9
+      Dim strFile As String = ""
+      Assert.True(e.ControlliDB(100 + n, strFile))
+      Dim righe As String() = IO.File.ReadAllLines(strFile).Skip(2).ToArray()
+      Assert.Contains(righe, Function(r) r.StartsWith(aAttesi(n)(0)))
+      Assert.DoesNotContain(righe, Function(r) r.StartsWith(aAttesi(n)(1)))
+    Next
+  End Sub
+
+End Class
