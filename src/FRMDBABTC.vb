@@ -176,7 +176,7 @@ Public Class FRMDBABTC
 
   Public Overridable Sub cmdNuovo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdNuovo.Click
     Try
-      NuovaRiga(grvColori, dcColori)
+      grvColori.NTSNuovo("")
     Catch ex As Exception
       Dim strErr As String = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     End Try

@@ -114,7 +114,7 @@ Public Class FRMDBCHMO
 
   Public Overridable Sub cmdNuova_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdNuova.Click
     Try
-      NuovaRiga(grvChiavi, dcChiavi)
+      grvChiavi.NTSNuovo("")
     Catch ex As Exception
       Dim strErr As String = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     End Try
