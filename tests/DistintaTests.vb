@@ -49,6 +49,16 @@ Public Class DistintaTests
   End Sub
 
   <Fact>
+  Public Sub SottodistintaSuUnaFoglia()
+    Using f As New Finestra("APRI;BICI001")
+      f.Clic(f.Nodo("RUOTA01"))
+      f.Tasto(Keys.F2)
+      Assert.Equal(1, f.Conta("distbas WHERE codditt = @p0 AND db_coddb = @p1", "DEMO", "RUOTA01"))
+      Assert.NotEqual(0, f.Nodo("RUOTA01").ImageIndex)
+    End Using
+  End Sub
+
+  <Fact>
   Public Sub RipristinoScartaLaModifica()
     Using f As New Finestra("APRI;BICI001")
       f.Scrivi(f.Form.edDb_fascialiv, "7")
