@@ -94,6 +94,22 @@ Public Class RigheTests
   End Sub
 
   <Fact>
+  Public Sub RigaDelCicloScrittaECancellata()
+    Using f As New Finestra("APRI;BICI001")
+      f.Form.grCicli.Grid.Focus()
+      f.Tasto(Keys.Shift Or Keys.F2)
+      f.ScriviCella(f.Form.grvCicli, "dd_fase", "30")
+      f.ScriviCella(f.Form.grvCicli, "dd_codlavo", "1")
+      f.ScriviCella(f.Form.grvCicli, "dd_codcent", "10")
+      Assert.Equal("Reparto taglio", f.Form.grvCicli.GetFocusedRowCellValue("xx_codcent"))
+      f.Tasto(Keys.Shift Or Keys.F9)
+      Assert.Equal(1, f.Conta("cicli WHERE dd_coddb = 'BICI001' AND dd_fase = 30 AND dd_codcent = 10"))
+      f.Tasto(Keys.Shift Or Keys.F4)
+      Assert.Equal(0, f.Conta("cicli WHERE dd_coddb = 'BICI001' AND dd_fase = 30"))
+    End Using
+  End Sub
+
+  <Fact>
   Public Sub OrdinamentoDaMenuRicordato()
     Using f As New Finestra("APRI;BICI001")
       f.Form.tlbOrdArt.PerformClick()
