@@ -22,7 +22,6 @@ Namespace DevExpress.Utils
     Public UseForeColor As Boolean
     Public UseTextOptions As Boolean
     Public UseImage As Boolean
-    Public UseFont As Boolean
   End Class
   Public Class TextOptions
     Public WordWrap As WordWrap
@@ -31,7 +30,6 @@ Namespace DevExpress.Utils
   Public Class AppearanceObject
     Public BackColor As Color = Color.Empty
     Public ForeColor As Color = Color.Empty
-    Public Font As Font
     Public GradientMode As Drawing2D.LinearGradientMode
     Public ReadOnly Options As New AppearanceOptions
     Public ReadOnly TextOptions As New TextOptions

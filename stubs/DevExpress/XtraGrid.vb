@@ -23,7 +23,6 @@ Namespace DevExpress.XtraGrid
     Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
     End Sub
 
-    Public Const NewItemRowHandle As Integer = -2147483647
     Public Const InvalidRowHandle As Integer = -2147483648
     Public ReadOnly Grid As New DataGridView
     Public ReadOnly ViewCollection As New List(Of Views.Base.BaseView)

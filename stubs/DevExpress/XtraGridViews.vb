@@ -300,10 +300,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
       End Set
     End Property
 
-    Public Sub RefreshData()
-      If Grid IsNot Nothing Then Grid.Refresh()
-    End Sub
-
     ' Ends the open editor, writing its value to the row.
     Public Function PostEditor() As Boolean
       If Grid Is Nothing OrElse Not Grid.IsCurrentCellInEditMode Then Return True

@@ -6,7 +6,6 @@ Imports System.Reflection
 Public Class CLE__CLDP
   Public strParam As String = ""
   Public strPar1 As String = ""
-  Public strPar2 As String = ""
   Public dPar1 As Decimal
   Public dPar2 As Decimal
   Public dPar3 As Decimal

@@ -27,7 +27,7 @@ Public Class NTSBar
   End Sub
 End Class
 
-Module NTSGlyph
+Module NTSControlli
   ' Writes the control's value to its bound field when it differs from the field.
   Public Sub ScriviBinding(ByVal c As Control, ByVal strValore As String)
     For Each b As Binding In c.DataBindings
