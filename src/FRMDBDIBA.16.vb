@@ -120,7 +120,7 @@ Partial Public Class FRMDBDIBA
                 ' Resets the combo to the full unit table first, so a column other than the unit
                 ' column never keeps one item's restricted list.
                 CType(md_unmis.ColumnEdit, NTSRepositoryItemComboBox).DataSource = dttUm
-                If grvMovdis.FocusedColumn.Name = "md_unmis" And grvMovdis.GetFocusedRowCellValue(md_codfigli).ToString <> "" And NTSCStr(grvMovdis.GetFocusedRowCellValue(md_codfigli)).Trim <> "" Then
+                If grvMovdis.FocusedColumn.Name = "md_unmis" AndAlso grvMovdis.GetFocusedRowCellValue(md_codfigli).ToString <> "" AndAlso NTSCStr(grvMovdis.GetFocusedRowCellValue(md_codfigli)).Trim <> "" Then
 
                     ' The list is hidden while its source is replaced and shown again once
                     ' positioned.

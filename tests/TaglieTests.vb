@@ -10,17 +10,27 @@ Public Class TaglieTests
     Using f As New Finestra("APRI;MAGLIA01", "MENU\MODULI\DEMO\ModuliExtDitta=2097156" & vbLf)
       Assert.True(f.Form.md_tctipo.Visible)
       f.Form.grMovdis.Grid.Focus()
+      f.Form.grvMovdis.FocusedRowHandle = 2
+      f.ScriviCella(f.Form.grvMovdis, "md_tctipo", "Abbina colore")
+      f.Tasto(Keys.Shift Or Keys.F9)
+      Assert.Equal(1, f.Conta("movdis WHERE md_coddb = 'MAGLIA01' AND md_riga = 3 AND md_tctipo = 'D'"))
       f.Form.grvMovdis.FocusedRowHandle = 0
       f.Rispondi(Of FRMDBABTC)(Sub(d)
-                                 d.grvTaglie.FocusedRowHandle = 0
-                                 d.grvTaglie.SetFocusedRowCellValue("mt_indtagf", 2)
+                                 Dim g As DataGridView = d.grTaglie.Grid
+                                 Dim aTaglie() As String = {"38", "40", "42"}
+                                 For n As Integer = 0 To 2
+                                   g.CurrentCell = g(d.mt_indtagf.GridColumn.Index, n)
+                                   g.BeginEdit(True)
+                                   g.EditingControl.Text = aTaglie(n)
+                                   g.EndEdit()
+                                 Next
                                  d.cmdNuovo.PerformClick()
                                  d.grvColori.SetFocusedRowCellValue("mc_colorp", "ROSSO")
                                  d.grvColori.SetFocusedRowCellValue("mc_colorf", "BLU")
                                  d.cmdOk.PerformClick()
                                End Sub)
       f.Tasto(Keys.Control Or Keys.A)
-      Assert.Equal(1, f.Conta("movdistt WHERE mt_coddb = 'MAGLIA01' AND mt_riga = 1 AND mt_indtagp = 1 AND mt_indtagf = 2"))
+      Assert.Equal(3, f.Conta("movdistt WHERE mt_coddb = 'MAGLIA01' AND mt_riga = 1 AND mt_indtagf = mt_indtagp"))
       Assert.Equal(1, f.Conta("movdistc WHERE mc_coddb = 'MAGLIA01' AND mc_riga = 1 AND mc_colorf = 'BLU'"))
     End Using
   End Sub

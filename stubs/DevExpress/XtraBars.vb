@@ -138,11 +138,23 @@ Namespace DevExpress.XtraBars
         DirectCast(v, ToolStripMenuItem).ShortcutKeyDisplayString = New KeysConverter().ConvertToString(ItemShortcut.Key)
       End If
       If Not TypeOf Me Is BarSubItem Then
-        AddHandler v.Click, Sub() PerformClick()
+        AddHandler v.Click, Sub()
+                              ChiudiMenu(v)
+                              PerformClick()
+                            End Sub
       End If
       oViews.Add(v)
       Return v
     End Function
+
+    ' Closes the drop-downs (the toolbar's overflow too) that the item was picked from.
+    Private Shared Sub ChiudiMenu(ByVal v As ToolStripItem)
+      Dim d As ToolStripDropDown = TryCast(v.GetCurrentParent(), ToolStripDropDown)
+      While d IsNot Nothing
+        d.Close(ToolStripDropDownCloseReason.ItemClicked)
+        d = If(d.OwnerItem Is Nothing, Nothing, TryCast(d.OwnerItem.GetCurrentParent(), ToolStripDropDown))
+      End While
+    End Sub
   End Class
 
   Public Class BarButtonItem

@@ -197,7 +197,7 @@ Namespace DevExpress.XtraGrid.Columns
       Dim c As DataGridViewColumn
       If TypeOf oEdit Is RepositoryItemComboBox Then
         Dim r As RepositoryItemComboBox = DirectCast(oEdit, RepositoryItemComboBox)
-        Dim cc As New DataGridViewComboBoxColumn With {.DisplayMember = r.DisplayMember, .ValueMember = r.ValueMember, _
+        Dim cc As New DataGridViewComboBoxColumn With {.CellTemplate = New CellaCombo, .DisplayMember = r.DisplayMember, .ValueMember = r.ValueMember, _
                                                        .DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing, .MaxDropDownItems = Math.Max(1, r.DropDownRows)}
         If r.DataSource IsNot Nothing Then cc.DataSource = r.DataSource
         r.Views.Add(cc)
@@ -238,6 +238,37 @@ Namespace DevExpress.XtraGrid.Columns
       If Not v.Valid Then Throw New FormatException(v.ErrorText)
       If v.Value Is Nothing OrElse IsDBNull(v.Value) OrElse (v.Value.ToString() = "" AndAlso ValueType IsNot GetType(String)) Then Return DBNull.Value
       Return MyBase.ParseFormattedValue(v.Value.ToString(), cellStyle, formattedValueTypeConverter, valueTypeConverter)
+    End Function
+  End Class
+
+  ' A combo cell opens its editor on the item of its value and hands back the value of the item
+  ' whose text was chosen.
+  Public Class CellaCombo
+    Inherits DataGridViewComboBoxCell
+
+    ' The row of the list whose column strCol holds the value; Nothing when none does.
+    Private Function RigaLista(ByVal strCol As String, ByVal oValue As Object) As DataRow
+      Dim dtt As DataTable = TryCast(DataSource, DataTable)
+      If dtt Is Nothing OrElse oValue Is Nothing Then Return Nothing
+      For Each r As DataRow In dtt.Rows
+        If r(strCol).ToString() = oValue.ToString() Then Return r
+      Next
+      Return Nothing
+    End Function
+
+    Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
+      MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+      Dim cb As ComboBox = TryCast(DataGridView.EditingControl, ComboBox)
+      Dim r As DataRow = RigaLista(ValueMember, GetValue(rowIndex))
+      If cb IsNot Nothing Then cb.SelectedIndex = If(r Is Nothing, -1, cb.FindStringExact(r(DisplayMember).ToString()))
+    End Sub
+
+    Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, _
+                                                  ByVal formattedValueTypeConverter As System.ComponentModel.TypeConverter, _
+                                                  ByVal valueTypeConverter As System.ComponentModel.TypeConverter) As Object
+      Dim r As DataRow = RigaLista(DisplayMember, formattedValue)
+      If r IsNot Nothing Then Return r(ValueMember)
+      Return MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter)
     End Function
   End Class
 

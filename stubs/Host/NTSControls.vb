@@ -28,11 +28,17 @@ Public Class NTSBar
 End Class
 
 Module NTSControlli
-  ' Writes the control's value to its bound field when it differs from the field.
+  ' Writes the control's value to its bound field when it differs from the field; text that is not
+  ' a value of the field (an empty number, a letter) is not written.
   Public Sub ScriviBinding(ByVal c As Control, ByVal strValore As String)
     For Each b As Binding In c.DataBindings
       Dim drv As DataRowView = TryCast(b.BindingManagerBase.Current, DataRowView)
-      If drv Is Nothing OrElse NTSCStr(drv(b.BindingMemberInfo.BindingField)) <> strValore Then b.WriteValue()
+      If drv Is Nothing OrElse NTSCStr(drv(b.BindingMemberInfo.BindingField)) <> strValore Then
+        Try
+          b.WriteValue()
+        Catch ex As Exception
+        End Try
+      End If
     Next
   End Sub
 

@@ -44,20 +44,22 @@ Public Class NTSZOOM
     Return ""
   End Function
 
-  ' Shows the rows of the zoom; True with the chosen code in strIn, False (strIn blank) when
+  ' Shows the rows of the zoom; True with the chosen code in strIn, False (strIn as it was) when
   ' cancelled.
   Public Shared Function ZoomStrIn(ByVal strZoom As String, ByVal strDitta As String, ByRef oPar As CLE__PATB) As Boolean
     Dim strSql As String = QueryZoom(strZoom)
     If strSql = "" Then Return False
-    strIn = ScegliRiga(strZoom, CLE__APP.Corrente.ApriQuery(strSql, strDitta, oPar.strTipo, oPar.strTipoSezione), strIn)
-    Return strIn <> ""
+    Dim strScelto As String = ScegliRiga(strZoom, CLE__APP.Corrente.ApriQuery(strSql, strDitta, oPar.strTipo, oPar.strTipoSezione), strIn)
+    If strScelto <> "" Then strIn = strScelto
+    Return strScelto <> ""
   End Function
 
-  ' The lookup window; blank when cancelled.
+  ' The lookup window, filtered by the code given (0, no code yet, shows all); blank when cancelled
+  ' (Escape).
   Public Shared Function ScegliRiga(ByVal strTitolo As String, ByVal dtt As DataTable, ByVal strFiltro As String) As String
     Dim dv As New DataView(dtt)
     Using frm As New Form With {.Name = "NTSZOOM", .Text = strTitolo, .Width = 460, .Height = 360, .StartPosition = FormStartPosition.CenterParent}
-      Dim edFiltro As New TextBox With {.Dock = DockStyle.Top, .Text = NTSCStr(strFiltro).Trim()}
+      Dim edFiltro As New TextBox With {.Dock = DockStyle.Top, .Text = If(NTSCStr(strFiltro).Trim() = "0", "", NTSCStr(strFiltro).Trim())}
       Dim gr As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .DataSource = dv, _
                                         .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False, .Name = "grZoom"}
       Dim cmdOk As New Button With {.Text = "OK", .Dock = DockStyle.Bottom, .DialogResult = DialogResult.OK}
@@ -72,6 +74,8 @@ Public Class NTSZOOM
       frm.Controls.Add(edFiltro)
       frm.Controls.Add(cmdOk)
       frm.AcceptButton = cmdOk
+      frm.KeyPreview = True
+      AddHandler frm.KeyDown, Sub(s, e) If e.KeyCode = Keys.Escape Then frm.DialogResult = DialogResult.Cancel
       filtra()
       If frm.ShowDialog() <> DialogResult.OK OrElse gr.CurrentRow Is Nothing Then Return ""
       Return NTSCStr(DirectCast(gr.CurrentRow.DataBoundItem, DataRowView)("codice"))
