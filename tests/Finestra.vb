@@ -65,12 +65,16 @@ Public Class Finestra
     End Using
   End Sub
 
-  ' Opens the window as the menu does, with its settings (and extra lines) in a folder of its own.
-  Public Sub New(Optional ByVal strParam As String = "", Optional ByVal strImpostazioni As String = "")
+  ' Opens the window as the menu does, with its settings (and extra lines) in a folder of its own
+  ' and the company's modules the test enables.
+  Public Sub New(Optional ByVal strParam As String = "", Optional ByVal strImpostazioni As String = "", _
+                 Optional ByVal nModuliDitta As Integer = 0, Optional ByVal nModuliExtDitta As Integer = 0)
     Directory.CreateDirectory(Cartella)
     Dim strIni As String = Path.Combine(Cartella, "BUSNET.ini")
     File.WriteAllText(strIni, File.ReadAllText(Path.Combine(Radice, "stubs/Host/BUSNET.ini")).Replace("Database=sytavan", "Database=sytavan_test") & strImpostazioni)
     Menu = New CLE__MENU(strIni, App)
+    Menu.nModuliDitta = nModuliDitta
+    Menu.nModuliExtDitta = nModuliExtDitta
     Form = DirectCast(Menu.RunChild("SytaVan", "FRMDBDIBA", "Distinta base", App.Ditta, "", "BNDBDIBA", Nothing, strParam), FRMDBDIBA)
     Form.Activate()
     Application.DoEvents()

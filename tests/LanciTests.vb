@@ -5,12 +5,26 @@ Public Class LanciTests
     Finestra.RicaricaDati()
   End Sub
 
-  ' The plain window of the menu stand-in that names the program launched.
-  Private Shared Function Lanciato(ByVal strProgramma As String) As String
-    Dim frm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Controls.Count = 1 AndAlso x.Controls(0).Text.Contains(strProgramma))
-    If frm Is Nothing Then Return ""
-    Dim strTesto As String = frm.Controls(0).Text
-    frm.Close()
+  ' Runs the launch and reads the plain window of the menu stand-in that names the program (waited
+  ' for while it is modal), then closes it; mentreAperta runs while it is open.
+  Private Shared Function Lanciato(ByVal strProgramma As String, ByVal lancia As Action, Optional ByVal mentreAperta As Action = Nothing) As String
+    Dim strTesto As String = ""
+    Dim tm As New Timer With {.Interval = 50}
+    AddHandler tm.Tick, Sub()
+                          Dim frm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Controls.Count = 1 AndAlso x.Controls(0).Text.Contains(strProgramma))
+                          If frm Is Nothing Then Return
+                          tm.Stop()
+                          strTesto = frm.Controls(0).Text
+                          If mentreAperta IsNot Nothing Then mentreAperta()
+                          frm.Close()
+                        End Sub
+    tm.Start()
+    lancia()
+    Dim dtFine As Date = Now.AddSeconds(5)
+    While strTesto = "" AndAlso Now < dtFine
+      Application.DoEvents()
+    End While
+    tm.Dispose()
     Return strTesto
   End Function
 
@@ -40,11 +54,11 @@ Public Class LanciTests
       f.Tasto(Keys.Control Or Keys.Q)
       Assert.Contains(f.App.Messaggi, Function(m) m.Contains("non abilitato"))
     End Using
-    Using f As New Finestra("APRI;BICI001", "MENU\MODULI\DEMO\ModuliDitta=134217728" & vbLf)
+    Using f As New Finestra("APRI;BICI001", , 134217728)
       f.Form.grCicli.Grid.Focus()
+      Assert.Contains("APRI;0;20;BICI001;0;0;10;0;", Lanciato("FRMSQCOQU", Sub() f.Tasto(Keys.Control Or Keys.Q)))
       f.Form.grvCicli.FocusedRowHandle = 1
-      f.Tasto(Keys.Control Or Keys.Q)
-      Assert.Contains("APRI;501;30;BICI001;0;0;20;0;", Lanciato("FRMSQCOQU"))
+      Assert.Contains("APRI;501;30;BICI001;0;0;20;0;", Lanciato("FRMSQCOQU", Sub() f.Tasto(Keys.Control Or Keys.Q)))
     End Using
   End Sub
 
@@ -53,16 +67,23 @@ Public Class LanciTests
     Using f As New Finestra("APRI;BICI001")
       f.Form.grMovdis.Grid.Focus()
       f.Form.grvMovdis.FocusedRowHandle = 1
-      f.Tasto(Keys.Control Or Keys.R)
-      Assert.Contains("APRI;RUOTA01", Lanciato("BSMGARTI"))
-      f.Form.tlbOle.PerformClick()
-      Assert.Contains("APRI§D§0§BICI001", Lanciato("BS__AOLE"))
+      Assert.Contains("APRI;RUOTA01", Lanciato("BSMGARTI", Sub() f.Tasto(Keys.Control Or Keys.R)))
+      Assert.Contains("APRI§D§0§BICI001", Lanciato("BS__AOLE", Sub() f.Form.tlbOle.PerformClick()))
       f.Form.grCicli.Grid.Focus()
-      f.Form.tlbSostitCentri.PerformClick()
-      Assert.Contains("dPar2: 20", Lanciato("FRMDBSOCL"))
-      f.Form.tlbSostitComp.PerformClick()
-      Assert.Contains("FRMDBSOCO", Lanciato("FRMDBSOCO"))
-      Assert.StartsWith("BICI001", f.Form.trDiba.Nodes(0).Text)
+      Assert.Contains("dPar2: 20", Lanciato("FRMDBSOCL", Sub() f.Form.tlbSostitCentri.PerformClick()))
+      ' The bill reopens after the substitution program closes, with what it changed.
+      Lanciato("FRMDBSOCO", Sub() f.Form.tlbSostitComp.PerformClick(),
+               Sub() f.App.ApriQuery("INSERT INTO movdis (codditt, md_coddb, md_riga, md_codfigli, md_unmis, md_quant, md_dtinval, md_dtfival) " &
+                                     "VALUES ('DEMO', 'BICI001', 8, 'ZIP01', 'PZ', 1, '1900-01-01', '2099-12-31')"))
+      Assert.NotNull(f.Nodo("ZIP01"))
+    End Using
+  End Sub
+
+  ' Guida sends F1 to the window (Mono's SendKeys can't deliver it under Xvfb): F1 opens the host's help.
+  <Fact>
+  Public Sub GuidaDellaFinestra()
+    Using f As New Finestra
+      Assert.Contains("FRMDBDIBA", Lanciato("Guida della finestra", Sub() f.Tasto(Keys.F1)))
     End Using
   End Sub
 

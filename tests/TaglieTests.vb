@@ -7,7 +7,7 @@ Public Class TaglieTests
 
   <Fact>
   Public Sub AbbinamentiDellaRiga()
-    Using f As New Finestra("APRI;MAGLIA01", "MENU\MODULI\DEMO\ModuliExtDitta=2097156" & vbLf)
+    Using f As New Finestra("APRI;MAGLIA01", , , 2097156)
       Assert.True(f.Form.md_tctipo.Visible)
       f.Form.grMovdis.Grid.Focus()
       f.Form.grvMovdis.FocusedRowHandle = 2
@@ -37,7 +37,7 @@ Public Class TaglieTests
 
   <Fact>
   Public Sub CopiaEIncollaAbbinamenti()
-    Using f As New Finestra("APRI;MAGLIA01", "MENU\MODULI\DEMO\ModuliExtDitta=2097156" & vbLf)
+    Using f As New Finestra("APRI;MAGLIA01", , , 2097156)
       f.Form.grMovdis.Grid.Focus()
       f.Form.grvMovdis.FocusedRowHandle = 1
       f.Tasto(Keys.Control Or Keys.K)

@@ -58,13 +58,16 @@ Public Class CLE__MENU
     Return App.SaveSettingBus(strSez1, strSez2, strSez3, strKey, strValue, strTipo, strInfo1, strInfo2, strInfo3)
   End Function
 
-  ' Module bit masks of the company, from the settings.
+  ' Module bit masks of the company: a licence, so none is enabled unless a test sets them.
+  Public nModuliDitta As Integer
+  Public nModuliExtDitta As Integer
+
   Public Function ModuliDittaDitt(ByVal strDitta As String) As Integer
-    Return NTSCInt(GetSettingBus("MENU", "MODULI", strDitta, "ModuliDitta", "0", " ", "0"))
+    Return nModuliDitta
   End Function
 
   Public Function ModuliExtDittaDitt(ByVal strDitta As String) As Integer
-    Return NTSCInt(GetSettingBus("MENU", "MODULI", strDitta, "ModuliExtDitta", "0", " ", "0"))
+    Return nModuliExtDitta
   End Function
 
   ' The business objects run in this process: no remote server.
@@ -74,7 +77,8 @@ Public Class CLE__MENU
     Return False
   End Function
 
-  ' Looks the code up in the table and hands back its row; False when it is not there.
+  ' Looks the code up in the table and hands back its row; False when it is not there, but a
+  ' numeric code 0 (none) passes with no row.
   Public Function ValCodiceDb(ByVal strCodice As String, ByVal strDitta As String, ByVal strTabella As String, _
                               ByVal strTipo As String, Optional ByVal strDescr As String = "", _
                               Optional ByRef dtt As DataTable = Nothing, Optional ByVal strPar7 As String = "", _
@@ -82,7 +86,7 @@ Public Class CLE__MENU
     Dim strChiave As String = If(strTabella.ToUpper() = "ARTICO", "ar_codart", "tb_cod" & strTabella.ToLower().Substring(3))
     Dim oCodice As Object = If(strTipo = "N", CObj(NTSCInt(strCodice)), CObj(strCodice))
     dtt = App.ApriQuery("SELECT * FROM " & strTabella.ToLower() & " WHERE codditt = @p0 AND " & strChiave & " = @p1", strDitta, oCodice)
-    Return dtt.Rows.Count > 0
+    Return dtt.Rows.Count > 0 OrElse (strTipo = "N" AndAlso NTSCInt(strCodice) = 0)
   End Function
 
   ' Opens a window: this program's own windows through Init and Show, others as a plain window
@@ -98,7 +102,7 @@ Public Class CLE__MENU
       Dim strTesto As String = "Programma: " & strDll & " " & strForm & vbCrLf & "Ditta: " & strDitta & vbCrLf & _
                                "Parametri: " & strParam & If(oParam Is Nothing, "", vbCrLf & "strPar1: " & oParam.strPar1 & _
                                vbCrLf & "dPar1: " & oParam.dPar1 & vbCrLf & "dPar2: " & oParam.dPar2 & vbCrLf & "dPar3: " & oParam.dPar3)
-      Return MostraTesto(strForm & " " & strCaption, strTesto)
+      Return MostraTesto(strForm & " " & strCaption, strTesto, bModale)
     End If
     If oParam Is Nothing Then oParam = New CLE__CLDP
     If strParam <> "" Then oParam.strParam = strParam
@@ -111,17 +115,19 @@ Public Class CLE__MENU
     Return frm
   End Function
 
-  ' A plain text window of the stand-in.
-  Public Shared Function MostraTesto(ByVal strTitolo As String, ByVal strTesto As String) As Form
-    Dim frm As New Form With {.Text = strTitolo, .Width = 500, .Height = 350}
+  ' A plain text window of the stand-in, closed by Escape; a modal one returns when it is closed.
+  Public Shared Function MostraTesto(ByVal strTitolo As String, ByVal strTesto As String, Optional ByVal bModale As Boolean = False) As Form
+    Dim frm As New Form With {.Text = strTitolo, .Width = 500, .Height = 350, .KeyPreview = True}
+    AddHandler frm.KeyDown, Sub(s, e) If e.KeyCode = Keys.Escape Then frm.Close()
     frm.Controls.Add(New TextBox With {.Multiline = True, .ReadOnly = True, .Dock = DockStyle.Fill, .ScrollBars = ScrollBars.Both, .Text = strTesto})
-    frm.Show()
+    If bModale Then frm.ShowDialog() Else frm.Show()
     Return frm
   End Function
 
 End Class
 
-' The menu program: opens the bill-of-materials window as the menu would and ends when it closes.
+' The menu program: opens the bill-of-materials window as the menu would and ends when it closes
+' (at once when the window closed itself on opening).
 ' Arguments: [settings file] [parameter of the window, e.g. "APRI;code"].
 Public Module MENU
   Public Sub Main(ByVal args As String())
@@ -129,6 +135,6 @@ Public Module MENU
     Dim strSettings As String = If(args.Length > 0, args(0), IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BUSNET.ini"))
     Dim oMenu As New CLE__MENU(strSettings)
     Dim frm As Form = oMenu.RunChild("SytaVan", "FRMDBDIBA", "Distinta base", oMenu.App.Ditta, "", "BNDBDIBA", Nothing, If(args.Length > 1, args(1), ""))
-    If frm IsNot Nothing Then Application.Run(frm)
+    If frm IsNot Nothing AndAlso Not frm.IsDisposed Then Application.Run(frm)
   End Sub
 End Module

@@ -49,6 +49,14 @@ Public Class FRM__CHIL
     RaiseEvent ActivatedFirst(Me, e)
   End Sub
 
+  ' F1 on the window opens the host's help on it: a plain window of the stand-in naming the window.
+  Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+    MyBase.OnKeyDown(e)
+    If e.KeyCode <> Keys.F1 OrElse e.Handled Then Return
+    e.Handled = True
+    CLE__MENU.MostraTesto("Guida", "Guida della finestra " & Name & " (" & Text & ")")
+  End Sub
+
   ' Messages the entity sends to the user with its events.
   Public Overridable Sub GestisciEventiEntity(ByVal sender As Object, ByRef e As NTSEventArgs)
     If e.Message <> "" Then oApp.MsgBoxInfo(e.Message)
