@@ -145,9 +145,8 @@ Public Class FRMDBABTC
   Public Overrides Sub InitControls()
     Try
       With oCleDiba
-        ' C and G pair sizes; D, E and G pair colours.
-        bTaglie = "CG".Contains(.strAbtcTipoLegame.Trim) And .strAbtcTipoLegame.Trim <> ""
-        bColori = "DEG".Contains(.strAbtcTipoLegame.Trim) And .strAbtcTipoLegame.Trim <> ""
+        bTaglie = .LegameTaglie(.strAbtcTipoLegame)
+        bColori = .LegameColori(.strAbtcTipoLegame)
 
         .AbtcApri(dsAbtc)
 

@@ -15,11 +15,11 @@ Public Class FRMDBDBCO
     Me.lbMessaggio = New SytaVan.NTSLabel
     Me.SuspendLayout()
 
-    InitDialogo(380, 110)
+    InitDialogo(380, 140)
 
     Me.lbMessaggio.Location = New System.Drawing.Point(8, 10)
     Me.lbMessaggio.Name = "lbMessaggio"
-    Me.lbMessaggio.Size = New System.Drawing.Size(364, 56)
+    Me.lbMessaggio.Size = New System.Drawing.Size(364, 90)
     Me.lbMessaggio.Text = ""
     Me.Controls.Add(Me.lbMessaggio)
 

@@ -84,7 +84,7 @@ Partial Public Class FRMDBDIBA
 
                         ' The insert always starts from the root, so the tree must already hold a
                         ' root node.
-                        b = InserisciDB(DirectCast(trDiba.Nodes(0), System.Windows.Forms.TreeNode), CStr(strKey), CStr(strDescr), oCleDiba.IsSemiLavorato(oCleDiba.strCommMd_codfigli))
+                        b = InserisciDB(DirectCast(trDiba.Nodes(0), System.Windows.Forms.TreeNode), CStr(strKey), oCleDiba.strCommAr_descr, oCleDiba.IsSemiLavorato(oCleDiba.strCommMd_codfigli))
 
                     Case "NOTEARTIC:"
                         frmZoom = CType(NTSNewFormModal("FRMDBMSGB"), FRMDBMSGB)

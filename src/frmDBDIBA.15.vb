@@ -526,7 +526,7 @@ Partial Public Class FRMDBDIBA
                             & nNewRiga & vbTab _
                             & oCleDiba.stredCodFi
                         strD = oCleDiba.stredCodFi & " - " & oCleDiba.strlbDesFi
-                        bRis = InserisciDB(Me.trDiba.Nodes(0), strK, strD, oCleDiba.IsSemiLavorato(oCleDiba.stredCodFi))
+                        bRis = InserisciDB(Me.trDiba.Nodes(0), strK, oCleDiba.strlbDesFi, oCleDiba.IsSemiLavorato(oCleDiba.stredCodFi))
                     End If
                     ' Unlike the empty-row insert, the grid is reloaded from the data source and
                     ' the new row is found again by its row number.

@@ -1,6 +1,7 @@
 -- Dati di prova della ditta DEMO (caricare dopo src/BNDBDIBA/BNDBDIBA.sql).
 -- BICI001 ha una distinta con il semilavorato TELAIO01 (distinta propria), cicli e fasi; CARRELLO e le
--- materie prime non hanno distinta; MAGLIA01 usa le taglie; PORTA01 (configuratore) non ha materiali.
+-- materie prime non hanno distinta; MAGLIA01 usa le taglie; PORTA01 (configuratore) non ha materiali;
+-- ARMADIO01 (articolo configurabile) ha un materiale e un ciclo per le chiavi di percorso.
 -- Ogni controllo delle distinte (100..109) trova almeno una distinta che non lo supera.
 
 INSERT INTO tabumis (codditt, tb_codumis, tb_desumis) VALUES
@@ -48,14 +49,16 @@ INSERT INTO artico (codditt, ar_codart, ar_descr, ar_desint, ar_codalt, ar_unmis
   ('DEMO','MAGLIA01-M','Maglia ciclismo taglia M','','','PZ','','','N',' ','M',2,0,1,'MAGLIA01',''),
   ('DEMO','TESSUTO01','Tessuto tecnico','','','MT','','','N',' ','B',1,502,2,'',''),
   ('DEMO','ZIP01','Cerniera','','','PZ','','','N',' ','B',1,502,0,'',''),
-  ('DEMO','PORTA01','Porta su misura','','','PZ','','PORTA01','N','Q','M',2,0,0,'','');
+  ('DEMO','PORTA01','Porta su misura','','','PZ','','PORTA01','N','Q','M',2,0,0,'',''),
+  ('DEMO','ARMADIO01','Armadio componibile','','','PZ','','ARMADIO01','N','C','M',2,0,0,'','');
 
 INSERT INTO artfasi (codditt, af_codart, af_fase, af_descr) VALUES
   ('DEMO','BICI001',10,'Assemblaggio'), ('DEMO','BICI001',20,'Verniciatura'), ('DEMO','BICI001',30,'Collaudo'),
   ('DEMO','TELAIO01',10,'Taglio tubi'), ('DEMO','TELAIO01',20,'Saldatura');
 
 INSERT INTO distbas (codditt, db_coddb, db_fascialiv, db_gruppo, db_fantasma) VALUES
-  ('DEMO','BICI001',0,'N','N'), ('DEMO','TELAIO01',1,'N','N'), ('DEMO','MAGLIA01',0,'N','N'), ('DEMO','PORTA01',0,'N','S');
+  ('DEMO','BICI001',0,'N','N'), ('DEMO','TELAIO01',1,'N','N'), ('DEMO','MAGLIA01',0,'N','N'), ('DEMO','PORTA01',0,'N','S'),
+  ('DEMO','ARMADIO01',0,'N','N');
 
 INSERT INTO movdis (codditt, md_coddb, md_riga, md_codfigli, md_unmis, md_quant, md_codmaga, md_faseiniz,
                     md_dtinval, md_dtfival, md_coclie, md_commeca, md_note, md_tipofigl, md_tctipo, md_tccodtap, md_tccodtaf) VALUES
@@ -70,7 +73,8 @@ INSERT INTO movdis (codditt, md_coddb, md_riga, md_codfigli, md_unmis, md_quant,
   ('DEMO','TELAIO01',2,'VERN01','LT',0.2,1,20,'1900-01-01','2099-12-31',0,0,'','',' ',0,0),
   ('DEMO','MAGLIA01',1,'TESSUTO01','MT',1.2,1,0,'1900-01-01','2099-12-31',0,0,'','','G',1,2),
   ('DEMO','MAGLIA01',2,'TESSUTO01','MT',0.3,1,0,'1900-01-01','2099-12-31',0,0,'','','C',1,2),
-  ('DEMO','MAGLIA01',3,'ZIP01','PZ',1,1,0,'1900-01-01','2099-12-31',0,0,'','','B',1,0);
+  ('DEMO','MAGLIA01',3,'ZIP01','PZ',1,1,0,'1900-01-01','2099-12-31',0,0,'','','B',1,0),
+  ('DEMO','ARMADIO01',1,'TUBO01','MT',4,1,0,'1900-01-01','2099-12-31',0,0,'','',' ',0,0);
 
 INSERT INTO cicli (codditt, dd_coddb, dd_riga, dd_fase, dd_codlavo, dd_terzista, dd_codterz, dd_codcent,
                    dd_tempatt, dd_tempese, dd_magcent) VALUES
@@ -79,7 +83,8 @@ INSERT INTO cicli (codditt, dd_coddb, dd_riga, dd_fase, dd_codlavo, dd_terzista,
   ('DEMO','TELAIO01',1,10,1,'N',0,10,0.25,0.1,0),
   ('DEMO','TELAIO01',2,20,2,'N',0,10,0,0,0),
   ('DEMO','MAGLIA01',1,10,1,'S',501,30,0,0.5,3),
-  ('DEMO','MAGLIA01',2,20,3,'S',502,10,0,0.2,0);
+  ('DEMO','MAGLIA01',2,20,3,'S',502,10,0,0.2,0),
+  ('DEMO','ARMADIO01',1,10,3,'N',0,20,0,0.5,0);
 
 INSERT INTO movdistt (codditt, mt_coddb, mt_riga, mt_indtagp, mt_indtagf) VALUES
   ('DEMO','MAGLIA01',2,1,1), ('DEMO','MAGLIA01',2,2,2), ('DEMO','MAGLIA01',2,3,3), ('DEMO','MAGLIA01',2,4,3);

@@ -71,6 +71,13 @@ Public Class DistintaTests
   <Fact>
   Public Sub CancellaSottodistintaERadice()
     Using f As New Finestra("APRI;BICI001")
+      f.Clic(f.Nodo("RUOTA01"))
+      f.Tasto(Keys.F2)
+      f.Clic(f.Nodo("RUOTA01"))
+      Assert.Equal("RUOTA01", DirectCast(f.Form.dcDiba.Current, DataRowView)("db_coddb"))
+      f.Tasto(Keys.F4)
+      Assert.Equal(0, f.Conta("distbas WHERE codditt = @p0 AND db_coddb = @p1", "DEMO", "RUOTA01"))
+      Assert.StartsWith("BICI001", f.Form.trDiba.Nodes(0).Text)
       f.Clic(f.Nodo("TELAIO01"))
       f.Tasto(Keys.F4)
       Assert.Equal(0, f.Conta("distbas WHERE codditt = @p0 AND db_coddb = @p1", "DEMO", "TELAIO01"))

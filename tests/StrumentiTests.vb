@@ -69,17 +69,21 @@ Public Class StrumentiTests
   <Fact>
   Public Sub RigheDaCommessa()
     Finestra.RicaricaDati()
-    Dim strParam As String = "APRI;" & "TELAIO01".PadRight(20) & ";" & Date.Today.ToString("dd/MM/yyyy") & ";" & "1001".PadLeft(9) & ";" & "0".PadLeft(9)
+    Dim strParam As String = "APRI;" & "BICI001".PadRight(20) & ";" & Date.Today.ToShortDateString().PadRight(10) & ";" & "1001".PadLeft(9) & ";" & "0".PadLeft(9)
     Using f As New Finestra(strParam)
       ConfermaCon(Of FRMDBDBCO)(f, Sub(d) Return)
       f.Tasto(Keys.Control Or Keys.Shift Or Keys.F2)
-      Assert.Equal(2, f.Conta("movdis WHERE md_coddb = 'TELAIO01' AND md_commeca = 1001"))
-      Assert.Equal(2, f.Conta("cicli WHERE dd_coddb = 'TELAIO01' AND dd_commeca = 1001"))
-      Assert.Equal(2, f.Form.trDiba.Nodes(0).Nodes.Cast(Of TreeNode).Count(Function(n) n.Text.StartsWith("TUBO01")))
+      Assert.Equal(6, f.Conta("movdis WHERE md_coddb = 'BICI001' AND md_commeca = 1001"))
+      Assert.Equal(2, f.Conta("cicli WHERE dd_coddb = 'BICI001' AND dd_commeca = 1001"))
+      ' nodes only for the copies the filters show: not the expired VITE01 nor the customer's CARRELLO
+      Dim aNodi() As String = f.Form.trDiba.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()
+      Assert.Equal(2, aNodi.Count(Function(s) s = "SELLA01 - Sella in pelle"))
+      Assert.Equal(2, aNodi.Count(Function(s) s.StartsWith("VITE01")))
+      Assert.DoesNotContain(aNodi, Function(s) s.StartsWith("CARRELLO"))
     End Using
     Using f As New Finestra("APRI;TELAIO01")
       f.Tasto(Keys.Control Or Keys.Shift Or Keys.F2)
-      Assert.Equal(2, f.Conta("movdis WHERE md_coddb = 'TELAIO01' AND md_commeca <> 0"))
+      Assert.Equal(2, f.Conta("movdis WHERE md_coddb = 'TELAIO01'"))
     End Using
   End Sub
 
@@ -98,15 +102,22 @@ Public Class StrumentiTests
 
   <Fact>
   Public Sub ChiaviDiPercorso()
-    Finestra.RicaricaDati("UPDATE artico SET ar_tipoopz = 'G' WHERE ar_codart = 'BICI001';")
-    Using f As New Finestra("APRI;BICI001")
+    Finestra.RicaricaDati()
+    Using f As New Finestra("APRI;ARMADIO01")
       f.Form.grMovdis.Grid.Focus()
       ConfermaCon(Of FRMDBCHMO)(f, Sub(d)
                                      d.cmdNuova.PerformClick()
                                      d.grvChiavi.SetFocusedRowCellValue("pk_chiave", "ROSSO")
                                    End Sub)
       f.Tasto(Keys.Control Or Keys.F7)
-      Assert.Equal(1, f.Conta("movdispk WHERE pk_coddb = 'BICI001' AND pk_riga = 1 AND pk_chiave = 'ROSSO'"))
+      Assert.Equal(1, f.Conta("movdispk WHERE pk_coddb = 'ARMADIO01' AND pk_riga = 1 AND pk_chiave = 'ROSSO'"))
+      f.Form.grCicli.Grid.Focus()
+      ConfermaCon(Of FRMDBCHCI)(f, Sub(d)
+                                     d.cmdNuova.PerformClick()
+                                     d.grvChiavi.SetFocusedRowCellValue("pk_chiave", "NOCE")
+                                   End Sub)
+      f.Tasto(Keys.Control Or Keys.F7)
+      Assert.Equal(1, f.Conta("movdispk WHERE pk_coddb = 'ARMADIO01' AND pk_tipo = 'C' AND pk_chiave = 'NOCE'"))
     End Using
   End Sub
 

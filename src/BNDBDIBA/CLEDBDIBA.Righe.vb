@@ -156,6 +156,7 @@ Partial Public Class CLEDBDIBA
       Dim strCod As String = DistintaDelNodo(strNodo, strCoddb, strArt)
       Dim strOrd As String = "t.md_riga"
       aOrdine.TryGetValue(NTSCStr(strTipoOrd), strOrd)
+      aFiltriMovdis = {strArt, strDataValid, strLotto, strCodClienti, strComm}
       dsMovdis = PreparaRighe(LeggiRighe("select t.* from movdis t", "md_", strCod, strArt, strDataValid, strLotto, strCodClienti, strComm, strOrd), _
                               "MOVDIS", "movdis", strCod)
       ds = dsMovdis

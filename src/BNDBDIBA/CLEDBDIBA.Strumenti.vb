@@ -82,10 +82,14 @@ Partial Public Class CLEDBDIBA
     End Try
   End Function
 
-  'Per ogni componente aggiunto NODOTREEV: perché l'albero ne aggiunga il nodo.
+  'Per ogni componente aggiunto che i filtri della finestra mostrano NODOTREEV: perché l'albero ne aggiunga il nodo.
   Public Overridable Function InserisciDaCommessaMovdis(ByVal strComm As String, ByVal strCoddb As String) As Boolean
     Try
-      For Each dr As DataRow In CopiaPerCommessa("movdis", "md_", strComm, strCoddb).Rows
+      Dim dttCopiate As DataTable = CopiaPerCommessa("movdis", "md_", strComm, strCoddb)
+      Dim lVisibili As List(Of Decimal) = (From r As DataRow In LeggiRighe("select t.md_riga from movdis t", "md_", strCoddb, aFiltriMovdis(0), _
+                                           aFiltriMovdis(1), aFiltriMovdis(2), aFiltriMovdis(3), aFiltriMovdis(4), "t.md_riga").Rows Select NTSCDec(r(0))).ToList
+      For Each dr As DataRow In dttCopiate.Rows
+        If Not lVisibili.Contains(NTSCDec(dr("md_riga"))) Then Continue For
         strCommMd_codfigli = NTSCStr(dr("md_codfigli"))
         dCommRiga = NTSCDec(dr("md_riga"))
         Dim dtt As DataTable = LeggiArtico(strCommMd_codfigli, True)
@@ -185,13 +189,22 @@ Partial Public Class CLEDBDIBA
     End Try
   End Function
 
-  'Tipi legame: C e G abbinano le taglie, D, E e G i colori; gli abbinamenti devono esistere.
+  'Tipi legame: C e G abbinano le taglie, D, E e G i colori.
+  Public Overridable Function LegameTaglie(ByVal strTipo As String) As Boolean
+    Return NTSCStr(strTipo).Trim <> "" AndAlso "CG".Contains(NTSCStr(strTipo).Trim)
+  End Function
+
+  Public Overridable Function LegameColori(ByVal strTipo As String) As Boolean
+    Return NTSCStr(strTipo).Trim <> "" AndAlso "DEG".Contains(NTSCStr(strTipo).Trim)
+  End Function
+
+  'Gli abbinamenti che il tipo legame chiede devono esistere.
   Public Overridable Sub ControllaAbbinamentiRiga(ByVal dr As DataRow)
     Dim strTipo As String = NTSCStr(dr("md_tctipo"))
     Dim ds As DataSet = Nothing
-    If "CDEG".IndexOf(strTipo.Trim) < 0 OrElse strTipo.Trim = "" Then Exit Sub
+    If Not LegameTaglie(strTipo) AndAlso Not LegameColori(strTipo) Then Exit Sub
     LeggiAbbinamenti(NTSCStr(dr("md_coddb")), NTSCDec(dr("md_riga")), ds)
-    If ("CG".Contains(strTipo) AndAlso ds.Tables("MOVDISTT").Rows.Count = 0) OrElse ("DEG".Contains(strTipo) AndAlso ds.Tables("MOVDISTC").Rows.Count = 0) Then
+    If (LegameTaglie(strTipo) AndAlso ds.Tables("MOVDISTT").Rows.Count = 0) OrElse (LegameColori(strTipo) AndAlso ds.Tables("MOVDISTC").Rows.Count = 0) Then
       Throw New NTSException(oApp.Tr(Me, 130500000000000042, "Mancano gli abbinamenti taglie/colori richiesti dal tipo legame della riga |" & NTSCStr(dr("md_riga")) & "|."))
     End If
   End Sub

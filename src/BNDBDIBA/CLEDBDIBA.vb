@@ -55,6 +55,8 @@ Public Class CLEDBDIBA
   Public strCodClienti As String = ""
   Public strComm As String = ""
   Public strLOTTO As String = ""
+  'Filtri (articolo padre, data, lotto, cliente, commessa) con cui la finestra mostra i materiali (ultimo MovdisApri).
+  Public aFiltriMovdis() As String = {Nothing, Nothing, Nothing, Nothing, Nothing}
   Public bDbifAnnulla As Boolean
   Public strDbnoCodDB As String = ""
   Public strdtInVal As String = ""
@@ -463,10 +465,19 @@ Public Class CLEDBDIBA
     End Try
   End Function
 
+  'Testata della distinta strCoddb, la riga corrente, e prima di essa (riga 0, come in Apri) quella della radice se diversa.
   Public Overridable Function NuovaTestata(ByVal strCoddb As String) As Boolean
     Try
       LeggiDatiArticolo(strCoddb)
-      Return CaricaDistbas(strCoddb)
+      If Not CaricaDistbas(strCoddb) Then Return False
+      Dim dtt As DataTable = ApriQuery("select * from distbas where codditt=@ditta and db_coddb=@cod and db_coddb<>@coddb", "@cod", strCodiceRoot, "@coddb", strCoddb)
+      For Each dr As DataRow In dtt.Rows
+        Dim drRadice As DataRow = dsDistbas.Tables("DISTBAS").NewRow
+        drRadice.ItemArray = dr.ItemArray
+        dsDistbas.Tables("DISTBAS").Rows.InsertAt(drRadice, 0)
+        drRadice.AcceptChanges()
+      Next
+      Return True
     Catch ex As Exception
       Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, "", False))
     End Try
