@@ -117,15 +117,11 @@ Public Class FRMDBABTC
     Me.mc_colorf.Visible = True
     Me.mc_colorf.VisibleIndex = 1
     Me.mc_colorf.Width = 140
-    Me.cmdNuovo.ImagePath = ""
-    Me.cmdNuovo.ImageText = ""
     Me.cmdNuovo.Location = New System.Drawing.Point(352, 20)
     Me.cmdNuovo.Name = "cmdNuovo"
     Me.cmdNuovo.Size = New System.Drawing.Size(84, 24)
     Me.cmdNuovo.TabIndex = 1
     Me.cmdNuovo.Text = "&Nuovo"
-    Me.cmdCancella.ImagePath = ""
-    Me.cmdCancella.ImageText = ""
     Me.cmdCancella.Location = New System.Drawing.Point(352, 50)
     Me.cmdCancella.Name = "cmdCancella"
     Me.cmdCancella.Size = New System.Drawing.Size(84, 24)

@@ -56,15 +56,11 @@ Public Class FRMDBCHMO
     Me.pk_chiave.Visible = True
     Me.pk_chiave.VisibleIndex = 0
     Me.pk_chiave.Width = 240
-    Me.cmdNuova.ImagePath = ""
-    Me.cmdNuova.ImageText = ""
     Me.cmdNuova.Location = New System.Drawing.Point(306, 44)
     Me.cmdNuova.Name = "cmdNuova"
     Me.cmdNuova.Size = New System.Drawing.Size(86, 24)
     Me.cmdNuova.TabIndex = 1
     Me.cmdNuova.Text = "&Nuova"
-    Me.cmdCancella.ImagePath = ""
-    Me.cmdCancella.ImageText = ""
     Me.cmdCancella.Location = New System.Drawing.Point(306, 74)
     Me.cmdCancella.Name = "cmdCancella"
     Me.cmdCancella.Size = New System.Drawing.Size(86, 24)

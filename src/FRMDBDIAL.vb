@@ -64,8 +64,6 @@ Public Class FRMDBDIAL
     Me.cmdAnnulla = New NTSButton
 
     Me.cmdOk.Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
-    Me.cmdOk.ImagePath = ""
-    Me.cmdOk.ImageText = ""
     Me.cmdOk.Location = New System.Drawing.Point(nLarghezza - 176, nAltezza - 32)
     Me.cmdOk.Name = "cmdOk"
     Me.cmdOk.Size = New System.Drawing.Size(80, 24)
@@ -73,8 +71,6 @@ Public Class FRMDBDIAL
     Me.cmdOk.Text = "&Ok"
     Me.cmdAnnulla.Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
     Me.cmdAnnulla.DialogResult = System.Windows.Forms.DialogResult.Cancel
-    Me.cmdAnnulla.ImagePath = ""
-    Me.cmdAnnulla.ImageText = ""
     Me.cmdAnnulla.Location = New System.Drawing.Point(nLarghezza - 88, nAltezza - 32)
     Me.cmdAnnulla.Name = "cmdAnnulla"
     Me.cmdAnnulla.Size = New System.Drawing.Size(80, 24)

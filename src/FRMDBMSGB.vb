@@ -30,8 +30,6 @@ Public Class FRMDBMSGB
     Me.edMess.Size = New System.Drawing.Size(444, 252)
     Me.edMess.TabIndex = 0
     Me.cmdZoom.Anchor = AnchorStyles.Bottom Or AnchorStyles.Left
-    Me.cmdZoom.ImagePath = ""
-    Me.cmdZoom.ImageText = ""
     Me.cmdZoom.Location = New System.Drawing.Point(8, 268)
     Me.cmdZoom.Name = "cmdZoom"
     Me.cmdZoom.Size = New System.Drawing.Size(80, 24)

@@ -101,14 +101,16 @@ Public Class DistintaTests
     End Using
     Dim bDialogo As Boolean
     Dim f2 As Finestra = Nothing
+    Dim annulla As EventHandler = Sub()
+                                    Dim d As FRMDBCODB = Application.OpenForms.OfType(Of FRMDBCODB)().FirstOrDefault()
+                                    If d IsNot Nothing AndAlso d.Visible AndAlso Not bDialogo Then bDialogo = True : d.cmdAnnulla.PerformClick()
+                                  End Sub
     Try
-      AddHandler Application.Idle, Sub()
-                                      Dim d As FRMDBCODB = Application.OpenForms.OfType(Of FRMDBCODB)().FirstOrDefault()
-                                      If d IsNot Nothing AndAlso d.Visible AndAlso Not bDialogo Then bDialogo = True : d.cmdAnnulla.PerformClick()
-                                    End Sub
+      AddHandler Application.Idle, annulla
       f2 = New Finestra("NUOV;0")
       Assert.True(bDialogo)
     Finally
+      RemoveHandler Application.Idle, annulla
       If f2 IsNot Nothing Then f2.Dispose()
     End Try
   End Sub

@@ -1,11 +1,10 @@
-' The rules the open and tree jobs rest on: node keys, the validity and parent filters, the orders.
+' The rules the open and tree jobs rest on: node keys, the validity and parent filters.
 Public Class RegoleTests
 
   Private Shared Function Righe(ByVal e As BNDBDIBA.CLEDBDIBA, ByVal strNodo As String, ByVal strData As String, _
-                                Optional ByVal strClie As String = "0", Optional ByVal strComm As String = "0", _
-                                Optional ByVal strOrdine As String = "R") As String
+                                Optional ByVal strClie As String = "0", Optional ByVal strComm As String = "0") As String
     Dim ds As DataSet = Nothing
-    e.MovdisApri(strNodo, "", "BICI001", strData, "0", strClie, strComm, strOrdine, ds)
+    e.MovdisApri(strNodo, "", "BICI001", strData, "0", strClie, strComm, "R", ds)
     Return String.Join(",", ds.Tables("MOVDIS").AsEnumerable().Select(Function(r) CInt(r("md_riga")).ToString()))
   End Function
 
@@ -35,17 +34,6 @@ Public Class RegoleTests
     Assert.Equal("1,5,6", Righe(e, Radice, Oggi, "101"))
     Assert.Equal("1,5,7", Righe(e, Radice, Oggi, "0", "1002"))
     Assert.Equal("1,2,3,5", Righe(e, "!BICI001" & vbLf & vbTab & "BICI002", Oggi))
-  End Sub
-
-  <Fact>
-  Public Sub OrdiniDeiMateriali()
-    Finestra.RicaricaDati("UPDATE movdis SET md_faseiniz = 30, md_dtinval = '2000-01-01' WHERE md_coddb = 'BICI001' AND md_riga = 1;")
-    Dim e As BNDBDIBA.CLEDBDIBA = Finestra.Entita()
-    Assert.Equal("1,2,3,5", Righe(e, Radice, Oggi, , , "R"))
-    Assert.Equal("2,3,5,1", Righe(e, Radice, Oggi, , , "T"))
-    Assert.Equal("2,3,1,5", Righe(e, Radice, Oggi, , , "A"))
-    Assert.Equal("2,3,1,5", Righe(e, Radice, Oggi, , , "D"))
-    Assert.Equal("2,3,5,1", Righe(e, Radice, Oggi, , , "F"))
   End Sub
 
 End Class

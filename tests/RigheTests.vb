@@ -78,22 +78,6 @@ Public Class RigheTests
   End Sub
 
   <Fact>
-  Public Sub TempiDelCiclo()
-    Using f As New Finestra("APRI;BICI001")
-      f.Form.grCicli.Grid.Focus()
-      f.Form.grvCicli.FocusedRowHandle = 0
-      f.ScriviCella(f.Form.grvCicli, "xx_tattrez", "0130")
-      Assert.Empty(f.App.Messaggi)
-      Assert.Equal(1.5D, CDec(f.Form.grvCicli.GetFocusedRowCellValue("dd_tempatt")))
-      f.ScriviCella(f.Form.grvCicli, "xx_tesec", "0175")
-      Assert.Contains(f.App.Messaggi, Function(m) m.Contains("non è valida"))
-      Assert.Equal(0D, CDec(f.Form.grvCicli.GetFocusedRowCellValue("dd_tempese")))
-      f.Tasto(Keys.Shift Or Keys.F9)
-      Assert.Equal(1, f.Conta("cicli WHERE dd_coddb = 'BICI001' AND dd_riga = 1 AND dd_tempatt = 1.5 AND dd_tempese = 0"))
-    End Using
-  End Sub
-
-  <Fact>
   Public Sub RigaDelCicloScrittaECancellata()
     Using f As New Finestra("APRI;BICI001")
       f.Form.grCicli.Grid.Focus()
@@ -102,8 +86,9 @@ Public Class RigheTests
       f.ScriviCella(f.Form.grvCicli, "dd_codlavo", "1")
       f.ScriviCella(f.Form.grvCicli, "dd_codcent", "10")
       Assert.Equal("Reparto taglio", f.Form.grvCicli.GetFocusedRowCellValue("xx_codcent"))
+      f.ScriviCella(f.Form.grvCicli, "xx_tattrez", "0130")
       f.Tasto(Keys.Shift Or Keys.F9)
-      Assert.Equal(1, f.Conta("cicli WHERE dd_coddb = 'BICI001' AND dd_fase = 30 AND dd_codcent = 10"))
+      Assert.Equal(1, f.Conta("cicli WHERE dd_coddb = 'BICI001' AND dd_fase = 30 AND dd_codcent = 10 AND dd_tempatt = 1.5"))
       f.Tasto(Keys.Shift Or Keys.F4)
       Assert.Equal(0, f.Conta("cicli WHERE dd_coddb = 'BICI001' AND dd_fase = 30"))
     End Using

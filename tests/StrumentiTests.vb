@@ -2,13 +2,13 @@
 ' phases, path keys.
 Public Class StrumentiTests
 
-  Private Shared Function ConfermaCon(Of T As Form)(ByVal f As Finestra, ByVal azione As Action(Of T)) As Boolean
+  ' The dialog of type T, when it opens, gets the action and then Ok.
+  Private Shared Sub ConfermaCon(Of T As Form)(ByVal f As Finestra, ByVal azione As Action(Of T))
     f.Rispondi(Of T)(Sub(d)
                        azione(d)
                        DirectCast(CObj(d), FRMDBDIAL).cmdOk.PerformClick()
                      End Sub)
-    Return True
-  End Function
+  End Sub
 
   <Fact>
   Public Sub DuplicaERiapre()

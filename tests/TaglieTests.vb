@@ -63,17 +63,13 @@ Public Class TaglieTests
   End Sub
 
   <Fact>
-  Public Sub ControlloDistinteMostraIlFile()
+  Public Sub ControlliDiOgniTipo()
     Using f As New Finestra
       f.Form.tlbCkdb107.PerformClick()
       Dim frm As Form = Application.OpenForms.Cast(Of Form).Last()
       Assert.Contains("PORTA01", frm.Controls(0).Text)
       frm.Close()
     End Using
-  End Sub
-
-  <Fact>
-  Public Sub ControlliDiOgniTipo()
     Dim e As BNDBDIBA.CLEDBDIBA = Finestra.Entita()
     Dim aAttesi()() As String = {({"MAGLIA01", "BICI001"}), ({"TELAIO01 - 2.0000", "BICI001 - 1.0000"}),
       ({"MAGLIA01 - 2.0000 - 20 - 10", "BICI001 - 2.0000"}), ({"MAGLIA01 - 1.0000 - 10 - 30", "BICI001 - 2.0000"}),

@@ -24,9 +24,8 @@ Partial Public Class CLEDBDIBA
 
   Private bBloccaEventi As Boolean
 
-  'Riempie le colonne xx_ decodificate da strCol; bErrore: codice inesistente rifiutato. dicCache: cache della lettura.
-  Public Overridable Sub Decodifica(ByVal dr As DataRow, ByVal strCol As String, ByVal oVal As Object, ByVal bErrore As Boolean, _
-                                    Optional ByVal dicCache As Dictionary(Of String, DataTable) = Nothing)
+  'Riempie le colonne xx_ decodificate da strCol; bErrore: codice inesistente rifiutato.
+  Public Overridable Sub Decodifica(ByVal dr As DataRow, ByVal strCol As String, ByVal oVal As Object, ByVal bErrore As Boolean)
     For Each strDec As String In aDecod.Where(Function(s) s.StartsWith(strCol & "|"))
       Dim a() As String = strDec.Split("|"c)
       Dim aCampi() As String = a(3).Split(","c)
@@ -37,11 +36,7 @@ Partial Public Class CLEDBDIBA
         Dim strArt As String = If(a(4) = "", "", NTSCStr(dr(a(4))))
         Dim strSql As String = "select " & a(3).Replace(" ", " as ") & " from " & a(1) & " where codditt=@ditta and " & a(2) & "=@cod" & _
                                If(a(4) = "", "", " and af_codart=@art")
-        Dim strKey As String = strSql & "§" & NTSCStr(oCod) & "§" & strArt
-        If dicCache Is Nothing OrElse Not dicCache.TryGetValue(strKey, dtt) Then
-          dtt = ApriQuery(strSql, "@cod", oCod, "@art", strArt)
-          If dicCache IsNot Nothing Then dicCache(strKey) = dtt
-        End If
+        dtt = ApriQuery(strSql, "@cod", oCod, "@art", strArt)
         If dtt.Rows.Count = 0 AndAlso bErrore AndAlso a(4) = "" Then
           Throw New NTSException(oApp.Tr(Me, 130500000000000010, "Codice '|" & NTSCStr(oCod) & "|' inesistente (colonna |" & strCol & "|)."))
         End If
@@ -112,7 +107,6 @@ Partial Public Class CLEDBDIBA
   'Tabella delle righe pronta per la griglia: colonne xx_ decodificate, default, eventi di controllo.
   Public Overridable Function PreparaRighe(ByVal dtt As DataTable, ByVal strNome As String, ByVal strTabella As String, ByVal strCoddb As String) As DataSet
     Dim p As String = If(strNome = "MOVDIS", "md_", "dd_")
-    Dim dicCache As New Dictionary(Of String, DataTable)
     dtt.TableName = strNome
     dtt.ExtendedProperties("coddb") = strCoddb
     For Each strDec As String In aDecod.Where(Function(s) s.StartsWith(p))
@@ -130,7 +124,7 @@ Partial Public Class CLEDBDIBA
     For Each dr As DataRow In dtt.Rows
       For Each strDec As String In aDecod.Where(Function(s) s.StartsWith(p))
         Dim strCol As String = strDec.Split("|"c)(0)
-        Decodifica(dr, strCol, dr(strCol), False, dicCache)
+        Decodifica(dr, strCol, dr(strCol), False)
       Next
       If p = "dd_" Then
         For Each aTempo() As String In aTempi
@@ -273,10 +267,6 @@ Partial Public Class CLEDBDIBA
 #End Region
 
 #Region " Salvataggio righe "
-  Public Overridable Function RigheCambiate(ByVal ds As DataSet) As Boolean
-    Return ds IsNot Nothing AndAlso ds.HasChanges
-  End Function
-
   'Controlla, numera e scrive le righe cambiate della tabella.
   Public Overridable Function SalvaRighe(ByVal ds As DataSet, ByVal strTabella As String, ByVal p As String) As Boolean
     Dim dtt As DataTable = ds.Tables(0)
@@ -315,7 +305,7 @@ Partial Public Class CLEDBDIBA
 
   Public Overridable Function MovdisRecordIsChanged() As Boolean
     Try
-      Return RigheCambiate(dsMovdis)
+      Return dsMovdis IsNot Nothing AndAlso dsMovdis.HasChanges
     Catch ex As Exception
       Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, "", False))
     End Try
@@ -323,7 +313,7 @@ Partial Public Class CLEDBDIBA
 
   Public Overridable Function CicliRecordIsChanged() As Boolean
     Try
-      Return RigheCambiate(dsCicli)
+      Return dsCicli IsNot Nothing AndAlso dsCicli.HasChanges
     Catch ex As Exception
       Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, "", False))
     End Try

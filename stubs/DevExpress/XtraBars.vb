@@ -108,6 +108,13 @@ Namespace DevExpress.XtraBars
       End Set
     End Property
 
+    ' The path of the item's image in the host's set-up; an empty path leaves the glyph.
+    Public WriteOnly Property GlyphPath As String
+      Set(ByVal value As String)
+        If value <> "" Then Glyph = Image.FromFile(value)
+      End Set
+    End Property
+
     ' Raises ItemClick as a click on the item would, when the item is enabled and visible.
     Public Overridable Sub PerformClick()
       If Not (bEnabled AndAlso bVisible) Then Return

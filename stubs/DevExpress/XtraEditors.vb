@@ -116,13 +116,6 @@ Namespace DevExpress.XtraEditors
   Public Class ButtonEdit
     Inherits TextEdit
   End Class
-  Public Class MemoEdit
-    Inherits TextEdit
-    Public Sub New()
-      Multiline = True
-      ScrollBars = Windows.Forms.ScrollBars.Vertical
-    End Sub
-  End Class
   Public Class CheckEdit
     Inherits CheckBox
     Public ReadOnly Properties As New Repository.RepositoryItemCheckEdit
@@ -132,9 +125,6 @@ Namespace DevExpress.XtraEditors
   End Class
   Public Class SimpleButton
     Inherits Button
-  End Class
-  Public Class LabelControl
-    Inherits Label
   End Class
   Public Class PanelControl
     Inherits Panel

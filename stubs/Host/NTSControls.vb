@@ -41,55 +41,20 @@ Module NTSControlli
       End If
     Next
   End Sub
-
-  ' Loads the image of a toolbar item from its path; an empty path leaves the glyph.
-  Public Sub CaricaGlyph(ByVal oItem As BarItem, ByVal strPath As String)
-    If strPath <> "" Then oItem.Glyph = Image.FromFile(strPath)
-  End Sub
 End Module
 
 Public Class NTSBarButtonItem
   Inherits BarButtonItem
-  Private strGlyphPath As String = ""
-  Public Property GlyphPath As String
-    Get
-      Return strGlyphPath
-    End Get
-    Set(ByVal value As String)
-      strGlyphPath = value
-      CaricaGlyph(Me, value)
-    End Set
-  End Property
 End Class
 
 Public Class NTSBarSubItem
   Inherits BarSubItem
-  Private strGlyphPath As String = ""
-  Public Property GlyphPath As String
-    Get
-      Return strGlyphPath
-    End Get
-    Set(ByVal value As String)
-      strGlyphPath = value
-      CaricaGlyph(Me, value)
-    End Set
-  End Property
 End Class
 
 ' A menu entry; with NTSIsCheckBox it toggles its check mark when clicked.
 Public Class NTSBarMenuItem
   Inherits BarCheckItem
   Public NTSIsCheckBox As Boolean
-  Private strGlyphPath As String = ""
-  Public Property GlyphPath As String
-    Get
-      Return strGlyphPath
-    End Get
-    Set(ByVal value As String)
-      strGlyphPath = value
-      CaricaGlyph(Me, value)
-    End Set
-  End Property
   Protected Overrides Sub OnClick()
     If NTSIsCheckBox Then MyBase.OnClick()
   End Sub
@@ -221,7 +186,6 @@ Public Class NTSTextBox
   Public NTSForzaVisZoom As Boolean
   Public NTSZoom As String = ""
   Public NTSTabella As Integer
-  Public NTSCaption As String = ""
   Public Property SOLNONEXDbField As String
     Get
       Return NTSDbField
@@ -263,7 +227,6 @@ Public Class NTSTextBox
     If Focused Then ScriviBinding(Me, Text)
   End Sub
   Public Sub SOLNONEXSetParamTabe(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nTabella As Integer, Optional ByVal bVuoto As Boolean = False)
-    NTSCaption = strCaption
     NTSTabella = nTabella
   End Sub
 End Class
@@ -271,7 +234,6 @@ End Class
 Public Class NTSTextBoxStr
   Inherits NTSTextBox
   Public Sub SOLNONEXSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nMaxLen As Integer)
-    NTSCaption = strCaption
     Properties.MaxLength = nMaxLen
   End Sub
 End Class
@@ -290,7 +252,6 @@ Public Class NTSTextBoxNum
   End Property
   Public Sub SOLNONEXSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strFormat As String, _
                               ByVal nLen As Integer, ByVal dMinimo As Decimal, ByVal dMassimo As Decimal)
-    NTSCaption = strCaption
     NTSFormat = strFormat
     Properties.MaxLength = nLen
     dMin = dMinimo
@@ -301,7 +262,6 @@ End Class
 Public Class NTSTextBoxData
   Inherits NTSTextBox
   Public Sub SOLNONEXSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal bVuoto As Boolean)
-    NTSCaption = strCaption
   End Sub
 End Class
 #End Region

@@ -117,7 +117,6 @@ Public Class NTSGridView
   Inherits DevExpress.XtraGrid.Views.Grid.GridView
 
   Public oMenu As CLE__MENU
-  Public NTSCaption As String = ""
   Public NTSAllowInsert As Boolean = True
   Public NTSAllowUpdate As Boolean = True
   Public NTSAllowDelete As Boolean = True
@@ -133,7 +132,6 @@ Public Class NTSGridView
 
   Public Sub SOLNONEXSetParam(ByVal Menu As CLE__MENU, ByVal strCaption As String)
     oMenu = Menu
-    NTSCaption = strCaption
   End Sub
 
   Protected Overrides Sub OnAttach(ByVal g As DataGridView)
