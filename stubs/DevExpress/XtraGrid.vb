@@ -241,8 +241,8 @@ Namespace DevExpress.XtraGrid.Columns
     End Function
   End Class
 
-  ' A combo cell opens its editor on the item of its value and hands back the value of the item
-  ' whose text was chosen.
+  ' A combo cell shows the text of its value's item, opens its editor on that item and hands back
+  ' the value of the item whose text was chosen.
   Public Class CellaCombo
     Inherits DataGridViewComboBoxCell
 
@@ -254,6 +254,15 @@ Namespace DevExpress.XtraGrid.Columns
         If r(strCol).ToString() = oValue.ToString() Then Return r
       Next
       Return Nothing
+    End Function
+
+    Protected Overrides Function GetFormattedValue(ByVal value As Object, ByVal rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, _
+                                                   ByVal valueTypeConverter As System.ComponentModel.TypeConverter, _
+                                                   ByVal formattedValueTypeConverter As System.ComponentModel.TypeConverter, _
+                                                   ByVal context As DataGridViewDataErrorContexts) As Object
+      Dim r As DataRow = RigaLista(ValueMember, value)
+      If r IsNot Nothing Then Return r(DisplayMember).ToString()
+      Return MyBase.GetFormattedValue(value, rowIndex, cellStyle, valueTypeConverter, formattedValueTypeConverter, context)
     End Function
 
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)

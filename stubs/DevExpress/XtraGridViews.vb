@@ -146,7 +146,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
       AddHandler d.CellBeginEdit, Sub(s, e) OnShownEditor()
       AddHandler d.CellValueChanged, Sub(s, e) If e.RowIndex >= 0 Then OnCellValueChanged(New Base.CellValueChangedEventArgs(e.RowIndex, ColumnOf(e.ColumnIndex), d(e.ColumnIndex, e.RowIndex).Value))
       AddHandler d.EditingControlShowing, AddressOf Grid_EditingControlShowing
-      AddHandler d.CellFormatting, AddressOf Grid_CellFormatting
       OnAttach(d)
     End Sub
 
@@ -357,20 +356,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
         oPrevCol = oCol
         OnFocusedColumnChanged(New Base.FocusedColumnChangedEventArgs(oOld, oCol))
       End If
-    End Sub
-
-    ' A combo cell shows the display text of its value.
-    Private Sub Grid_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs)
-      Dim c As DataGridViewComboBoxColumn = TryCast(Grid.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
-      Dim dtt As DataTable = If(c Is Nothing, Nothing, TryCast(c.DataSource, DataTable))
-      If dtt Is Nothing OrElse c.DisplayMember = c.ValueMember OrElse e.Value Is Nothing Then Return
-      For Each r As DataRow In dtt.Rows
-        If r(c.ValueMember).ToString() = e.Value.ToString() Then
-          e.Value = r(c.DisplayMember).ToString()
-          e.FormattingApplied = True
-          Return
-        End If
-      Next
     End Sub
 
     Private Sub Grid_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs)
