@@ -42,9 +42,10 @@ Public Class DistintaTests
     Using f As New Finestra
       f.RispondiCodice("CARRELLO")
       f.Tasto(Keys.F2)
-      f.Scrivi(f.Form.edDb_fascialiv, "2")
       f.Tasto(Keys.F9)
-      Assert.Equal(1, f.Conta("distbas WHERE codditt = @p0 AND db_coddb = @p1 AND db_fascialiv = 2", "DEMO", "CARRELLO"))
+      f.Scrivi(f.Form.edDb_fascialiv, "3")
+      f.Tasto(Keys.F9)
+      Assert.Equal(1, f.Conta("distbas WHERE codditt = @p0 AND db_coddb = @p1 AND db_fascialiv = 3", "DEMO", "CARRELLO"))
     End Using
   End Sub
 

@@ -19,10 +19,11 @@ Public Class RigheTests
       Assert.Equal(1, f.Conta("movdis WHERE codditt = @p0 AND md_coddb = @p1 AND md_codfigli = @p2", "DEMO", "BICI001", "ZIP01"))
       Assert.NotNull(f.Nodo("ZIP01"))
       f.Tasto(Keys.Shift Or Keys.F2)
-      f.ScriviCella(f.Form.grvMovdis, "md_codfigli", "tubo01")
+      f.ScriviCella(f.Form.grvMovdis, "md_codfigli", "tessuto01")
       f.Form.grvMovdis.FocusedRowHandle = 0
       Application.DoEvents()
-      Assert.Equal(1, f.Conta("movdis WHERE codditt = @p0 AND md_coddb = @p1 AND md_codfigli = @p2", "DEMO", "BICI001", "TUBO01"))
+      Assert.Equal(1, f.Conta("movdis WHERE codditt = @p0 AND md_coddb = @p1 AND md_codfigli = @p2", "DEMO", "BICI001", "TESSUTO01"))
+      Assert.NotNull(f.Nodo("TESSUTO01"))
     End Using
   End Sub
 

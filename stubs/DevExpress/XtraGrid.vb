@@ -24,7 +24,7 @@ Namespace DevExpress.XtraGrid
     End Sub
 
     Public Const InvalidRowHandle As Integer = -2147483648
-    Public ReadOnly Grid As New DataGridView
+    Public ReadOnly Grid As New Griglia
     Public ReadOnly ViewCollection As New List(Of Views.Base.BaseView)
     Public ReadOnly EmbeddedNavigator As New EmbeddedNavigatorInfo
     Public ReadOnly LookAndFeel As New LookAndFeel.UserLookAndFeel
@@ -69,6 +69,18 @@ Namespace DevExpress.XtraGrid
         Grid.DataSource = value
       End Set
     End Property
+  End Class
+
+  ' The cells of the grid: a move to another row first asks the view whether the row may be left.
+  Public Class Griglia
+    Inherits DataGridView
+    Protected Overrides Function SetCurrentCellAddressCore(ByVal nCol As Integer, ByVal nRow As Integer, ByVal bAnchor As Boolean, _
+                                                           ByVal bValida As Boolean, ByVal bMouse As Boolean) As Boolean
+      Dim g As GridControl = TryCast(Parent, GridControl)
+      If nRow >= 0 AndAlso nRow <> CurrentCellAddress.Y AndAlso g IsNot Nothing AndAlso TypeOf g.MainView Is Views.Grid.GridView _
+         AndAlso Not DirectCast(g.MainView, Views.Grid.GridView).LasciaRiga(CurrentCellAddress.Y) Then Return False
+      Return MyBase.SetCurrentCellAddressCore(nCol, nRow, bAnchor, bValida, bMouse)
+    End Function
   End Class
 
 End Namespace
@@ -242,7 +254,7 @@ Namespace DevExpress.XtraGrid.Columns
   End Class
 
   ' A combo cell shows the text of its value's item, opens its editor on that item and hands back
-  ' the value of the item whose text was chosen.
+  ' the value of the item whose text was chosen (no value for an empty text).
   Public Class CellaCombo
     Inherits DataGridViewComboBoxCell
 
@@ -277,6 +289,7 @@ Namespace DevExpress.XtraGrid.Columns
                                                   ByVal valueTypeConverter As System.ComponentModel.TypeConverter) As Object
       Dim r As DataRow = RigaLista(DisplayMember, formattedValue)
       If r IsNot Nothing Then Return r(ValueMember)
+      If formattedValue Is Nothing OrElse formattedValue.ToString() = "" Then Return DBNull.Value
       Return MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter)
     End Function
   End Class

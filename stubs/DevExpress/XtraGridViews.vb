@@ -128,6 +128,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
     Public Event BeforeLeaveRow(ByVal sender As Object, ByVal e As Base.RowAllowEventArgs)
     Protected nPrevRow As Integer = GridControl.InvalidRowHandle
     Protected oPrevCol As GridColumn
+    Private bRifiutata As Boolean
 
     Public Sub New()
       Columns = New GridColumnCollection(Me)
@@ -331,20 +332,23 @@ Namespace DevExpress.XtraGrid.Views.Grid
       RaiseEvent BeforeLeaveRow(Me, e)
     End Sub
 
+    ' Leaving a changed row asks BeforeLeaveRow while it is still the current row; a refusal keeps
+    ' the focus on it, also when the grid tries the same move again at once.
+    Friend Function LasciaRiga(ByVal nRow As Integer) As Boolean
+      If bRifiutata Then Return False
+      Dim dr As DataRow = GetDataRow(nRow)
+      If dr Is Nothing OrElse Not (dr.RowState = DataRowState.Added OrElse dr.RowState = DataRowState.Modified OrElse dr.HasVersion(DataRowVersion.Proposed)) Then Return True
+      Dim a As New Base.RowAllowEventArgs(nRow, True)
+      OnBeforeLeaveRow(a)
+      If a.Allow Then Return True
+      bRifiutata = True
+      Grid.BeginInvoke(New Action(Sub() bRifiutata = False))
+      Return False
+    End Function
+
     Private Sub Grid_CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs)
       Dim nRow As Integer = FocusedRowHandle
       Dim oCol As GridColumn = If(Grid.CurrentCell Is Nothing, Nothing, ColumnOf(Grid.CurrentCell.ColumnIndex))
-      ' Leaving a changed row asks BeforeLeaveRow; a refusal brings the focus back to the row.
-      Dim drPrec As DataRow = GetDataRow(nPrevRow)
-      If nRow <> nPrevRow AndAlso drPrec IsNot Nothing AndAlso (drPrec.RowState = DataRowState.Added OrElse drPrec.RowState = DataRowState.Modified) Then
-        Dim a As New Base.RowAllowEventArgs(nPrevRow, True)
-        OnBeforeLeaveRow(a)
-        If Not a.Allow Then
-          Dim nTorna As Integer = nPrevRow
-          Grid.BeginInvoke(New Action(Sub() FocusedRowHandle = nTorna))
-          Return
-        End If
-      End If
       ' A grid left without rows reports no focus change.
       If nRow <> nPrevRow Then
         Dim nOld As Integer = nPrevRow

@@ -28,14 +28,15 @@ Public Class NTSBar
 End Class
 
 Module NTSControlli
-  ' Writes the control's value to its bound field when it differs from the field; text that is not
-  ' a value of the field (an empty number, a letter) is not written.
+  ' Writes the control's value to its bound field when it differs from the field, ending an edit the
+  ' row was left in; text that is not a value of the field (an empty number, a letter) is not written.
   Public Sub ScriviBinding(ByVal c As Control, ByVal strValore As String)
     For Each b As Binding In c.DataBindings
       Dim drv As DataRowView = TryCast(b.BindingManagerBase.Current, DataRowView)
       If drv Is Nothing OrElse NTSCStr(drv(b.BindingMemberInfo.BindingField)) <> strValore Then
         Try
           b.WriteValue()
+          If drv IsNot Nothing AndAlso drv.IsEdit Then drv.EndEdit()
         Catch ex As Exception
         End Try
       End If

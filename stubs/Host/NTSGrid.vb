@@ -146,12 +146,25 @@ Public Class NTSGridView
     End Get
   End Property
 
+  ' It opens under the focused cell, as a drop-down does: a pick goes to the cell and closes it, and
+  ' so does leaving the cell.
   Public ReadOnly Property liListCmb As NTSListCmb
     Get
       If oList Is Nothing Then
         oList = New NTSListCmb With {.Visible = False, .Width = 80, .Height = 90}
         GridControl.Controls.Add(oList)
         oList.BringToFront()
+        AddHandler oList.VisibleChanged, Sub(s, e)
+                                           Dim c As DataGridViewCell = GridControl.Grid.CurrentCell
+                                           If oList.Visible AndAlso c IsNot Nothing Then oList.Location = _
+                                             GridControl.Grid.GetCellDisplayRectangle(c.ColumnIndex, c.RowIndex, False).Location + New Size(0, c.Size.Height)
+                                         End Sub
+        AddHandler oList.Click, Sub(s, e)
+                                  SetFocusedValue(oList.Text)
+                                  oList.Visible = False
+                                  GridControl.Grid.Focus()
+                                End Sub
+        AddHandler GridControl.Leave, Sub(s, e) oList.Visible = False
       End If
       Return oList
     End Get
@@ -208,11 +221,13 @@ Public Class NTSGridView
   End Sub
 
   Protected Overrides Sub OnFocusedRowChanged(ByVal e As FocusedRowChangedEventArgs)
+    If oList IsNot Nothing Then oList.Visible = False
     MyBase.OnFocusedRowChanged(e)
     RaiseEvent NTSFocusedRowChanged(Me, e)
   End Sub
 
   Protected Overrides Sub OnFocusedColumnChanged(ByVal e As FocusedColumnChangedEventArgs)
+    If oList IsNot Nothing Then oList.Visible = False
     MyBase.OnFocusedColumnChanged(e)
     RaiseEvent NTSFocusedColumnChanged(Me, e)
   End Sub
