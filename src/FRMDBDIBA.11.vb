@@ -328,6 +328,7 @@ Partial Public Class FRMDBDIBA
                         oApp.MsgBoxInfo(oApp.Tr(Me, 128795159078882127, _
                         "Le scale taglie di origine e di destinazione non coincidono." & vbCrLf & _
                         "Impossibile procedere alla copia degli abbinamenti taglie."))
+                        bCopiaAbbinamentiTaglie = False
 
                     Else
                         '-- controllo che non ci sia gia' qualche abbinamento
@@ -357,6 +358,7 @@ Partial Public Class FRMDBDIBA
                         oApp.MsgBoxInfo(oApp.Tr(Me, 128795159078882229, _
                         "Le scale taglie di origine e di destinazione non coincidono." & vbCrLf & _
                         "Impossibile procedere alla copia degli abbinamenti taglie."))
+                        bCopiaAbbinamentiTaglie = False
 
                     Else
                         '-- controllo che non ci sia gia' qualche abbinamento

@@ -189,6 +189,7 @@ Partial Public Class FRMDBDIBA
             TreeNode.SelectedImageIndex = 2
 
             trDiba.Nodes.Add(TreeNode)
+            trDiba.SelectedNode = TreeNode
             Me.SelNode = TreeNode
             ExpNode = TreeNode
 
@@ -297,6 +298,7 @@ Partial Public Class FRMDBDIBA
             TreeNode.SelectedImageIndex = 2
 
             trDiba.Nodes.Add(TreeNode)
+            trDiba.SelectedNode = TreeNode
             Me.SelNode = TreeNode
             ExpNode = TreeNode
 
@@ -485,6 +487,7 @@ Partial Public Class FRMDBDIBA
                 TreeNode.SelectedImageIndex = 2
 
                 trDiba.Nodes.Add(TreeNode)
+                trDiba.SelectedNode = TreeNode
                 ExpNode = TreeNode
                 SelNode = TreeNode
                 CicliApri()

@@ -59,6 +59,7 @@ Partial Public Class FRMDBDIBA
                 oNode.SelectedImageIndex = 2
 
                 trDiba.Nodes.Add(oNode)
+                trDiba.SelectedNode = oNode
                 SelNode = oNode
                 ExpNode = oNode
 

@@ -44,12 +44,12 @@ Public Class RigheTests
 
   <Fact>
   Public Sub RigheInseriteTraDueAltre()
-    Using f As New Finestra("APRI;BICI001")
+    Using f As New Finestra("APRI;" & "BICI001".PadRight(20) & ";" & Date.Today.ToShortDateString().PadRight(10) & ";" & "1002".PadLeft(9) & ";" & "0".PadLeft(9))
       f.Form.grMovdis.Grid.Focus()
       f.Form.grvMovdis.FocusedRowHandle = 1
       f.RispondiZoom("ZIP01")
       f.Tasto(Keys.Control Or Keys.F2)
-      Dim dRiga As Decimal = CDec(f.App.ApriQuery("SELECT md_riga FROM movdis WHERE md_coddb = 'BICI001' AND md_codfigli = 'ZIP01'").Rows(0)(0))
+      Dim dRiga As Decimal = CDec(f.App.ApriQuery("SELECT md_riga FROM movdis WHERE md_coddb = 'BICI001' AND md_codfigli = 'ZIP01' AND md_commeca = 1002").Rows(0)(0))
       Assert.InRange(dRiga, 1.0001D, 1.9999D)
       Assert.NotNull(f.Nodo("ZIP01"))
       f.Form.grMovdis.Grid.Focus()
@@ -58,6 +58,9 @@ Public Class RigheTests
       Application.DoEvents()
       Dim dVuota As Decimal = CDec(f.Form.grvMovdis.GetFocusedRowCellValue("md_riga"))
       Assert.InRange(dVuota, 1.0001D, dRiga - 0.0001D)
+      f.ScriviCella(f.Form.grvMovdis, "md_quant", "4")
+      f.Tasto(Keys.Shift Or Keys.F9)
+      Assert.Equal(1, f.Conta("movdis WHERE md_coddb = 'BICI001' AND md_codfigli = 'TELAIO01' AND md_quant = 4"))
     End Using
   End Sub
 
@@ -105,6 +108,11 @@ Public Class RigheTests
       f.Form.tlbOrdRiga.PerformClick()
       Application.DoEvents()
       Assert.Equal("TELAIO01", f.Form.grvMovdis.GetRowCellValue(0, "md_codfigli"))
+    End Using
+    Using f As New Finestra("APRI;PORTA01")
+      f.Form.tlbOrdTipComp.PerformClick()
+      Assert.Empty(f.App.Messaggi)
+      Assert.Equal("T", f.Menu.GetSettingBus("BSDBDIBA", "RECENT", ".", "Ordinamento", "", " ", ""))
     End Using
   End Sub
 

@@ -37,6 +37,9 @@ Public Class TaglieTests
 
   <Fact>
   Public Sub CopiaEIncollaAbbinamenti()
+    ' a fourth row on another size scale of the component
+    Finestra.RicaricaDati("INSERT INTO movdis (codditt, md_coddb, md_riga, md_codfigli, md_unmis, md_tctipo, md_tccodtap, md_tccodtaf) " & _
+                          "VALUES ('DEMO', 'MAGLIA01', 4, 'TESSUTO01', 'MT', 'C', 1, 3)")
     Using f As New Finestra("APRI;MAGLIA01", , , 2097156)
       f.Form.grMovdis.Grid.Focus()
       f.Form.grvMovdis.FocusedRowHandle = 1
@@ -47,6 +50,10 @@ Public Class TaglieTests
       f.Form.grvMovdis.FocusedRowHandle = 0
       f.Tasto(Keys.Control Or Keys.W)
       Assert.Equal(4, f.Conta("movdistt WHERE mt_coddb = 'MAGLIA01' AND mt_riga = 1"))
+      f.Form.grvMovdis.FocusedRowHandle = 3
+      f.Tasto(Keys.Control Or Keys.W)
+      Assert.Contains(f.App.Messaggi, Function(m) m.StartsWith("Le scale taglie di origine e di destinazione non coincidono."))
+      Assert.Equal(0, f.Conta("movdistt WHERE mt_coddb = 'MAGLIA01' AND mt_riga = 4"))
     End Using
   End Sub
 
@@ -70,10 +77,15 @@ Public Class TaglieTests
       Assert.Contains("PORTA01", frm.Controls(0).Text)
       frm.Close()
     End Using
+    ' VERN01's bill has a code of its own
+    Finestra.RicaricaDati("INSERT INTO tabcent (codditt, tb_codcent, tb_tipocent, tb_codforn) VALUES ('DEMO', 40, 'E', 502); " & _
+      "UPDATE artico SET ar_coddb = 'VERN-DB' WHERE ar_codart = 'VERN01'; INSERT INTO distbas (codditt, db_coddb) VALUES ('DEMO', 'VERN-DB'); " & _
+      "INSERT INTO cicli (codditt, dd_coddb, dd_riga, dd_fase, dd_terzista, dd_codcent, dd_tempese) VALUES " & _
+      "('DEMO', 'VERN-DB', 1, 10, 'S', 40, 1), ('DEMO', 'VERN-DB', 2, 20, 'S', 30, 1), ('DEMO', 'VERN-DB', 3, 30, 'N', 10, 1)")
     Dim e As BNDBDIBA.CLEDBDIBA = Finestra.Entita()
-    Dim aAttesi()() As String = {({"MAGLIA01", "BICI001"}), ({"TELAIO01 - 2.0000", "BICI001 - 1.0000"}),
-      ({"MAGLIA01 - 2.0000 - 20 - 10", "BICI001 - 2.0000"}), ({"MAGLIA01 - 1.0000 - 10 - 30", "BICI001 - 2.0000"}),
-      ({"TELAIO01 - 1.0000 - 10 - 10", "BICI001"}), ({"BICI001 - 1.0000 - 10 - 20", "TELAIO01 - 1.0000"}),
+    Dim aAttesi()() As String = {({"VERN-DB", "BICI001"}), ({"TELAIO01 - 2.0000", "BICI001 - 1.0000"}),
+      ({"MAGLIA01 - 2.0000 - 20 - 10", "BICI001 - 2.0000"}), ({"VERN-DB - 1.0000 - 10 - 40", "BICI001 - 2.0000"}),
+      ({"VERN-DB - 3.0000 - 30 - 10", "BICI001"}), ({"BICI001 - 1.0000 - 10 - 20", "TELAIO01 - 1.0000"}),
       ({"BICI001 - BICI001 - 30", "TELAIO01"}), ({"PORTA01", "BICI001"}), ({"MAGLIA01 - 1.0000", "MAGLIA01 - 2.0000"}),
       ({"MAGLIA01 - 1.0000", "MAGLIA01 - 3.0000"})}
     For n As Integer = 0 To 9

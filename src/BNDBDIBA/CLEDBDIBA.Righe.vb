@@ -390,11 +390,13 @@ Partial Public Class CLEDBDIBA
     Return dNuova
   End Function
 
-  'Riga vuota dopo la corrente (la form la aggiunge con md_codfigli = stredCodFi).
+  'Riga vuota dopo la corrente (la form la aggiunge con md_codfigli = stredCodFi, il componente della corrente).
   Public Overridable Function RigheVuoteMovdis(ByVal strCoddb As String, ByVal strRiga As String, ByRef nNewRiga As Decimal) As Boolean
     Try
-      nNewRiga = RigaTra("movdis", "md_", dsMovdis.Tables(0).ExtendedProperties("coddb"), strRiga, False)
-      stredCodFi = ""
+      Dim strCod As String = dsMovdis.Tables(0).ExtendedProperties("coddb")
+      nNewRiga = RigaTra("movdis", "md_", strCod, strRiga, False)
+      stredCodFi = NTSCStr(ApriQuery("select md_codfigli from movdis where codditt=@ditta and md_coddb=@cod and md_riga=@riga", _
+                                     "@cod", strCod, "@riga", NTSCDec(strRiga)).Rows(0)(0))
       Return True
     Catch ex As Exception
       Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, "", False))
@@ -410,7 +412,7 @@ Partial Public Class CLEDBDIBA
     End Try
   End Function
 
-  'Inserisce prima della riga corrente una riga con l'articolo scelto (ZOOMARTIC:) e la scrive.
+  'Inserisce prima della riga corrente una riga con l'articolo scelto (ZOOMARTIC:) e il cliente e la commessa dei filtri (NUOVARIGA:), e la scrive.
   Public Overridable Function RigheInserisciMovdis(ByVal strCoddb As String, ByVal strRiga As String, ByRef nNewRiga As Decimal, ByVal strArticolo As String) As Boolean
     Try
       Dim strCod As String = dsMovdis.Tables(0).ExtendedProperties("coddb")
@@ -421,10 +423,12 @@ Partial Public Class CLEDBDIBA
       If stredCodFi = "" Then Return False
       Dim drArt As DataRow = ControllaComponente(stredCodFi, strCod)
       strlbDesFi = NTSCStr(drArt("ar_descr"))
-      EseguiComando("insert into movdis (codditt, md_coddb, md_riga, md_codfigli, md_unmis, md_tccodtap, md_tccodtaf, md_tipofigl) " & _
-                    "values (@ditta, @cod, @riga, @art, @um, @tap, @taf, @tipo)", "@cod", strCod, "@riga", nNewRiga, "@art", stredCodFi, _
+      ThrowRemoteEvent(New NTSEventArgs("NUOVARIGA:", ""))
+      EseguiComando("insert into movdis (codditt, md_coddb, md_riga, md_codfigli, md_unmis, md_tccodtap, md_tccodtaf, md_tipofigl, md_coclie, md_commeca) " & _
+                    "values (@ditta, @cod, @riga, @art, @um, @tap, @taf, @tipo, @clie, @comm)", "@cod", strCod, "@riga", nNewRiga, "@art", stredCodFi, _
                     "@um", drArt("ar_unmis"), "@tap", nCodTagl, "@taf", drArt("ar_codtagl"), _
-                    "@tipo", If(IsSemiLavorato(stredCodFi), TrovaCoddb(stredCodFi), ""))
+                    "@tipo", If(IsSemiLavorato(stredCodFi), TrovaCoddb(stredCodFi), ""), _
+                    "@clie", NTSCInt(stredFilCodClientiForm), "@comm", NTSCInt(stredFilCommForm))
       Return True
     Catch ex As Exception
       Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, "", False))
@@ -435,7 +439,9 @@ Partial Public Class CLEDBDIBA
     Try
       Dim strCod As String = dsCicli.Tables(0).ExtendedProperties("coddb")
       nNewRiga = RigaTra("cicli", "dd_", strCod, strRiga, True)
-      EseguiComando("insert into cicli (codditt, dd_coddb, dd_riga) values (@ditta, @cod, @riga)", "@cod", strCod, "@riga", nNewRiga)
+      ThrowRemoteEvent(New NTSEventArgs("NUOVARIGA:", ""))
+      EseguiComando("insert into cicli (codditt, dd_coddb, dd_riga, dd_coclie, dd_commeca) values (@ditta, @cod, @riga, @clie, @comm)", "@cod", strCod, _
+                    "@riga", nNewRiga, "@clie", NTSCInt(stredFilCodClientiForm), "@comm", NTSCInt(stredFilCommForm))
       Return True
     Catch ex As Exception
       Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, "", False))

@@ -19,6 +19,12 @@ Partial Public Class CLEDBDIBA
                       CopiaRighe("distbas", "db_", strOrig, strDest, "", {})
                       CopiaRighe("movdis", "md_", strOrig, strDest, FiltroRighe("md_", strDataValid, Nothing, Nothing, Nothing, Nothing), {}, aPar)
                       CopiaRighe("cicli", "dd_", strOrig, strDest, FiltroRighe("dd_", strDataValid, Nothing, Nothing, Nothing, Nothing), {}, aPar)
+                      'Abbinamenti e chiavi di percorso delle righe copiate.
+                      Dim strCopiate As String = " in (select md_riga from movdis where codditt=@ditta and md_coddb=@dest)"
+                      CopiaRighe("movdistt", "mt_", strOrig, strDest, " and t.mt_riga" & strCopiate, {})
+                      CopiaRighe("movdistc", "mc_", strOrig, strDest, " and t.mc_riga" & strCopiate, {})
+                      CopiaRighe("movdispk", "pk_", strOrig, strDest, " and t.pk_riga in (select md_riga from movdis where codditt=@ditta and md_coddb=@dest " & _
+                                 "and t.pk_tipo='M' union all select dd_riga from cicli where codditt=@ditta and dd_coddb=@dest and t.pk_tipo='C')", {})
                     End Sub)
       strDudbCodart = strArt
       Return True
@@ -247,7 +253,7 @@ Partial Public Class CLEDBDIBA
 #Region " Controlli distinte "
   Public Shared aControlli() As String = {
     "Presenza di più di una fase di lavorazione terzista, in Distinte Base di articoli non gestiti a fase|" & _
-      "select distinct c.dd_coddb from cicli c join artico a on a.codditt=c.codditt and a.ar_codart=c.dd_coddb where c.codditt=@ditta " & _
+      "select distinct c.dd_coddb from cicli c join artico a on a.codditt=c.codditt and coalesce(nullif(a.ar_coddb,''), a.ar_codart)=c.dd_coddb where c.codditt=@ditta " & _
       "and a.ar_gesfasi='N' and c.dd_terzista='S' and (select count(*) from cicli x where x.codditt=c.codditt and x.dd_coddb=c.dd_coddb and x.dd_terzista='S') > 1",
     "Lavorazioni interne senza indicazione del tempo di esecuzione|" & _
       "select c.dd_coddb, c.dd_riga, c.dd_fase from cicli c where c.codditt=@ditta and c.dd_terzista in ('N','I') and c.dd_tempese=0",
@@ -256,10 +262,10 @@ Partial Public Class CLEDBDIBA
       "and ((c.dd_terzista in ('N','I') and t.tb_tipocent='E') or (c.dd_terzista in ('S','E') and t.tb_tipocent='I'))",
     "Presenza di fasi svolte da centri esterni diversi da quello associato al fornitore abituale dell'articolo|" & _
       "select c.dd_coddb, c.dd_riga, c.dd_fase, c.dd_codcent from cicli c join tabcent t on t.codditt=c.codditt and t.tb_codcent=c.dd_codcent " & _
-      "join artico a on a.codditt=c.codditt and a.ar_codart=c.dd_coddb where c.codditt=@ditta and t.tb_tipocent='E' and a.ar_forn<>0 and t.tb_codforn<>a.ar_forn",
+      "join artico a on a.codditt=c.codditt and coalesce(nullif(a.ar_coddb,''), a.ar_codart)=c.dd_coddb where c.codditt=@ditta and t.tb_tipocent='E' and a.ar_forn<>0 and t.tb_codforn<>a.ar_forn",
     "Presenza di fasi interne quando il fornitore abituale dell'articolo è associato a centri esterni|" & _
       "select c.dd_coddb, c.dd_riga, c.dd_fase, c.dd_codcent from cicli c join tabcent t on t.codditt=c.codditt and t.tb_codcent=c.dd_codcent " & _
-      "join artico a on a.codditt=c.codditt and a.ar_codart=c.dd_coddb where c.codditt=@ditta and t.tb_tipocent='I' and a.ar_forn<>0 and exists " & _
+      "join artico a on a.codditt=c.codditt and coalesce(nullif(a.ar_coddb,''), a.ar_codart)=c.dd_coddb where c.codditt=@ditta and t.tb_tipocent='I' and a.ar_forn<>0 and exists " & _
       "(select 1 from tabcent e where e.codditt=a.codditt and e.tb_codforn=a.ar_forn and e.tb_tipocent='E')",
     "Lavorazioni interne associate a centri di lavoro senza costo orario macchina/manodopera|" & _
       "select c.dd_coddb, c.dd_riga, c.dd_fase, c.dd_codcent from cicli c join tabcent t on t.codditt=c.codditt and t.tb_codcent=c.dd_codcent " & _
