@@ -10,7 +10,6 @@ Public Class FRMDBDIAL
   Inherits FRM__CHIL
 
   Public oCleDiba As CLEDBDIBA
-  Public oCallParams As CLE__CLDP
 
   Public WithEvents cmdOk As NTSButton
   Public WithEvents cmdAnnulla As NTSButton
@@ -19,7 +18,6 @@ Public Class FRMDBDIAL
                        Optional ByVal Ditta As String = "", Optional ByRef SharedControls As CLE__EVNT = Nothing) As Boolean
     oMenu = Menu
     oApp = oMenu.App
-    oCallParams = Param
 
     If Ditta <> "" Then
       DittaCorrente = Ditta

@@ -19,9 +19,6 @@ Public Class AppDiProva
     Messaggi.Add(strMsg)
     Return If(Risposte.Count > 0, Risposte.Dequeue(), DialogResult.Yes)
   End Function
-  Public Overrides Function MsgBoxInfoYesNoCancel(ByVal strMsg As String) As DialogResult
-    Return MsgBoxInfoYesNo_DefYes(strMsg)
-  End Function
 End Class
 
 Public Class Finestra

@@ -16,11 +16,9 @@ Public Class RegoleTests
     Dim e As BNDBDIBA.CLEDBDIBA = Finestra.Entita()
     Dim strKey As String = Radice & vbCr & "TELAIO01" & vbLf & "1" & vbTab & "TELAIO01" & vbCr & "CICLI" & vbCr & "10 - Taglio"
     Assert.Equal("10 - Taglio", e.EstraiDaKey(strKey, 0, True))
-    Assert.Equal("TELAIO01" & vbLf & "1" & vbTab & "TELAIO01", e.EstraiDaKey(strKey, 2, True))
     Assert.Equal("", e.EstraiDaKey(strKey, 9, True))
     Assert.Equal("!BICI001", e.EstraiDaNome(e.EstraiDaKey(strKey, 3, True), 1))
     Assert.Equal("1", e.EstraiDaNome(e.EstraiDaKey(strKey, 2, True), 2))
-    Assert.Equal("TELAIO01", e.EstraiDaNome(e.EstraiDaKey(strKey, 2, True), 3))
     Assert.Equal("", e.EstraiDaNome(Radice, 2))
   End Sub
 

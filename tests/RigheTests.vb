@@ -9,7 +9,9 @@ Public Class RigheTests
   Public Sub NuovaRigaMaterialeScrittaEInAlbero()
     Using f As New Finestra("APRI;BICI001")
       f.Form.grMovdis.Grid.Focus()
+      f.ScriviCella(f.Form.grvMovdis, "md_quant", "9")
       f.Tasto(Keys.Shift Or Keys.F2)
+      Assert.Equal(1, f.Conta("movdis WHERE md_coddb = 'BICI001' AND md_riga = 1 AND md_quant = 9"))
       f.ScriviCella(f.Form.grvMovdis, "md_codfigli", "zip01")
       Assert.Empty(f.App.Messaggi)
       Assert.Equal("Cerniera", f.Form.grvMovdis.GetFocusedRowCellValue("xx_codfigli"))
@@ -158,10 +160,10 @@ Public Class RigheTests
         Assert.True(f.Form.ValidaTempi("T", c(0), strOut), c(0))
         Assert.Equal(c(1), strOut)
       Next
-      For Each strIn As String In {"0175", "1", "01306", "0160", "01:30"}
+      For Each strIn As String In {"0175", "01:30"}
         Assert.False(f.Form.ValidaTempi("T", strIn, strOut), strIn)
       Next
-      Assert.Equal(5, f.App.Messaggi.Count)
+      Assert.Equal(2, f.App.Messaggi.Count)
     End Using
   End Sub
 

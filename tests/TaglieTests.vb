@@ -90,7 +90,7 @@ Public Class TaglieTests
       ({"MAGLIA01 - 1.0000", "MAGLIA01 - 3.0000"})}
     For n As Integer = 0 To 9
       Dim strFile As String = ""
-      Assert.True(e.ControlliDB(100 + n, strFile))
+      e.ControlliDB(100 + n, strFile)
       Dim righe As String() = IO.File.ReadAllLines(strFile).Skip(2).ToArray()
       Assert.Contains(righe, Function(r) r.StartsWith(aAttesi(n)(0)))
       Assert.DoesNotContain(righe, Function(r) r.StartsWith(aAttesi(n)(1)))

@@ -41,9 +41,6 @@ Namespace DevExpress.XtraBars
 
   Public Class LinksInfo
     Inherits List(Of LinkPersistInfo)
-    Public Overloads Sub AddRange(ByVal items As LinkPersistInfo())
-      MyBase.AddRange(items)
-    End Sub
   End Class
 
   Public Class ItemClickEventArgs
@@ -132,7 +129,6 @@ Namespace DevExpress.XtraBars
       Else
         v = New ToolStripButton(strCaption, oGlyph)
         v.DisplayStyle = If(PaintStyle = BarItemPaintStyle.CaptionInMenu AndAlso oGlyph IsNot Nothing, ToolStripItemDisplayStyle.Image, ToolStripItemDisplayStyle.ImageAndText)
-        v.ToolTipText = strCaption
       End If
       Return Attach(v)
     End Function

@@ -17,9 +17,6 @@ Namespace DevExpress.XtraEditors.Controls
   End Class
   Public Class EditorButtonCollection
     Inherits List(Of EditorButton)
-    Public Overloads Sub AddRange(ByVal items As EditorButton())
-      MyBase.AddRange(items)
-    End Sub
   End Class
   Public Class BaseContainerValidateEditorEventArgs
     Inherits EventArgs
@@ -39,7 +36,6 @@ Namespace DevExpress.XtraEditors.Repository
     Public ReadOnly Appearance As New AppearanceObject
     Public ReadOnly AppearanceDisabled As New AppearanceObject
     Public AutoHeight As Boolean = True
-    Public [ReadOnly] As Boolean
     Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
     End Sub
     Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit

@@ -27,7 +27,6 @@ Namespace DevExpress.XtraGrid
     Public ReadOnly Grid As New Griglia
     Public ReadOnly ViewCollection As New List(Of Views.Base.BaseView)
     Public ReadOnly EmbeddedNavigator As New EmbeddedNavigatorInfo
-    Public ReadOnly LookAndFeel As New LookAndFeel.UserLookAndFeel
     Private oView As Views.Grid.GridView
     Private oDataSource As Object
 
@@ -222,7 +221,6 @@ Namespace DevExpress.XtraGrid.Columns
         If TypeOf oEdit Is RepositoryItemTextEdit Then
           Dim r As RepositoryItemTextEdit = DirectCast(oEdit, RepositoryItemTextEdit)
           c.DefaultCellStyle.Format = r.DisplayFormat
-          If TypeOf oEdit Is RepositoryItemMemoEdit Then c.DefaultCellStyle.WrapMode = DataGridViewTriState.True
           If r.Appearance.TextOptions.HAlignment = HorzAlignment.Far Then c.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         End If
       End If
@@ -246,7 +244,7 @@ Namespace DevExpress.XtraGrid.Columns
                                                   ByVal valueTypeConverter As System.ComponentModel.TypeConverter) As Object
       Dim v As New XtraEditors.Controls.BaseContainerValidateEditorEventArgs(formattedValue)
       Dim col As GridColumn = TryCast(OwningColumn.Tag, GridColumn)
-      If col IsNot Nothing AndAlso col.View IsNot Nothing Then col.View.ValidaEditor(v)
+      If col IsNot Nothing AndAlso col.View IsNot Nothing Then col.View.OnValidatingEditor(v)
       If Not v.Valid Then Throw New FormatException(v.ErrorText)
       If v.Value Is Nothing OrElse IsDBNull(v.Value) OrElse (v.Value.ToString() = "" AndAlso ValueType IsNot GetType(String)) Then Return DBNull.Value
       Return MyBase.ParseFormattedValue(v.Value.ToString(), cellStyle, formattedValueTypeConverter, valueTypeConverter)

@@ -119,13 +119,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
     Public GroupFooterShowMode As GroupFooterShowMode
     Public RowHeight As Integer = -1
     Public MinRowHeight As Integer
-    Public Event FocusedRowChanged(ByVal sender As Object, ByVal e As Base.FocusedRowChangedEventArgs)
-    Public Event FocusedColumnChanged(ByVal sender As Object, ByVal e As Base.FocusedColumnChangedEventArgs)
     Public Event CellValueChanging(ByVal sender As Object, ByVal e As Base.CellValueChangedEventArgs)
-    Public Event CellValueChanged(ByVal sender As Object, ByVal e As Base.CellValueChangedEventArgs)
-    Public Event ValidatingEditor(ByVal sender As Object, ByVal e As XtraEditors.Controls.BaseContainerValidateEditorEventArgs)
-    Public Event ShownEditor(ByVal sender As Object, ByVal e As EventArgs)
-    Public Event BeforeLeaveRow(ByVal sender As Object, ByVal e As Base.RowAllowEventArgs)
     Protected nPrevRow As Integer = GridControl.InvalidRowHandle
     Protected oPrevCol As GridColumn
     Private bRifiutata As Boolean
@@ -144,8 +138,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
       GridControl = g
       Dim d As DataGridView = g.Grid
       AddHandler d.CurrentCellChanged, AddressOf Grid_CurrentCellChanged
-      AddHandler d.CellBeginEdit, Sub(s, e) OnShownEditor()
-      AddHandler d.CellValueChanged, Sub(s, e) If e.RowIndex >= 0 Then OnCellValueChanged(New Base.CellValueChangedEventArgs(e.RowIndex, ColumnOf(e.ColumnIndex), d(e.ColumnIndex, e.RowIndex).Value))
       AddHandler d.EditingControlShowing, AddressOf Grid_EditingControlShowing
       OnAttach(d)
     End Sub
@@ -306,35 +298,19 @@ Namespace DevExpress.XtraGrid.Views.Grid
       Return Grid.EndEdit()
     End Function
 
+    ' What the host's grid view does on these (the focus moved, a typed value, leaving a changed row).
     Protected Overridable Sub OnFocusedRowChanged(ByVal e As Base.FocusedRowChangedEventArgs)
-      RaiseEvent FocusedRowChanged(Me, e)
     End Sub
     Protected Overridable Sub OnFocusedColumnChanged(ByVal e As Base.FocusedColumnChangedEventArgs)
-      RaiseEvent FocusedColumnChanged(Me, e)
     End Sub
-    Protected Overridable Sub OnCellValueChanging(ByVal e As Base.CellValueChangedEventArgs)
-      RaiseEvent CellValueChanging(Me, e)
-    End Sub
-    Protected Overridable Sub OnCellValueChanged(ByVal e As Base.CellValueChangedEventArgs)
-      RaiseEvent CellValueChanged(Me, e)
-    End Sub
-    Friend Sub ValidaEditor(ByVal e As XtraEditors.Controls.BaseContainerValidateEditorEventArgs)
-      OnValidatingEditor(e)
-    End Sub
-
-    Protected Overridable Sub OnValidatingEditor(ByVal e As XtraEditors.Controls.BaseContainerValidateEditorEventArgs)
-      RaiseEvent ValidatingEditor(Me, e)
-    End Sub
-    Protected Overridable Sub OnShownEditor()
-      RaiseEvent ShownEditor(Me, EventArgs.Empty)
+    Protected Friend Overridable Sub OnValidatingEditor(ByVal e As XtraEditors.Controls.BaseContainerValidateEditorEventArgs)
     End Sub
     Protected Overridable Sub OnBeforeLeaveRow(ByVal e As Base.RowAllowEventArgs)
-      RaiseEvent BeforeLeaveRow(Me, e)
     End Sub
 
     ' Leaving a changed row asks BeforeLeaveRow while it is still the current row; a refusal keeps
     ' the focus on it, also when the grid tries the same move again at once.
-    Friend Function LasciaRiga(ByVal nRow As Integer) As Boolean
+    Protected Friend Function LasciaRiga(ByVal nRow As Integer) As Boolean
       If bRifiutata Then Return False
       Dim dr As DataRow = GetDataRow(nRow)
       If dr Is Nothing OrElse Not (dr.RowState = DataRowState.Added OrElse dr.RowState = DataRowState.Modified OrElse dr.HasVersion(DataRowVersion.Proposed)) Then Return True
@@ -369,7 +345,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
     Private Sub Editor_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
       If Grid.CurrentCell Is Nothing OrElse Not Grid.IsCurrentCellInEditMode Then Return
-      OnCellValueChanging(New Base.CellValueChangedEventArgs(Grid.CurrentCell.RowIndex, FocusedColumn, DirectCast(sender, Control).Text))
+      RaiseEvent CellValueChanging(Me, New Base.CellValueChangedEventArgs(Grid.CurrentCell.RowIndex, FocusedColumn, DirectCast(sender, Control).Text))
     End Sub
   End Class
 

@@ -81,8 +81,4 @@ Public Class CLE__APP
     Return MessageBox.Show(strMsg, "Domanda", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
   End Function
 
-  Public Overridable Function MsgBoxInfoYesNoCancel(ByVal strMsg As String) As DialogResult
-    Return MessageBox.Show(strMsg, "Domanda", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
-  End Function
-
 End Class

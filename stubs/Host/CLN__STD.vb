@@ -100,18 +100,12 @@ End Class
 ' towards the form that drives it.
 Public Class CLE__BASN
   Public oApp As CLE__APP
-  Public oScript As Object
-  Public oCleComm As Object
-  Public bRemoting As Boolean
   Public Event RemoteEvent(ByVal sender As Object, ByRef e As NTSEventArgs)
 
   Public Overridable Function Init(ByRef App As CLE__APP, ByRef Script As Object, ByRef CleComm As Object, _
                                    ByVal strParam As String, ByVal Remoting As Boolean, _
                                    ByVal strRemoteServer As String, ByVal strRemotePort As String) As Boolean
     oApp = App
-    oScript = Script
-    oCleComm = CleComm
-    bRemoting = Remoting
     Return True
   End Function
 

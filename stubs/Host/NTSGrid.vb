@@ -174,12 +174,14 @@ Public Class NTSGridView
     Return GetDataRow(FocusedRowHandle)
   End Function
 
-  ' A new row at the end of the list, focused on its first editable column.
+  ' A new row at the end of the list, focused on its first editable column, once the current row
+  ' may be left.
   Public Sub NTSNuovo(ByVal strPar As String)
     Dim bs As BindingSource = TryCast(GridControl.DataSource, BindingSource)
     If Not NTSAllowInsert OrElse bs Is Nothing OrElse TypeOf bs.DataSource IsNot DataTable Then Return
     PostEditor()
     bs.EndEdit()
+    If Not LasciaRiga(FocusedRowHandle) Then Return
     Dim dtt As DataTable = DirectCast(bs.DataSource, DataTable)
     dtt.Rows.Add(dtt.NewRow())
     GridControl.Grid.Focus()
@@ -188,13 +190,11 @@ Public Class NTSGridView
     If c IsNot Nothing Then FocusedColumn = c
   End Sub
 
-  ' Abort when the row did not change; otherwise Yes, or the answer to the question when bAsk.
+  ' Abort when the row did not change, otherwise Yes (the window never asks: bAsk is False).
   Public Function NTSSalvaRigaCorrente(ByVal dc As BindingSource, ByVal bChanged As Boolean, ByVal bAsk As Boolean) As DialogResult
     PostEditor()
     dc.EndEdit()
-    If Not bChanged Then Return DialogResult.Abort
-    If Not bAsk Then Return DialogResult.Yes
-    Return App.MsgBoxInfoYesNoCancel(App.Tr(Me, 0, "Salvare le modifiche apportate alla riga?"))
+    Return If(bChanged, DialogResult.Yes, DialogResult.Abort)
   End Function
 
   ' Deletes the current row, asking first when bAsk; False when declined.
@@ -252,7 +252,6 @@ Public Class NTSGridView
         e.Valid = False
         e.ErrorText = App.Tr(Me, 0, "Data non valida per il campo " & FocusedColumn.Caption)
       End If
-      If Not e.Valid Then App.MsgBoxErr(e.ErrorText)
     End If
     MyBase.OnValidatingEditor(e)
   End Sub
