@@ -18,10 +18,11 @@ Public Class TaglieTests
       f.Rispondi(Of FRMDBABTC)(Sub(d)
                                  Dim g As DataGridView = d.grTaglie.Grid
                                  Dim aTaglie() As String = {"38", "40", "42"}
-                                 For n As Integer = 0 To 2
+                                 For n As Integer = 0 To 3
                                    g.CurrentCell = g(d.mt_indtagf.GridColumn.Index, n)
                                    g.BeginEdit(True)
-                                   g.EditingControl.Text = aTaglie(n)
+                                   ' XL is opened and left without a pick
+                                   If n < 3 Then g.EditingControl.Text = aTaglie(n)
                                    g.EndEdit()
                                  Next
                                  d.cmdNuovo.PerformClick()
@@ -31,6 +32,7 @@ Public Class TaglieTests
                                End Sub)
       f.Tasto(Keys.Control Or Keys.A)
       Assert.Equal(3, f.Conta("movdistt WHERE mt_coddb = 'MAGLIA01' AND mt_riga = 1 AND mt_indtagf = mt_indtagp"))
+      Assert.Equal(0, f.Conta("movdistt WHERE mt_coddb = 'MAGLIA01' AND mt_riga = 1 AND mt_indtagp = 4"))
       Assert.Equal(1, f.Conta("movdistc WHERE mc_coddb = 'MAGLIA01' AND mc_riga = 1 AND mc_colorf = 'BLU'"))
     End Using
   End Sub
@@ -77,9 +79,9 @@ Public Class TaglieTests
       Assert.Contains("PORTA01", frm.Controls(0).Text)
       frm.Close()
     End Using
-    ' VERN01's bill has a code of its own
+    ' VERN01's bill has a code of its own, which TUBO01 shares
     Finestra.RicaricaDati("INSERT INTO tabcent (codditt, tb_codcent, tb_tipocent, tb_codforn) VALUES ('DEMO', 40, 'E', 502); " & _
-      "UPDATE artico SET ar_coddb = 'VERN-DB' WHERE ar_codart = 'VERN01'; INSERT INTO distbas (codditt, db_coddb) VALUES ('DEMO', 'VERN-DB'); " & _
+      "UPDATE artico SET ar_coddb = 'VERN-DB', ar_forn = 501 WHERE ar_codart IN ('VERN01', 'TUBO01'); INSERT INTO distbas (codditt, db_coddb) VALUES ('DEMO', 'VERN-DB'); " & _
       "INSERT INTO cicli (codditt, dd_coddb, dd_riga, dd_fase, dd_terzista, dd_codcent, dd_tempese) VALUES " & _
       "('DEMO', 'VERN-DB', 1, 10, 'S', 40, 1), ('DEMO', 'VERN-DB', 2, 20, 'S', 30, 1), ('DEMO', 'VERN-DB', 3, 30, 'N', 10, 1)")
     Dim e As BNDBDIBA.CLEDBDIBA = Finestra.Entita()
@@ -92,7 +94,7 @@ Public Class TaglieTests
       Dim strFile As String = ""
       e.ControlliDB(100 + n, strFile)
       Dim righe As String() = IO.File.ReadAllLines(strFile).Skip(2).ToArray()
-      Assert.Contains(righe, Function(r) r.StartsWith(aAttesi(n)(0)))
+      Assert.Single(righe, Function(r) r.StartsWith(aAttesi(n)(0)))
       Assert.DoesNotContain(righe, Function(r) r.StartsWith(aAttesi(n)(1)))
     Next
   End Sub

@@ -261,10 +261,10 @@ Partial Public Class CLEDBDIBA
       "select c.dd_coddb, c.dd_riga, c.dd_fase, c.dd_codcent from cicli c join tabcent t on t.codditt=c.codditt and t.tb_codcent=c.dd_codcent where c.codditt=@ditta " & _
       "and ((c.dd_terzista in ('N','I') and t.tb_tipocent='E') or (c.dd_terzista in ('S','E') and t.tb_tipocent='I'))",
     "Presenza di fasi svolte da centri esterni diversi da quello associato al fornitore abituale dell'articolo|" & _
-      "select c.dd_coddb, c.dd_riga, c.dd_fase, c.dd_codcent from cicli c join tabcent t on t.codditt=c.codditt and t.tb_codcent=c.dd_codcent " & _
+      "select distinct c.dd_coddb, c.dd_riga, c.dd_fase, c.dd_codcent from cicli c join tabcent t on t.codditt=c.codditt and t.tb_codcent=c.dd_codcent " & _
       "join artico a on a.codditt=c.codditt and coalesce(nullif(a.ar_coddb,''), a.ar_codart)=c.dd_coddb where c.codditt=@ditta and t.tb_tipocent='E' and a.ar_forn<>0 and t.tb_codforn<>a.ar_forn",
     "Presenza di fasi interne quando il fornitore abituale dell'articolo è associato a centri esterni|" & _
-      "select c.dd_coddb, c.dd_riga, c.dd_fase, c.dd_codcent from cicli c join tabcent t on t.codditt=c.codditt and t.tb_codcent=c.dd_codcent " & _
+      "select distinct c.dd_coddb, c.dd_riga, c.dd_fase, c.dd_codcent from cicli c join tabcent t on t.codditt=c.codditt and t.tb_codcent=c.dd_codcent " & _
       "join artico a on a.codditt=c.codditt and coalesce(nullif(a.ar_coddb,''), a.ar_codart)=c.dd_coddb where c.codditt=@ditta and t.tb_tipocent='I' and a.ar_forn<>0 and exists " & _
       "(select 1 from tabcent e where e.codditt=a.codditt and e.tb_codforn=a.ar_forn and e.tb_tipocent='E')",
     "Lavorazioni interne associate a centri di lavoro senza costo orario macchina/manodopera|" & _

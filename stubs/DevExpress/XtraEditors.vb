@@ -46,11 +46,13 @@ Namespace DevExpress.XtraEditors.Repository
     Public Owner As TextBox
     Public ReadOnly Buttons As New Controls.EditorButtonCollection
     Public DisplayFormat As String = ""
+    Private nMaxLength As Integer
     Public Property MaxLength As Integer
       Get
-        Return If(Owner Is Nothing, 0, Owner.MaxLength)
+        Return nMaxLength
       End Get
       Set(ByVal value As Integer)
+        nMaxLength = value
         If Owner IsNot Nothing Then Owner.MaxLength = If(value <= 0, 32767, value)
       End Set
     End Property

@@ -222,6 +222,7 @@ Namespace DevExpress.XtraGrid.Columns
           Dim r As RepositoryItemTextEdit = DirectCast(oEdit, RepositoryItemTextEdit)
           c.DefaultCellStyle.Format = r.DisplayFormat
           If r.Appearance.TextOptions.HAlignment = HorzAlignment.Far Then c.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+          If r.MaxLength > 0 Then DirectCast(c.CellTemplate, DataGridViewTextBoxCell).MaxInputLength = r.MaxLength
         End If
       End If
       c.Name = Name
@@ -280,6 +281,8 @@ Namespace DevExpress.XtraGrid.Columns
       Dim cb As ComboBox = TryCast(DataGridView.EditingControl, ComboBox)
       Dim r As DataRow = RigaLista(ValueMember, GetValue(rowIndex))
       If cb IsNot Nothing Then cb.SelectedIndex = If(r Is Nothing, -1, cb.FindStringExact(r(DisplayMember).ToString()))
+      ' Under Mono a bound list goes back to its first item after the first -1; the second leaves it empty.
+      If cb IsNot Nothing AndAlso r Is Nothing Then cb.SelectedIndex = -1
     End Sub
 
     Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, _

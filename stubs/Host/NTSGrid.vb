@@ -52,7 +52,7 @@ Public Class NTSGridColumn
                       ByVal dMin As Decimal, ByVal dMax As Decimal)
     Caption = strCaption
     NTSRepositoryItemText = New NTSRepositoryItemText With {.DisplayFormat = strFormat, .bNumerico = bNum, .dMin = dMin, .dMax = dMax}
-    NTSRepositoryItemText.MaxLength = nLen
+    NTSRepositoryItemText.MaxLength = If(bNum, 0, nLen)
     If bNum Then NTSRepositoryItemText.Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Far
     ColumnEdit = NTSRepositoryItemText
   End Sub
