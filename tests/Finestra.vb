@@ -143,6 +143,17 @@ Public Class Finestra
     Application.DoEvents()
   End Sub
 
+  ' The check cell of the focused row in a column of a grid ticked with the space bar.
+  Public Sub Spunta(ByVal v As NTSGridView, ByVal strColonna As String)
+    Dim g As DataGridView = v.GridControl.Grid
+    g.Focus()
+    v.FocusedColumn = v.Columns(strColonna)
+    For Each strMetodo As String In {"OnKeyDown", "OnKeyUp"}
+      GetType(Control).GetMethod(strMetodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New KeyEventArgs(Keys.Space)})
+    Next
+    Application.DoEvents()
+  End Sub
+
   ' A click on a node of the tree: selected, then the click.
   Public Sub Clic(ByVal n As TreeNode)
     Form.trDiba.SelectedNode = n

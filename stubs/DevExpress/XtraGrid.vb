@@ -215,7 +215,7 @@ Namespace DevExpress.XtraGrid.Columns
         c = cc
       ElseIf TypeOf oEdit Is RepositoryItemCheckEdit Then
         Dim r As RepositoryItemCheckEdit = DirectCast(oEdit, RepositoryItemCheckEdit)
-        c = New DataGridViewCheckBoxColumn With {.TrueValue = r.ValueChecked, .FalseValue = r.ValueUnchecked}
+        c = New DataGridViewCheckBoxColumn With {.CellTemplate = New CellaCheck, .TrueValue = r.ValueChecked, .FalseValue = r.ValueUnchecked}
       Else
         c = New DataGridViewTextBoxColumn With {.CellTemplate = New CellaTesto}
         If TypeOf oEdit Is RepositoryItemTextEdit Then
@@ -252,8 +252,30 @@ Namespace DevExpress.XtraGrid.Columns
     End Function
   End Class
 
+  ' A check cell over the column's checked and unchecked values: ticked when the row holds the
+  ' checked value, it hands back the value of the state chosen.
+  Public Class CellaCheck
+    Inherits DataGridViewCheckBoxCell
+    Protected Overrides Function GetValue(ByVal rowIndex As Integer) As Object
+      Return Equals(MyBase.GetValue(rowIndex), TrueValue)
+    End Function
+
+    Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, _
+                                                  ByVal formattedValueTypeConverter As System.ComponentModel.TypeConverter, _
+                                                  ByVal valueTypeConverter As System.ComponentModel.TypeConverter) As Object
+      Return If(CBool(formattedValue), TrueValue, FalseValue)
+    End Function
+
+    ' A cancelled edit shows the row's value again.
+    Public Overrides Sub DetachEditingControl()
+      EditingCellValueChanged = False
+      MyBase.DetachEditingControl()
+    End Sub
+  End Class
+
   ' A combo cell shows the text of its value's item, opens its editor on that item and hands back
-  ' the value of the item whose text was chosen (no value for an empty text).
+  ' the value of the item whose text was chosen; closed without a pick, it keeps its value and
+  ' leaves the row unchanged.
   Public Class CellaCombo
     Inherits DataGridViewComboBoxCell
 
@@ -290,8 +312,12 @@ Namespace DevExpress.XtraGrid.Columns
                                                   ByVal valueTypeConverter As System.ComponentModel.TypeConverter) As Object
       Dim r As DataRow = RigaLista(DisplayMember, formattedValue)
       If r IsNot Nothing Then Return r(ValueMember)
-      If formattedValue Is Nothing OrElse formattedValue.ToString() = "" Then Return DBNull.Value
+      If formattedValue Is Nothing OrElse formattedValue.ToString() = "" Then Return GetValue(RowIndex)
       Return MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter)
+    End Function
+
+    Protected Overrides Function SetValue(ByVal rowIndex As Integer, ByVal value As Object) As Boolean
+      Return Equals(GetValue(rowIndex), value) OrElse MyBase.SetValue(rowIndex, value)
     End Function
   End Class
 

@@ -308,10 +308,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
     Protected Overridable Sub OnBeforeLeaveRow(ByVal e As Base.RowAllowEventArgs)
     End Sub
 
-    ' Leaving a changed row asks BeforeLeaveRow while it is still the current row; a refusal keeps
-    ' the focus on it, also when the grid tries the same move again at once.
+    ' Leaving a changed row asks BeforeLeaveRow while it is still the current row, its open editor
+    ' written first (a move by key comes before the grid writes it); a refusal keeps the focus on
+    ' it, also when the grid tries the same move again at once.
     Protected Friend Function LasciaRiga(ByVal nRow As Integer) As Boolean
-      If bRifiutata Then Return False
+      If bRifiutata OrElse Not PostEditor() Then Return False
       Dim dr As DataRow = GetDataRow(nRow)
       If dr Is Nothing OrElse Not (dr.RowState = DataRowState.Added OrElse dr.RowState = DataRowState.Modified OrElse dr.HasVersion(DataRowVersion.Proposed)) Then Return True
       Dim a As New Base.RowAllowEventArgs(nRow, True)

@@ -123,6 +123,7 @@ Public Class NTSGridView
   Public Enabled As Boolean = True
   Public NTSMenuContext As NTSBarSubItem
   Private oList As NTSListCmb
+  Private bErroreMostrato As Boolean
 
   Public Event NTSBeforeRowUpdate(ByVal sender As Object, ByVal e As RowAllowEventArgs)
   Public Event NTSFocusedRowChanged(ByVal sender As Object, ByVal e As FocusedRowChangedEventArgs)
@@ -256,11 +257,15 @@ Public Class NTSGridView
     MyBase.OnValidatingEditor(e)
   End Sub
 
-  ' A value the row refuses (a check of the entity) is shown and the cell stays in edit.
+  ' A value the row refuses (a check of the entity) is shown once a user action, also when the
+  ' window commits the editor again, and the cell stays in edit.
   Private Sub Grid_DataError(ByVal sender As Object, ByVal e As DataGridViewDataErrorEventArgs)
     e.ThrowException = False
     e.Cancel = True
+    If bErroreMostrato Then Return
+    bErroreMostrato = True
     App.MsgBoxErr(If(e.Exception.InnerException, e.Exception).Message)
+    GridControl.Grid.BeginInvoke(New Action(Sub() bErroreMostrato = False))
   End Sub
 
   ' A cell left without editing: NTSCellLeave may still change the value it keeps.
