@@ -127,7 +127,8 @@ Namespace DevExpress.XtraGrid.Columns
     ' The DataGridView column that shows this column.
     Public GridColumn As DataGridViewColumn
     Private strCaption As String = ""
-    Private bVisible As Boolean = True
+    ' Hidden until the designer or the program shows it, as in the control suite.
+    Private bVisible As Boolean
     Private bEnabled As Boolean = True
     Private nVisibleIndex As Integer = -1
     Private nWidth As Integer = 75
@@ -237,7 +238,7 @@ Namespace DevExpress.XtraGrid.Columns
   End Class
 
   ' A text cell whose typed value passes through the view's ValidatingEditor, which may change or
-  ' refuse it, before it is converted for the row.
+  ' refuse it, before it is converted for the row; a value equal to the row's leaves it unchanged.
   Public Class CellaTesto
     Inherits DataGridViewTextBoxCell
     Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, _
@@ -249,6 +250,10 @@ Namespace DevExpress.XtraGrid.Columns
       If Not v.Valid Then Throw New FormatException(v.ErrorText)
       If v.Value Is Nothing OrElse IsDBNull(v.Value) OrElse (v.Value.ToString() = "" AndAlso ValueType IsNot GetType(String)) Then Return DBNull.Value
       Return MyBase.ParseFormattedValue(v.Value.ToString(), cellStyle, formattedValueTypeConverter, valueTypeConverter)
+    End Function
+
+    Protected Overrides Function SetValue(ByVal rowIndex As Integer, ByVal value As Object) As Boolean
+      Return Equals(GetValue(rowIndex), value) OrElse MyBase.SetValue(rowIndex, value)
     End Function
   End Class
 
@@ -275,9 +280,11 @@ Namespace DevExpress.XtraGrid.Columns
 
   ' A combo cell shows the text of its value's item, opens its editor on that item and hands back
   ' the value of the item whose text was chosen; closed without a pick, it keeps its value and
-  ' leaves the row unchanged.
+  ' leaves the row unchanged. Its editor lists the column's list of the moment (under Mono a new
+  ' list of the column reaches only its cell template), the cell shows its value by its own.
   Public Class CellaCombo
     Inherits DataGridViewComboBoxCell
+    Private oListaCella As Object
 
     ' The row of the list whose column strCol holds the value; Nothing when none does.
     Private Function RigaLista(ByVal strCol As String, ByVal oValue As Object) As DataRow
@@ -299,6 +306,8 @@ Namespace DevExpress.XtraGrid.Columns
     End Function
 
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
+      oListaCella = DataSource
+      DataSource = DirectCast(OwningColumn, DataGridViewComboBoxColumn).DataSource
       MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
       Dim cb As ComboBox = TryCast(DataGridView.EditingControl, ComboBox)
       Dim r As DataRow = RigaLista(ValueMember, GetValue(rowIndex))
@@ -319,6 +328,11 @@ Namespace DevExpress.XtraGrid.Columns
     Protected Overrides Function SetValue(ByVal rowIndex As Integer, ByVal value As Object) As Boolean
       Return Equals(GetValue(rowIndex), value) OrElse MyBase.SetValue(rowIndex, value)
     End Function
+
+    Public Overrides Sub DetachEditingControl()
+      MyBase.DetachEditingControl()
+      DataSource = oListaCella
+    End Sub
   End Class
 
   Public Class GridColumnCollection
