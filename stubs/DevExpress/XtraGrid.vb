@@ -238,7 +238,8 @@ Namespace DevExpress.XtraGrid.Columns
   End Class
 
   ' A text cell whose typed value passes through the view's ValidatingEditor, which may change or
-  ' refuse it, before it is converted for the row; a value equal to the row's leaves it unchanged.
+  ' refuse it, before it is converted for the row (an empty text stays empty in a string field: under
+  ' Mono a bound cell's ValueType stays Object); a value equal to the row's leaves it unchanged.
   Public Class CellaTesto
     Inherits DataGridViewTextBoxCell
     Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, _
@@ -248,7 +249,10 @@ Namespace DevExpress.XtraGrid.Columns
       Dim col As GridColumn = TryCast(OwningColumn.Tag, GridColumn)
       If col IsNot Nothing AndAlso col.View IsNot Nothing Then col.View.OnValidatingEditor(v)
       If Not v.Valid Then Throw New FormatException(v.ErrorText)
-      If v.Value Is Nothing OrElse IsDBNull(v.Value) OrElse (v.Value.ToString() = "" AndAlso ValueType IsNot GetType(String)) Then Return DBNull.Value
+      Dim drv As DataRowView = TryCast(OwningRow.DataBoundItem, DataRowView)
+      Dim t As Type = If(drv Is Nothing, ValueType, drv.Row.Table.Columns(OwningColumn.DataPropertyName).DataType)
+      If v.Value Is Nothing OrElse IsDBNull(v.Value) OrElse (v.Value.ToString() = "" AndAlso t IsNot GetType(String)) Then Return DBNull.Value
+      If v.Value.ToString() = "" Then Return ""
       Return MyBase.ParseFormattedValue(v.Value.ToString(), cellStyle, formattedValueTypeConverter, valueTypeConverter)
     End Function
 
