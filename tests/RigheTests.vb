@@ -93,6 +93,8 @@ Public Class RigheTests
       f.ScriviCella(f.Form.grvCicli, "dd_codlavo", "1")
       f.ScriviCella(f.Form.grvCicli, "dd_codcent", "10")
       Assert.Equal("Reparto taglio", f.Form.grvCicli.GetFocusedRowCellValue("xx_codcent"))
+      f.ScriviCella(f.Form.grvCicli, "dd_commeca", "1002")
+      Assert.Equal("Biciclette personalizzate Bianchi", f.Form.grvCicli.GetFocusedRowCellValue("xx_commeca"))
       f.ScriviCella(f.Form.grvCicli, "xx_tattrez", "0130")
       f.Tasto(Keys.Shift Or Keys.F9)
       Assert.Equal(1, f.Conta("cicli WHERE dd_coddb = 'BICI001' AND dd_fase = 30 AND dd_codcent = 10 AND dd_tempatt = 1.5"))

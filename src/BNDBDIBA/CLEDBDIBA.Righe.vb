@@ -14,7 +14,7 @@ Partial Public Class CLEDBDIBA
     "dd_fase|artfasi|af_fase|af_descr xx_fase|dd_coddb", "dd_codlavo|tablavo|tb_codlavo|tb_deslavo xx_codlavo|",
     "dd_codterz|anagra|an_conto|an_descr1 xx_codterz|", "dd_codcent|tabcent|tb_codcent|tb_descent xx_codcent|",
     "dd_magcent|tabmaga|tb_codmaga|tb_desmaga xx_magcent|", "dd_magtran|tabmaga|tb_codmaga|tb_desmaga xx_magtran|",
-    "dd_coclie|anagra|an_conto|an_descr1 xx_ddcoclie|", "dd_commeca|commess|co_comme|co_descr1 xx_ddcommeca|",
+    "dd_coclie|anagra|an_conto|an_descr1 xx_ddcoclie|", "dd_commeca|commess|co_comme|co_descr1 xx_commeca|",
     "dd_fvallegame|tabform|tb_codform|tb_desform xx_ddfvallegame|", "dd_fdesnote|tabform|tb_codform|tb_desform xx_fdesnote|",
     "dd_ftempatt|tabform|tb_codform|tb_desform xx_ftempatt|", "dd_ftempese|tabform|tb_codform|tb_desform xx_ftempese|"}
 
