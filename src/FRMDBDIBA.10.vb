@@ -283,8 +283,8 @@ Partial Public Class FRMDBDIBA
                     Exit Sub
                 End If
                 dt = dsMovdis.Tables("MOVDIS").Clone
-                ' dcMovdis.Position is used as the row index in the MOVDIS table.
-                dt.ImportRow(dsMovdis.Tables("MOVDIS").Rows(dcMovdis.Position))
+                ' The copy is taken from the row the binding source shows at its position.
+                dt.ImportRow(CType(dcMovdis.Current, DataRowView).Row)
                 ' The component code and row number come from the copy, since they are needed
                 ' after the grid row is gone.
                 coddb = NTSCStr(dt.Rows(0).Item("md_codfigli"))
@@ -311,8 +311,8 @@ Partial Public Class FRMDBDIBA
                     Exit Sub
                 End If
                 dt = dsCicli.Tables("CICLI").Clone
-                dt.ImportRow(dsCicli.Tables("CICLI").Rows(dcCicli.Position))
-                If grvCicli.NTSDeleteRigaCorrente(dcCicli, True) = False Then Exit Sub
+                dt.ImportRow(CType(dcCicli.Current, DataRowView).Row)
+                If grvCicli.NTSDeleteRigaCorrente(dcCicli, True, dr) = False Then Exit Sub
                 oCleDiba.CicliBeforeDelete(dr, dt)
                 ' Cycle deletions are also written at once. They do not change tree keys, so only
                 ' a refresh follows.

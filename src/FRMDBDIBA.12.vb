@@ -108,8 +108,10 @@ Partial Public Class FRMDBDIBA
                 tlbOrdFase.Checked = False
                 If pnDiba.Visible Then
                     ' Saves the current component row before the grid is rebuilt in the new order,
-                    ' so edits are not dropped. The event args are passed as Nothing.
-                    grvMovdis_NTSBeforeRowUpdate(Me, Nothing)
+                    ' so edits are not dropped. When the save fails, the grid is not rebuilt.
+                    Dim eRiga As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(grvMovdis.FocusedRowHandle, True)
+                    grvMovdis_NTSBeforeRowUpdate(Me, eRiga)
+                    If Not eRiga.Allow Then Exit Sub
                     ' Order code read by oCleDiba. It must match the value saved below.
                     oCleDiba.strOrder = "R"
                     ' Needs a selected tree node whenever the panel is visible.
@@ -132,7 +134,9 @@ Partial Public Class FRMDBDIBA
                 tlbOrdData.Checked = False
                 tlbOrdFase.Checked = False
                 If pnDiba.Visible Then
-                    grvMovdis_NTSBeforeRowUpdate(Me, Nothing)
+                    Dim eRiga As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(grvMovdis.FocusedRowHandle, True)
+                    grvMovdis_NTSBeforeRowUpdate(Me, eRiga)
+                    If Not eRiga.Allow Then Exit Sub
                     ' Same sequence as the row order, with code "T".
                     oCleDiba.strOrder = "T"
                     EspandiRamo(trDiba.SelectedNode, trDiba.SelectedNode.Level)
@@ -153,7 +157,9 @@ Partial Public Class FRMDBDIBA
                 tlbOrdData.Checked = False
                 tlbOrdFase.Checked = False
                 If pnDiba.Visible Then
-                    grvMovdis_NTSBeforeRowUpdate(Me, Nothing)
+                    Dim eRiga As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(grvMovdis.FocusedRowHandle, True)
+                    grvMovdis_NTSBeforeRowUpdate(Me, eRiga)
+                    If Not eRiga.Allow Then Exit Sub
                     ' Same sequence as the row order, with code "A".
                     oCleDiba.strOrder = "A"
                     EspandiRamo(trDiba.SelectedNode, trDiba.SelectedNode.Level)
@@ -175,7 +181,9 @@ Partial Public Class FRMDBDIBA
                 tlbOrdFase.Checked = False
                 
                 If pnDiba.Visible Then
-                    grvMovdis_NTSBeforeRowUpdate(Me, Nothing)
+                    Dim eRiga As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(grvMovdis.FocusedRowHandle, True)
+                    grvMovdis_NTSBeforeRowUpdate(Me, eRiga)
+                    If Not eRiga.Allow Then Exit Sub
                     ' Same sequence as the row order, with code "D".
                     oCleDiba.strOrder = "D"
                     EspandiRamo(trDiba.SelectedNode, trDiba.SelectedNode.Level)
@@ -196,7 +204,9 @@ Partial Public Class FRMDBDIBA
                 tlbOrdData.Checked = False
                 tlbOrdRiga.Checked = False
                 If pnDiba.Visible Then
-                    grvMovdis_NTSBeforeRowUpdate(Me, Nothing)
+                    Dim eRiga As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(grvMovdis.FocusedRowHandle, True)
+                    grvMovdis_NTSBeforeRowUpdate(Me, eRiga)
+                    If Not eRiga.Allow Then Exit Sub
                     ' Same sequence as the row order, with code "F".
                     oCleDiba.strOrder = "F"
                     EspandiRamo(trDiba.SelectedNode, trDiba.SelectedNode.Level)

@@ -95,6 +95,7 @@ Partial Public Class FRMDBDIBA
                         frmZoom.Text = "NOTE ARTICOLO"
                         frmZoom.cmdOk.Focus()
                         frmZoom.ShowDialog()
+                        frmZoom.Dispose()
                 End Select
             Next
 
@@ -326,6 +327,8 @@ Partial Public Class FRMDBDIBA
         Catch ex As Exception
             Dim strErr As String
             strErr = GestError(ex, Me, , oApp.InfoError, oApp.ErrorLogFile, True)
+        Finally
+            If Not frmCodice Is Nothing Then frmCodice.Dispose()
         End Try
     End Function
 

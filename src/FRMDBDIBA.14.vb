@@ -265,24 +265,24 @@ Partial Public Class FRMDBDIBA
                     oCleDiba.strKeyNodePFSL = Mid(oCleDiba.strKeyNodePFSL, 2)
                     If oCleDiba.NeutroPFSL(oCleDiba.strKeyNodePFSL) Then
                         GctlSetVisEnab(dd_fvallegame, False)
-                        GctlSetVisEnab(xx_fdesnote, False)
+                        GctlSetVisEnab(dd_fdesnote, False)
                         GctlSetVisEnab(dd_ftempatt, False)
                         GctlSetVisEnab(dd_ftempese, False)
                     Else
                         dd_fvallegame.Enabled = False
-                        xx_fdesnote.Enabled = False
+                        dd_fdesnote.Enabled = False
                         dd_ftempatt.Enabled = False
                         dd_ftempese.Enabled = False
                     End If
                 Else
                     If oCleDiba.NeutroPFSL(oCleDiba.strKeyNodePFSL) Then
                         GctlSetVisEnab(dd_fvallegame, False)
-                        GctlSetVisEnab(xx_fdesnote, False)
+                        GctlSetVisEnab(dd_fdesnote, False)
                         GctlSetVisEnab(dd_ftempatt, False)
                         GctlSetVisEnab(dd_ftempese, False)
                     Else
                         dd_fvallegame.Enabled = False
-                        xx_fdesnote.Enabled = False
+                        dd_fdesnote.Enabled = False
                         dd_ftempatt.Enabled = False
                         dd_ftempese.Enabled = False
                     End If
@@ -537,7 +537,7 @@ Partial Public Class FRMDBDIBA
             ' Compares this node's key segment with segment 1 of strKeyCanc. The node to remove is
             ' named as this node's name plus a CR plus segment 0 of strKeyCanc.
             If (oCleDiba.EstraiDaNome(oCleDiba.EstraiDaKey(NodoPadre.Name, 0, True), 1) = oCleDiba.EstraiDaNome(oCleDiba.EstraiDaKey(strKeyCanc, 1, True), 1)) Then
-                trDiba.Nodes.RemoveByKey(NTSCStr(trDiba.Nodes(NodoPadre.Name & Chr(13) & oCleDiba.EstraiDaKey(strKeyCanc, 0, True))))
+                NodoPadre.Nodes.RemoveByKey(NodoPadre.Name & Chr(13) & oCleDiba.EstraiDaKey(strKeyCanc, 0, True))
             End If
             ' As in CancellaDB, only expanded branches are walked.
             If Not NodoPadre.IsExpanded Then Return False

@@ -121,7 +121,7 @@ Partial Public Class FRMDBDIBA
                 ' Resets the combo to the full unit table first, so a column other than the unit
                 ' column never keeps one item's restricted list.
                 CType(md_unmis.ColumnEdit, NTSRepositoryItemComboBox).DataSource = dttUm
-                If grvMovdis.FocusedColumn.Name = "md_unmis" AndAlso grvMovdis.GetFocusedRowCellValue(md_codfigli).ToString <> "" AndAlso NTSCStr(grvMovdis.GetFocusedRowCellValue(md_codfigli)).Trim <> "" Then
+                If grvMovdis.FocusedColumn.Name = "md_unmis" AndAlso NTSCStr(grvMovdis.GetFocusedRowCellValue(md_codfigli)) <> "" AndAlso NTSCStr(grvMovdis.GetFocusedRowCellValue(md_codfigli)).Trim <> "" Then
 
                     ' The list is hidden while its source is replaced and shown again once
                     ' positioned.
@@ -501,8 +501,8 @@ Partial Public Class FRMDBDIBA
             If strOut.Substring(3, 1) <> "," Then
                 nMM = NTSCInt(strOut.Substring(3, 2))
             Else
-                If IsNumeric(strOut.Substring(2, 2)) Then
-                    nMM = NTSCInt(strOut.Substring(2, 2))
+                If IsNumeric(strOut.Substring(4, 2)) Then
+                    nMM = NTSCInt(strOut.Substring(4, 2))
                 Else
                     GoTo __Error
                 End If

@@ -34,7 +34,7 @@ Partial Public Class FRMDBDIBA
                 GctlSetVisEnab(Me.tlbRecordSalva, False)
                 GctlSetVisEnab(Me.tlbRecordCancella, False)
                 GctlSetVisEnab(Me.tlbRecordRipristina, False)
-                GctlSetVisEnab(Me.ckDb_fantasma, False)
+                GctlSetVisEnab(Me.tlbRecordInserisci, False)
             End If
 
         Catch ex As Exception
@@ -358,14 +358,14 @@ Partial Public Class FRMDBDIBA
 
                     ' The state is read before saving, so the tree is only updated for rows that
                     ' were new before the save. Edits to existing rows leave the tree unchanged.
-                    If dsMovdis.Tables("MOVDIS").Rows(dcMovdis.Position).RowState = DataRowState.Added Then
+                    If CType(dcMovdis.Current, DataRowView).Row.RowState = DataRowState.Added Then
                         bNew = True
                     End If
 
                     If Not oCleDiba.MovdisSalva(False) Then Return False
 
                     If bNew = True Then
-                        drGe = Me.dsMovdis.Tables("MOVDIS").Rows(dcMovdis.Position)
+                        drGe = CType(dcMovdis.Current, DataRowView).Row
                         ' A node key is the parent key plus vbCr, then coddb, vbLf, row number,
                         ' vbTab and child code. For example, parent "A" and a row 10 of child "B"
                         ' give "A" & vbCr & "B" & vbLf & "10" & vbTab & "B". InserisciDB and

@@ -21,6 +21,11 @@ Public Class DistintaTests
       ' row 4 expired, row 6 for one customer only, row 7 for one job order only
       Assert.Equal(4, f.Form.grvMovdis.RowCount)
       Assert.Equal(2, f.Form.grvCicli.RowCount)
+      f.Form.grMovdis.Grid.Focus()
+      f.Form.grvMovdis.FocusedColumn = f.Form.grvMovdis.Columns("md_unmis")
+      f.RispondiCodice("PORTA01")
+      f.Tasto(Keys.F3)
+      Assert.Empty(f.App.Messaggi)
     End Using
   End Sub
 

@@ -113,6 +113,13 @@ Public Class RigheTests
       f.Form.tlbOrdRiga.PerformClick()
       Application.DoEvents()
       Assert.Equal("TELAIO01", f.Form.grvMovdis.GetRowCellValue(0, "md_codfigli"))
+      f.Form.grMovdis.Grid.Focus()
+      f.Tasto(Keys.Shift Or Keys.F2)
+      f.ScriviCella(f.Form.grvMovdis, "md_quant", "9")
+      f.Form.tlbOrdArt.PerformClick()
+      Application.DoEvents()
+      Assert.Single(f.App.Messaggi)
+      Assert.Equal(9D, CDec(f.Form.grvMovdis.GetFocusedRowCellValue("md_quant")))
     End Using
     Using f As New Finestra("APRI;PORTA01")
       f.Form.tlbOrdTipComp.PerformClick()
@@ -163,10 +170,10 @@ Public Class RigheTests
         Assert.True(f.Form.ValidaTempi("T", c(0), strOut), c(0))
         Assert.Equal(c(1), strOut)
       Next
-      For Each strIn As String In {"0175", "01:30"}
+      For Each strIn As String In {"0175", "01:30", "100,99"}
         Assert.False(f.Form.ValidaTempi("T", strIn, strOut), strIn)
       Next
-      Assert.Equal(2, f.App.Messaggi.Count)
+      Assert.Equal(3, f.App.Messaggi.Count)
     End Using
   End Sub
 

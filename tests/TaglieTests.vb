@@ -65,6 +65,10 @@ Public Class TaglieTests
       Assert.True(f.Form.md_formqta.Visible)
       Assert.False(f.Form.md_aggcp2.Visible)
     End Using
+    Finestra.RicaricaDati("UPDATE artico SET ar_codroot = 'PORTA00' WHERE ar_codart = 'PORTA01';")
+    Using f As New Finestra("APRI;PORTA01")
+      Assert.False(f.Form.dd_fdesnote.Enabled)
+    End Using
     Using f As New Finestra("APRI;MAGLIA01")
       Assert.False(f.Form.md_formqta.Visible)
       Assert.False(f.Form.md_tctipo.Visible)
