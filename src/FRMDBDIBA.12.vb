@@ -108,10 +108,11 @@ Partial Public Class FRMDBDIBA
                 tlbOrdFase.Checked = False
                 If pnDiba.Visible Then
                     ' Saves the current component row before the grid is rebuilt in the new order,
-                    ' so edits are not dropped. When the save fails, the grid is not rebuilt.
+                    ' so edits are not dropped. When the save fails, the item is unchecked and the grid is
+                    ' left as it is, so the order can be chosen again.
                     Dim eRiga As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(grvMovdis.FocusedRowHandle, True)
                     grvMovdis_NTSBeforeRowUpdate(Me, eRiga)
-                    If Not eRiga.Allow Then Exit Sub
+                    If Not eRiga.Allow Then tlbOrdRiga.Checked = False : Exit Sub
                     ' Order code read by oCleDiba. It must match the value saved below.
                     oCleDiba.strOrder = "R"
                     ' Needs a selected tree node whenever the panel is visible.
@@ -136,7 +137,7 @@ Partial Public Class FRMDBDIBA
                 If pnDiba.Visible Then
                     Dim eRiga As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(grvMovdis.FocusedRowHandle, True)
                     grvMovdis_NTSBeforeRowUpdate(Me, eRiga)
-                    If Not eRiga.Allow Then Exit Sub
+                    If Not eRiga.Allow Then tlbOrdTipComp.Checked = False : Exit Sub
                     ' Same sequence as the row order, with code "T".
                     oCleDiba.strOrder = "T"
                     EspandiRamo(trDiba.SelectedNode, trDiba.SelectedNode.Level)
@@ -159,7 +160,7 @@ Partial Public Class FRMDBDIBA
                 If pnDiba.Visible Then
                     Dim eRiga As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(grvMovdis.FocusedRowHandle, True)
                     grvMovdis_NTSBeforeRowUpdate(Me, eRiga)
-                    If Not eRiga.Allow Then Exit Sub
+                    If Not eRiga.Allow Then tlbOrdArt.Checked = False : Exit Sub
                     ' Same sequence as the row order, with code "A".
                     oCleDiba.strOrder = "A"
                     EspandiRamo(trDiba.SelectedNode, trDiba.SelectedNode.Level)
@@ -183,7 +184,7 @@ Partial Public Class FRMDBDIBA
                 If pnDiba.Visible Then
                     Dim eRiga As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(grvMovdis.FocusedRowHandle, True)
                     grvMovdis_NTSBeforeRowUpdate(Me, eRiga)
-                    If Not eRiga.Allow Then Exit Sub
+                    If Not eRiga.Allow Then tlbOrdData.Checked = False : Exit Sub
                     ' Same sequence as the row order, with code "D".
                     oCleDiba.strOrder = "D"
                     EspandiRamo(trDiba.SelectedNode, trDiba.SelectedNode.Level)
@@ -206,7 +207,7 @@ Partial Public Class FRMDBDIBA
                 If pnDiba.Visible Then
                     Dim eRiga As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(grvMovdis.FocusedRowHandle, True)
                     grvMovdis_NTSBeforeRowUpdate(Me, eRiga)
-                    If Not eRiga.Allow Then Exit Sub
+                    If Not eRiga.Allow Then tlbOrdFase.Checked = False : Exit Sub
                     ' Same sequence as the row order, with code "F".
                     oCleDiba.strOrder = "F"
                     EspandiRamo(trDiba.SelectedNode, trDiba.SelectedNode.Level)

@@ -120,6 +120,10 @@ Public Class RigheTests
       Application.DoEvents()
       Assert.Single(f.App.Messaggi)
       Assert.Equal(9D, CDec(f.Form.grvMovdis.GetFocusedRowCellValue("md_quant")))
+      f.ScriviCella(f.Form.grvMovdis, "md_codfigli", "zip01")
+      f.Form.tlbOrdArt.PerformClick()
+      Application.DoEvents()
+      Assert.Equal("RUOTA01", f.Form.grvMovdis.GetRowCellValue(0, "md_codfigli"))
     End Using
     Using f As New Finestra("APRI;PORTA01")
       f.Form.tlbOrdTipComp.PerformClick()
