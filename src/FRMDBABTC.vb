@@ -146,12 +146,12 @@ Public Class FRMDBABTC
 
         .AbtcApri(dsAbtc)
 
-        grvTaglie.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130600000000000801, "Abbinamento taglie"))
-        xx_destagp.SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000802, "Taglia padre"), 0, True)
-        mt_indtagf.SOLNONEXSetParamCMB(oMenu, oApp.Tr(Me, 130600000000000803, "Taglia componente"), dsAbtc.Tables("TAGLIEF"), "tb_destagl", "tb_indtagl")
-        grvColori.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130600000000000804, "Abbinamento colori"))
-        mc_colorp.SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000805, "Colore padre"), 10, False)
-        mc_colorf.SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000806, "Colore componente"), 10, False)
+        grvTaglie.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000801, "Abbinamento taglie"))
+        xx_destagp.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000802, "Taglia padre"), 0, True)
+        mt_indtagf.NTSSetParamCMB(oMenu, oApp.Tr(Me, 130600000000000803, "Taglia componente"), dsAbtc.Tables("TAGLIEF"), "tb_destagl", "tb_indtagl")
+        grvColori.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000804, "Abbinamento colori"))
+        mc_colorp.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000805, "Colore padre"), 10, False)
+        mc_colorf.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000806, "Colore componente"), 10, False)
 
         lbRiga.Text = oApp.Tr(Me, 130600000000000807, "Distinta base: |" & .strAbtcCoddb & "|   Riga: |" & NTSCStr(.dAbtcRiga) & "|" & vbCrLf & _
                                                      "Componente: |" & .strAbtcCodfigli & "|   Tipo legame: |" & .strAbtcTipoLegame & "|")

@@ -95,8 +95,8 @@ Public Class FRMDBCHMO
 
   Public Overrides Sub InitControls()
     Try
-      grvChiavi.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130600000000000602, "Chiavi di percorso"))
-      pk_chiave.SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000603, "Chiave di percorso"), 30, False)
+      grvChiavi.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000602, "Chiavi di percorso"))
+      pk_chiave.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000603, "Chiave di percorso"), 30, False)
 
       lbRiga.Text = DescrRiga()
 

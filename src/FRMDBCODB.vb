@@ -64,11 +64,11 @@ Public Class FRMDBCODB
 
   Public Overrides Sub InitControls()
     Try
-      edCodice.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130600000000000101, "Cod. Dist.Base"), CLN__STD.CodartMaxLen)
-      edCodice.SOLNONEXSetParamZoom("ZOOMARTICO")
-      edFilCodArtPad.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130600000000000102, "Filtro Art. Padre"), CLN__STD.CodartMaxLen)
-      edFilCodArtPad.SOLNONEXSetParamZoom("ZOOMARTICO")
-      ckGruppo.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130600000000000103, "Distinta di gruppo"), "S", "N")
+      edCodice.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000101, "Cod. Dist.Base"), CLN__STD.CodartMaxLen)
+      edCodice.NTSSetParamZoom("ZOOMARTICO")
+      edFilCodArtPad.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000102, "Filtro Art. Padre"), CLN__STD.CodartMaxLen)
+      edFilCodArtPad.NTSSetParamZoom("ZOOMARTICO")
+      ckGruppo.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000103, "Distinta di gruppo"), "S", "N")
 
       ' Opening takes the parent-article filter; creating takes the group flag instead.
       If oCleDiba.bDibaOpen Then

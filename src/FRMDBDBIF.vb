@@ -109,14 +109,14 @@ Public Class FRMDBDBIF
   Public Overrides Sub InitControls()
     Try
       ' Set-ups as the window's own filter fields have them.
-      edCodArtPad.SOLNONEXSetParamTabe(oMenu, oApp.Tr(Me, 130600000000000301, "Cod. Art. Pad"), 1, True)
+      edCodArtPad.NTSSetParamTabe(oMenu, oApp.Tr(Me, 130600000000000301, "Cod. Art. Pad"), 1, True)
       edCodArtPad.Properties.MaxLength = CLN__STD.CodartMaxLen
-      edDataValid.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130600000000000302, "Data Validità"), True)
-      edCodClienti.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130600000000000303, "Cod. Cliente"), "0", 9, 0, 999999999)
-      edCodClienti.SOLNONEXSetParamTabe(oMenu, oApp.Tr(Me, 130600000000000303, "Cod. Cliente"), 3)
-      edComm.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130600000000000304, "Commessa"), "0", 9, 0, 999999999)
-      edComm.SOLNONEXSetParamTabe(oMenu, oApp.Tr(Me, 130600000000000304, "Commessa"), 10)
-      edLotto.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130600000000000305, "Lotto"), "0", 9, 0, 999999999)
+      edDataValid.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000302, "Data Validità"), True)
+      edCodClienti.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000303, "Cod. Cliente"), "0", 9, 0, 999999999)
+      edCodClienti.NTSSetParamTabe(oMenu, oApp.Tr(Me, 130600000000000303, "Cod. Cliente"), 3)
+      edComm.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000304, "Commessa"), "0", 9, 0, 999999999)
+      edComm.NTSSetParamTabe(oMenu, oApp.Tr(Me, 130600000000000304, "Commessa"), 10)
+      edLotto.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000305, "Lotto"), "0", 9, 0, 999999999)
 
       Me.Text = oApp.Tr(Me, 130600000000000306, "IMPOSTA FILTRI") & " : '" & oCleDiba.strDbifCodDB & "'"
 

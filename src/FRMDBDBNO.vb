@@ -60,7 +60,7 @@ Public Class FRMDBDBNO
     Dim strInizio As String = ""
     Dim strNote As String = ""
     Try
-      edDtInVal.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130600000000000501, "Versione valida dal"), False)
+      edDtInVal.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000501, "Versione valida dal"), False)
 
       With oCleDiba
         Me.Text = oApp.Tr(Me, 130600000000000502, "NOTE VERSIONI") & " : '" & .strDbnoCodDB & "'"

@@ -44,7 +44,7 @@ Partial Public Class FRMDBDIBA
             Catch ex As Exception
             End Try
 
-            tlbMain.SOLNONEXSetToolTip()
+            tlbMain.NTSSetToolTip()
 
             'Definisce del datatable per la combo provenienza della griglia dei componenti (md_)
             'e lo carica con gli elementi previsti
@@ -109,95 +109,95 @@ Partial Public Class FRMDBDIBA
 
 
             With grvMovdis
-                .SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128787477378608705, "Materiali"))
+                .NTSSetParam(oMenu, oApp.Tr(Me, 128787477378608705, "Materiali"))
             End With
 
             'INIZIALIZZAZIONI DELLA GRIGLIA DEI COMPONENTI 
             With md_coddb
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477378765196, ""), CLN__STD.CodartMaxLen, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477378765196, ""), CLN__STD.CodartMaxLen, False)
             End With
 
             ' Row numbers take up to 15 digits with four decimals, in the range 0 to 9999999999.
             ' dd_riga uses the same settings.
             With md_riga
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477378921687, "Riga"),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477378921687, "Riga"),
                                 "#,##0.0000", 15, 0, 9999999999D)
             End With
 
             With md_codfigli
-                .SOLNONEXSetParamSTRTabe(oMenu, oApp.Tr(Me, 128787477379078178, "Cod. Art. Compon."), 1, False)
+                .NTSSetParamSTRTabe(oMenu, oApp.Tr(Me, 128787477379078178, "Cod. Art. Compon."), 1, False)
             End With
 
             With xx_codfigli
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477379234669, "Descr. Componente"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477379234669, "Descr. Componente"), 0, True)
             End With
 
             With md_unmis
                 ' Units are bound by tb_codumis for both members, so the code itself is what the
                 ' combo shows.
-                .SOLNONEXSetParamCMB(oMenu, oApp.Tr(Me, 128787477379391160, "U.M."), dttUm,
+                .NTSSetParamCMB(oMenu, oApp.Tr(Me, 128787477379391160, "U.M."), dttUm,
                                 "tb_codumis", "tb_codumis")
             End With
 
             ' Quantities may be negative, down to -999999999. With "#,##0.00000", a value of
             ' 1234.5 shows as 1,234.50000 under a culture that uses comma groups and dot decimals.
             With md_quant
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477379547651, "Quantità"),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477379547651, "Quantità"),
                                 "#,##0.00000", 9, -999999999, 999999999)
             End With
 
             With md_ump
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477379704142, "UMP"), 3, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477379704142, "UMP"), 3, False)
             End With
 
             With md_quantump
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477379860633, "Qta UMP"),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477379860633, "Qta UMP"),
                                 "#,##0.00000", 9, -999999999, 999999999)
             End With
 
             ' Scrap starts at 0, so unlike the quantity above it cannot be negative.
             With md_sfrido
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477380017124, "Sfrido qta"),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477380017124, "Sfrido qta"),
                                 "#,##0.00000", 9, 0, 999999999)
             End With
 
             ' The allowed range starts at 1, so a per-piece value of zero falls outside it.
             With md_perpz
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477380173615, "Per pz"),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477380173615, "Per pz"),
                                 "#,##0.00", 9, 1, 999999999)
             End With
 
             With md_formula
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477380330106, "Formula qta"),
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477380330106, "Formula qta"),
                                         50, True)
             End With
 
             With md_proven
-                .SOLNONEXSetParamCMB(oMenu, oApp.Tr(Me, 128787477380486597, "Proven."), dttLavotipo, "val", "cod")
+                .NTSSetParamCMB(oMenu, oApp.Tr(Me, 128787477380486597, "Proven."), dttLavotipo, "val", "cod")
             End With
 
             ' The range admits -1 as well as codes 0 to 9999. md_ultmaga uses the same bounds.
             With md_codmaga
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477380643088, "Cod. Mag."),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477380643088, "Cod. Mag."),
                                         "0", 4, -1, 9999)
             End With
             With xx_codmaga
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477380799579, "Des. Magaz."), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477380799579, "Des. Magaz."), 0, True)
             End With
 
             With md_ultmaga
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477380956070, "Cod. Magaz. Ulteriore"),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477380956070, "Cod. Magaz. Ulteriore"),
                                         "0", 4, -1, 9999)
             End With
             With xx_ultmaga
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477381112561, "Des. Magaz. Ulteriore"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477381112561, "Des. Magaz. Ulteriore"), 0, True)
             End With
 
             With md_ritardo
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477381269052, "Ritardo"), "0", 9, -999999999, 999999999)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477381269052, "Ritardo"), "0", 9, -999999999, 999999999)
             End With
             With md_faseiniz
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477381425543, "Fase iniz."), 2)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477381425543, "Fase iniz."), 2)
                 'Assegna associazione codice articolo con codice fase
                 .ArtiPerFase = md_coddb
             End With
@@ -206,458 +206,458 @@ Partial Public Class FRMDBDIBA
             'Definisce i filtri sul codice articolo figlio 
             'e sel codice articolo padre
             With md_filtart
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477381582034, "Solo art."), CLN__STD.CodartMaxLen, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477381582034, "Solo art."), CLN__STD.CodartMaxLen, False)
 
             End With
             With md_filtart2
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477381738525, "Solo art.*"), CLN__STD.CodartMaxLen, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477381738525, "Solo art.*"), CLN__STD.CodartMaxLen, False)
             End With
 
             With md_dtinval
-                .SOLNONEXSetParamDATA(oMenu, oApp.Tr(Me, 128787477381895016, "Data in.val."), False)
+                .NTSSetParamDATA(oMenu, oApp.Tr(Me, 128787477381895016, "Data in.val."), False)
             End With
 
             With md_dtfival
-                .SOLNONEXSetParamDATA(oMenu, oApp.Tr(Me, 128787477382051507, "Data fine val."), False)
+                .NTSSetParamDATA(oMenu, oApp.Tr(Me, 128787477382051507, "Data fine val."), False)
             End With
 
             With md_coclie
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477382207998, "C.Cliente"), 4)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477382207998, "C.Cliente"), 4)
             End With
 
             With xx_coclie
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477382364489, "Nome Cl."), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477382364489, "Nome Cl."), 0, True)
             End With
 
             With md_commeca
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477382520980, "Commessa"), 10)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477382520980, "Commessa"), 10)
             End With
 
             With xx_commeca
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477382677471, "Desc. Commessa"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477382677471, "Desc. Commessa"), 0, True)
             End With
 
 
             With md_lottoin
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477382833962, "Lotto in."), "0", 9, 0, 999999999)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477382833962, "Lotto in."), "0", 9, 0, 999999999)
             End With
 
             With md_lottofi
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477382990453, "Lotto fin."), "0", 9, 0, 999999999)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477382990453, "Lotto fin."), "0", 9, 0, 999999999)
             End With
 
             With md_perpian
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477383146944, "Coeffic. di Pianificazione"),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477383146944, "Coeffic. di Pianificazione"),
                                         "#,##0.00", 9, 0, 999999999)
             End With
 
             With md_perpian2
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477383303435, "Coeff. di Pianificazione 2"),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477383303435, "Coeff. di Pianificazione 2"),
                                         "#,##0.00", 9, 0, 999999999)
             End With
 
             With md_note
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477383459926, "Note"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477383459926, "Note"), 0, True)
             End With
 
             With md_tipofigl
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477383616417, "Tipo compon."),
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477383616417, "Tipo compon."),
                                         CLN__STD.CodartMaxLen, True)
             End With
 
             With md_sottopr
                 ' The checkbox stores the strings "S" and "N", not a Boolean. md_aggcp2 and
                 ' dd_aggcp2 follow the same rule.
-                .SOLNONEXSetParamCHK(oMenu, oApp.Tr(Me, 128787477383772908, "Sottopr."), "S", "N")
+                .NTSSetParamCHK(oMenu, oApp.Tr(Me, 128787477383772908, "Sottopr."), "S", "N")
             End With
 
             With md_interr
-                .SOLNONEXSetParamCMB(oMenu, oApp.Tr(Me, 128787477383929399, "Interr.albero"), dttSpeTipoCompon,
+                .NTSSetParamCMB(oMenu, oApp.Tr(Me, 128787477383929399, "Interr.albero"), dttSpeTipoCompon,
                                 "val", "cod")
             End With
 
             ' Each measure takes 11 digits and allows the range from -99999999999 to 99999999999,
             ' with four decimals.
             With md_misura1
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477384085890, "Misura 1"), "#,##0.0000", 11, -99999999999D, 99999999999D)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477384085890, "Misura 1"), "#,##0.0000", 11, -99999999999D, 99999999999D)
             End With
 
             With md_misura2
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477384242381, "Misura 2"), "#,##0.0000", 11, -99999999999D, 99999999999D)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477384242381, "Misura 2"), "#,##0.0000", 11, -99999999999D, 99999999999D)
             End With
 
             With md_misura3
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477384398872, "Misura 3"), "#,##0.0000", 11, -99999999999D, 99999999999D)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477384398872, "Misura 3"), "#,##0.0000", 11, -99999999999D, 99999999999D)
             End With
 
             With xx_desint
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477384555363, "Descr.interna"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477384555363, "Descr.interna"), 0, True)
             End With
 
             With md_fasefigli
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477384711854, "Fase compon."), 2)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477384711854, "Fase compon."), 2)
                 'Assegna associazione codice articolo con codice fase
                 .ArtiPerFase = md_codfigli
             End With
             With xx_fasefigli
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477384868345, "Descrizione fase componente"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477384868345, "Descrizione fase componente"), 0, True)
             End With
             With xx_faseiniz
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477385024836, "Descrizione fase iniziale"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477385024836, "Descrizione fase iniziale"), 0, True)
             End With
 
             'E' associata alla tabella delle funzioni tramite il codice della stessa
             With md_formqta
                 ' All formula and function code columns pass table 352, so they share one lookup
                 ' table and differ only in the column they fill.
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477385337818, "Cod. Form./Funz. per coeff. consumo"), 352)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477385337818, "Cod. Form./Funz. per coeff. consumo"), 352)
             End With
 
             With xx_formqta
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477385494309, "Descr. Form./Funz. per coeff. consumo"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477385494309, "Descr. Form./Funz. per coeff. consumo"), 0, True)
             End With
 
             'E' associata alla tabella delle funzioni tramite il codice della stessa
             With md_formmis1
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477385650800, "Cod. Form./Funz. per misura 1"), 352)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477385650800, "Cod. Form./Funz. per misura 1"), 352)
             End With
 
             With xx_formmis1
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477385807291, "Descr. Form./Funz. per misura 1"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477385807291, "Descr. Form./Funz. per misura 1"), 0, True)
             End With
 
             'E' associata alla tabella delle funzioni tramite il codice della stessa
             With md_formmis2
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477385963782, "Cod. Form./Funz. per misura 2"), 352)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477385963782, "Cod. Form./Funz. per misura 2"), 352)
             End With
 
             With xx_formmis2
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477386120273, "Descr. Form./Funz. per misura 2"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477386120273, "Descr. Form./Funz. per misura 2"), 0, True)
             End With
 
             'E' associata alla tabella delle funzioni tramite il codice della stessa
             With md_formmis3
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477386276764, "Cod. Form./Funz. per misura 3"), 352)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477386276764, "Cod. Form./Funz. per misura 3"), 352)
             End With
 
             With xx_formmis3
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477386433255, "Descr. Form./Funz. per misura 3"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477386433255, "Descr. Form./Funz. per misura 3"), 0, True)
             End With
 
             'E' associata alla tabella delle funzioni tramite il codice della stessa
             With md_fvallegame
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477386589746, "Cod. Funz. prelievo compon."), 352)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477386589746, "Cod. Funz. prelievo compon."), 352)
             End With
 
             With xx_fvallegame
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477386746237, "Descr. Funz. prelievo compon."), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477386746237, "Descr. Funz. prelievo compon."), 0, True)
             End With
 
             'E' associata alla tabella delle funzioni tramite il codice della stessa
             With md_fistanza
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477386902728, "Cod. Form./Funz. istanza oggetto"), 352)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477386902728, "Cod. Form./Funz. istanza oggetto"), 352)
             End With
 
             With xx_fistanza
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477387059219, "Descr. Form./Funz. istanza oggetto"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477387059219, "Descr. Form./Funz. istanza oggetto"), 0, True)
             End With
 
             With md_fllapcp3
-                .SOLNONEXSetParamCHK(oMenu, oApp.Tr(Me, 128787477387215710, ""), "S", "N")
+                .NTSSetParamCHK(oMenu, oApp.Tr(Me, 128787477387215710, ""), "S", "N")
             End With
 
             With md_flconvccp3
-                .SOLNONEXSetParamCHK(oMenu, oApp.Tr(Me, 128787477387372201, ""), "S", "N")
+                .NTSSetParamCHK(oMenu, oApp.Tr(Me, 128787477387372201, ""), "S", "N")
             End With
 
             With md_flqtavcp3
-                .SOLNONEXSetParamCHK(oMenu, oApp.Tr(Me, 128787477387528692, ""), "S", "N")
+                .NTSSetParamCHK(oMenu, oApp.Tr(Me, 128787477387528692, ""), "S", "N")
             End With
 
             With md_flqtaccp3
-                .SOLNONEXSetParamCHK(oMenu, oApp.Tr(Me, 128787477387685183, ""), "S", "N")
+                .NTSSetParamCHK(oMenu, oApp.Tr(Me, 128787477387685183, ""), "S", "N")
             End With
 
             With xx_codalt
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477387841674, "Cod. altern."), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477387841674, "Cod. altern."), 0, True)
             End With
 
             'Definisce il campo Tipo Legame
             With md_tctipo
-                .SOLNONEXSetParamCMB(oMenu, oApp.Tr(Me, 128787477387998165, "Tipo legame T/C"),
+                .NTSSetParamCMB(oMenu, oApp.Tr(Me, 128787477387998165, "Tipo legame T/C"),
                                 dttReltip, "val", "cod")
             End With
 
             With md_tctaglia
-                .SOLNONEXSetParamCMB(oMenu, oApp.Tr(Me, 128787477379391161, "Taglia padre"),
+                .NTSSetParamCMB(oMenu, oApp.Tr(Me, 128787477379391161, "Taglia padre"),
                                 oCleDiba.dttTc, "tb_destagl", "tb_destagl")
             End With
             With md_tcindtagl
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477388311147, "Indice taglia padre"), "0", 4, 0, 9999)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477388311147, "Indice taglia padre"), "0", 4, 0, 9999)
             End With
             With md_tccodtap
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477388467638, "Scala taglie padre"), "0", 4, 0, 9999)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477388467638, "Scala taglie padre"), "0", 4, 0, 9999)
             End With
             With md_tccodtaf
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477388624129, "Scala taglie figlio"), "0", 4, 0, 9999)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477388624129, "Scala taglie figlio"), "0", 4, 0, 9999)
             End With
             With md_ultagg
                 ' The bounds are written day/month/year and go through IntSetDate before CDate.
                 ' Dates from 1900 through 2099 are accepted.
-                .SOLNONEXSetParamDATA(oMenu, oApp.Tr(Me, 128787477388780620, "Data ult. agg."),
+                .NTSSetParamDATA(oMenu, oApp.Tr(Me, 128787477388780620, "Data ult. agg."),
                     False, "X", CDate(IntSetDate("01/01/1900")), CDate(IntSetDate("31/12/2099")))
             End With
             With md_opnome
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477388937111, "Operatore ult. agg."), 20, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477388937111, "Operatore ult. agg."), 20, False)
             End With
             With md_aggcp2
-                .SOLNONEXSetParamCHK(oMenu, oApp.Tr(Me, 129648144553618598, "Agg. riga"), "S", "N")
+                .NTSSetParamCHK(oMenu, oApp.Tr(Me, 129648144553618598, "Agg. riga"), "S", "N")
             End With
             'INIZIALIZZAZIONI DELLA GRIGLIA DELLE FASI (dd_)**************************************
 
             With grvCicli
-                .SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128787477389250093, "Fasi di lavorazione"))
+                .NTSSetParam(oMenu, oApp.Tr(Me, 128787477389250093, "Fasi di lavorazione"))
             End With
 
             With dd_coddb
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477389406584, ""), CLN__STD.CodartMaxLen, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477389406584, ""), CLN__STD.CodartMaxLen, False)
             End With
 
             With dd_riga
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477389563075, "Riga"),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477389563075, "Riga"),
                                 "#,##0.0000", 15, 0, 9999999999D)
             End With
 
             ' Assegna associazione codice articolo con codice fase
             With dd_fase
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477389719566, "Fase"), 2)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477389719566, "Fase"), 2)
                 ' The phase in the phases grid is tied to the code in dd_coddb of the same grid.
                 .ArtiPerFase = dd_coddb
             End With
 
             With dd_codlavo
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477389876057, "Lav."), 190)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477389876057, "Lav."), 190)
             End With
 
             With xx_codlavo
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477390032548, "Descr.Lavor."), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477390032548, "Descr.Lavor."), 0, True)
             End With
 
             With dd_terzista
-                .SOLNONEXSetParamCMB(oMenu, oApp.Tr(Me, 128787477390189039, "Terzista"),
+                .NTSSetParamCMB(oMenu, oApp.Tr(Me, 128787477390189039, "Terzista"),
                                 dttLavopera, "val", "cod")
             End With
 
             With dd_codterz
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477390345530, "Cod.Terz."), 5)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477390345530, "Cod.Terz."), 5)
             End With
 
             With xx_codterz
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477390502021, "Nome Terz."), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477390502021, "Nome Terz."), 0, True)
             End With
 
             ' The cost format comes from TrovaFmtPrz(0) rather than a literal, so its decimals
             ' follow that helper. The upper bound is 999999999999.
             With dd_costopz
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477390658512, "Costo pz"),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477390658512, "Costo pz"),
                                 TrovaFmtPrz(0), 9, 0, 999999999999D)
             End With
 
             With dd_codcent
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477390815003, "Centro lav."), 98)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477390815003, "Centro lav."), 98)
             End With
 
             With xx_codcent
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477390971494, "Descr.Centro"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477390971494, "Descr.Centro"), 0, True)
             End With
 
             With xx_ttrans
                 ' This is the only one of the five time columns that uses "#,##0.0000", so 5.5
                 ' shows as 5.5000 here but 05.5000 in the four below.
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477391127985, "T.Trans."), "#,##0.0000", 15)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477391127985, "T.Trans."), "#,##0.0000", 15)
             End With
 
             With xx_tattrez
                 ' "#,#00.0000" forces at least two integer digits, so 5.5 shows as 05.5000.
                 ' dd_tempatt, with "#,##0.0000", shows 5.5000. No bounds are passed here, unlike
                 ' most numeric columns.
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477391284476, "T.Attrez."), "#,#00.0000", 15)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477391284476, "T.Attrez."), "#,#00.0000", 15)
             End With
 
             With xx_tesec
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477391440967, "T.Esec."), "#,#00.0000", 15)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477391440967, "T.Esec."), "#,#00.0000", 15)
             End With
 
             With xx_tattmo
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477391597458, "T.Att.M.o."), "#,#00.0000", 15)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477391597458, "T.Att.M.o."), "#,#00.0000", 15)
             End With
 
             With xx_tesecmo
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477391753949, "T.Esec.M.o."), "#,#00.0000", 15)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477391753949, "T.Esec.M.o."), "#,#00.0000", 15)
             End With
 
             With dd_relazsuc
-                .SOLNONEXSetParamCMB(oMenu, oApp.Tr(Me, 128787477391910440, "Rel.Succ"),
+                .NTSSetParamCMB(oMenu, oApp.Tr(Me, 128787477391910440, "Rel.Succ"),
                                 dttCicfasi, "val", "cod")
             End With
 
             With dd_filtart
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477392066931, "Solo Art."), CLN__STD.CodartMaxLen, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477392066931, "Solo Art."), CLN__STD.CodartMaxLen, False)
             End With
 
             With dd_filtart2
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477392223422, "Solo Art. *"), CLN__STD.CodartMaxLen, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477392223422, "Solo Art. *"), CLN__STD.CodartMaxLen, False)
             End With
 
             With dd_dtinval
-                .SOLNONEXSetParamDATA(oMenu, oApp.Tr(Me, 128787477392379913, "Data in.val"), False)
+                .NTSSetParamDATA(oMenu, oApp.Tr(Me, 128787477392379913, "Data in.val"), False)
             End With
 
             With dd_dtfival
-                .SOLNONEXSetParamDATA(oMenu, oApp.Tr(Me, 128787477392536404, "Data fin.Val."), False)
+                .NTSSetParamDATA(oMenu, oApp.Tr(Me, 128787477392536404, "Data fin.Val."), False)
             End With
 
             With dd_coclie
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477392692895, "Cliente"), 4)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477392692895, "Cliente"), 4)
             End With
 
             With xx_ddcoclie
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477392849386, "Nome Cliente"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477392849386, "Nome Cliente"), 0, True)
             End With
 
             With dd_commeca
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477393005877, "Commessa"), 10)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477393005877, "Commessa"), 10)
             End With
 
             With xx_ddcommeca
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787505613996040, "Desc. Commessa"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787505613996040, "Desc. Commessa"), 0, True)
             End With
 
             With dd_lottoin
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477393318859, "Lotto in."), "0", 9, 0, 999999999)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477393318859, "Lotto in."), "0", 9, 0, 999999999)
             End With
 
             With dd_lottofi
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477393475350, "Lotto fin."), "0", 9, 0, 999999999)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477393475350, "Lotto fin."), "0", 9, 0, 999999999)
             End With
 
             With dd_disegno
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477393631841, "Disegno/Programma"), 30, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477393631841, "Disegno/Programma"), 30, True)
             End With
 
             With dd_note
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477393788332, "Note"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477393788332, "Note"), 0, True)
             End With
 
             With dd_indfraz
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477393944823, "Ind. Fraz."),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477393944823, "Ind. Fraz."),
                                 "#,##0.00", 9, 0, 999999999)
             End With
 
             With dd_indsovr
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477394101314, "Ind. Sovrapp."),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477394101314, "Ind. Sovrapp."),
                                 "#,##0.00", 9, 0, 999999999)
             End With
 
             ' The upper bound of 32000 stays below the Int16 maximum of 32767.
             With dd_livrecu
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477394257805, "Liv.Recup."),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477394257805, "Liv.Recup."),
                                 "0", 5, 0, 32000)
             End With
 
             With dd_codrepa
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477394414296, ""), "0", 4, 0, 9999)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477394414296, ""), "0", 4, 0, 9999)
             End With
 
             With dd_temptra
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477394570787, "dd_temptra"),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477394570787, "dd_temptra"),
                             "#,##0.0000", 15)
             End With
 
             With dd_tempatt
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477394727278, "dd_tempatt"), "#,##0.0000", 15)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477394727278, "dd_tempatt"), "#,##0.0000", 15)
             End With
 
             With dd_tempese
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477394883769, "dd_tempese"), "#,##0.0000", 15)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477394883769, "dd_tempese"), "#,##0.0000", 15)
             End With
 
             With dd_tempattmo
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477395040260, "dd_tempattmo"), "#,##0.0000", 15)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477395040260, "dd_tempattmo"), "#,##0.0000", 15)
             End With
 
             With dd_tempesemo
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477395196751, "dd_tempesemo"),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477395196751, "dd_tempesemo"),
                                 "#,##0.0000", 15)
             End With
 
             ' The range starts at 1, so zero falls outside it, as with md_perpz.
             With dd_perqta
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477395353242, "Per qtà"),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477395353242, "Per qtà"),
                                                    "#,##0.00", 12, 1, 999999999999D)
             End With
 
             ' "00.00" has no group separator. 1234.5 shows as 1234.50 and 5 shows as 05.00.
             With xx_tattrezmin
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477395509733, "T.Attrez. in Min."),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477395509733, "T.Attrez. in Min."),
                                 "00.00", 9, 0, 999999999999D)
             End With
 
             With xx_tesecmin
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 128787477395666224, "T.Esec. in Min."),
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 128787477395666224, "T.Esec. in Min."),
                                 "00.00", 9, 0, 999999999999D)
             End With
 
             With xx_fase
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477395822715, "Descrizione fase"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477395822715, "Descrizione fase"), 0, True)
             End With
 
             With dd_magcent
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477395979206, "Cod.mag."), 200)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477395979206, "Cod.mag."), 200)
             End With
 
             With xx_magcent
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477396135697, "Descrizione magazzino"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477396135697, "Descrizione magazzino"), 0, True)
             End With
 
             With dd_magtran
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477396292188, "Cod.mag.ult."), 200)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477396292188, "Cod.mag.ult."), 200)
             End With
 
             With xx_magtran
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477396448679, "Descrizione magazzino ulteriore"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477396448679, "Descrizione magazzino ulteriore"), 0, True)
             End With
 
             With dd_fvallegame
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477396761661, "Cod. Funz. prelievo fase"), 352)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477396761661, "Cod. Funz. prelievo fase"), 352)
             End With
 
             With xx_ddfvallegame
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477396918152, "Descr. Funz. prelievo fase"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477396918152, "Descr. Funz. prelievo fase"), 0, True)
             End With
 
             With dd_fdesnote
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477397074643, "Cod. Form./Funz. determ. note"), 352)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477397074643, "Cod. Form./Funz. determ. note"), 352)
             End With
 
             With xx_fdesnote
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477397231134, "Descr. Form./Funz. determ. note"), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477397231134, "Descr. Form./Funz. determ. note"), 0, True)
             End With
 
             With dd_ftempatt
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477397387625, "Cod. Form./Funz. tempo attr."), 352)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477397387625, "Cod. Form./Funz. tempo attr."), 352)
             End With
 
             With xx_ftempatt
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477397544116, "Descr. Form./Funz. tempo attr."), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477397544116, "Descr. Form./Funz. tempo attr."), 0, True)
             End With
 
             With dd_ftempese
-                .SOLNONEXSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477397700607, "Cod. Form./Funz. tempo esec."), 352)
+                .NTSSetParamNUMTabe(oMenu, oApp.Tr(Me, 128787477397700607, "Cod. Form./Funz. tempo esec."), 352)
             End With
 
             With xx_ftempese
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 128787477397857098, "Descr. Form./Funz. tempo esec."), 0, True)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 128787477397857098, "Descr. Form./Funz. tempo esec."), 0, True)
             End With
 
             'INIZIALIZZAZIONI DELL'AREA MASTER DELL'ANAGRAFICA PADRE(md_)
@@ -665,28 +665,28 @@ Partial Public Class FRMDBDIBA
                 ' md_coddb was already set up above for the components grid, with an empty
                 ' caption. This call runs later, so what it sets is applied after the first call.
                 ' Keep this order if either call is changed.
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 129181208354882140, "Codice distinta base"), CLN__STD.CodartMaxLen, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 129181208354882140, "Codice distinta base"), CLN__STD.CodartMaxLen, False)
             End With
 
             ' The four cp3 flags below were set up as S/N checkboxes above. These string setups
             ' run later, so swapping the two blocks would change which configuration is applied
             ' last.
             With md_fllapcp3
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 129181208355409450, "md_fllapcp3"), 1, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 129181208355409450, "md_fllapcp3"), 1, False)
 
             End With
 
             With md_flconvccp3
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 129181208355419215, "md_flconvccp3"), 1, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 129181208355419215, "md_flconvccp3"), 1, False)
             End With
 
             With md_flqtavcp3
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 129181208355428980, "md_flqtavcp3"), 1, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 129181208355428980, "md_flqtavcp3"), 1, False)
 
             End With
 
             With md_flqtaccp3
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 129181208355438745, "md_flqtaccp3"), 1, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 129181208355438745, "md_flqtaccp3"), 1, False)
             End With
 
             'INIZIALIZZAZIONI DELLA GRIGLIA DEI CICLI DI LAVORAZIONE (CP2) (dd_)***********************
@@ -694,72 +694,72 @@ Partial Public Class FRMDBDIBA
             With dd_coddb
                 ' dd_coddb, and dd_codrepa below, are both set up a second time here. The later
                 ' call is the one applied after the first.
-                .SOLNONEXSetParamSTR(oMenu, oApp.Tr(Me, 129181208355624280, "dd_coddb"), CLN__STD.CodartMaxLen, False)
+                .NTSSetParamSTR(oMenu, oApp.Tr(Me, 129181208355624280, "dd_coddb"), CLN__STD.CodartMaxLen, False)
             End With
 
             With dd_codrepa
-                .SOLNONEXSetParamNUM(oMenu, oApp.Tr(Me, 129181208355936760, "Codice reparto"), "0", 4, 0, 9999)
+                .NTSSetParamNUM(oMenu, oApp.Tr(Me, 129181208355936760, "Codice reparto"), "0", 4, 0, 9999)
             End With
 
             With dd_aggcp2
-                .SOLNONEXSetParamCHK(oMenu, oApp.Tr(Me, 129648144909385485, "Agg. riga"), "S", "N")
+                .NTSSetParamCHK(oMenu, oApp.Tr(Me, 129648144909385485, "Agg. riga"), "S", "N")
             End With
 
             With ckDb_fantasma
                 ' The phantom and group checkboxes store "S" and "N" in the same way as the grid
                 ' check columns.
-                .SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128787477402395337, "Fantasma"), "S", "N")
+                .NTSSetParam(oMenu, oApp.Tr(Me, 128787477402395337, "Fantasma"), "S", "N")
             End With
 
             With edFilComm
-                .SOLNONEXSetParamTabe(oMenu, oApp.Tr(Me, 128787477402708319, "Commessa"), 10)
+                .NTSSetParamTabe(oMenu, oApp.Tr(Me, 128787477402708319, "Commessa"), 10)
             End With
 
             With edFilLotto
                 ' The lot filter uses the same bounds, 0 to 999999999, as the lot columns in both
                 ' grids.
-                .SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128787477402864810, "Lotto"), "0", 9, 0, 999999999)
+                .NTSSetParam(oMenu, oApp.Tr(Me, 128787477402864810, "Lotto"), "0", 9, 0, 999999999)
             End With
 
             With edFilDataValid
-                .SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128787477403021301, "Data Validità"), True)
+                .NTSSetParam(oMenu, oApp.Tr(Me, 128787477403021301, "Data Validità"), True)
             End With
 
             With edFilCodArtPad
-                .SOLNONEXSetParamTabe(oMenu, oApp.Tr(Me, 128787477403177792, "Cod. Art. Pad"), 1, True)
+                .NTSSetParamTabe(oMenu, oApp.Tr(Me, 128787477403177792, "Cod. Art. Pad"), 1, True)
             End With
 
             With edFilCodClienti
-                .SOLNONEXSetParamTabe(oMenu, oApp.Tr(Me, 128787477403334283, "Cod. Cliente"), 3)
+                .NTSSetParamTabe(oMenu, oApp.Tr(Me, 128787477403334283, "Cod. Cliente"), 3)
             End With
 
             With ckDb_gruppo
-                .SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128787477403803756, "Gruppo"), "S", "N")
+                .NTSSetParam(oMenu, oApp.Tr(Me, 128787477403803756, "Gruppo"), "S", "N")
             End With
 
             With edDb_fascialiv
                 ' The level band takes up to three digits, from 0 to 999.
-                .SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128787477404116738, "Fascia Livello:"), "0", 3, 0, 999)
+                .NTSSetParam(oMenu, oApp.Tr(Me, 128787477404116738, "Fascia Livello:"), "0", 3, 0, 999)
             End With
 
             With edDb_coddb
-                .SOLNONEXSetParam(oMenu, oApp.Tr(Me, 128787477404586211, "Cod. Dist.Base:"), CLN__STD.CodartMaxLen)
+                .NTSSetParam(oMenu, oApp.Tr(Me, 128787477404586211, "Cod. Dist.Base:"), CLN__STD.CodartMaxLen)
             End With
 
-            With edFilCodArtPad : .SOLNONEXSetParamZoom("") : End With
-            With edFilDataValid : .SOLNONEXSetParamZoom("") : End With
-            With edFilCodClienti : .SOLNONEXSetParamZoom("") : End With
-            With edFilCodClienti : .SOLNONEXSetParamZoom("") : End With
-            With edFilComm : .SOLNONEXSetParamZoom("") : End With
-            With edFilLotto : .SOLNONEXSetParamZoom("") : End With
+            With edFilCodArtPad : .NTSSetParamZoom("") : End With
+            With edFilDataValid : .NTSSetParamZoom("") : End With
+            With edFilCodClienti : .NTSSetParamZoom("") : End With
+            With edFilCodClienti : .NTSSetParamZoom("") : End With
+            With edFilComm : .NTSSetParamZoom("") : End With
+            With edFilLotto : .NTSSetParamZoom("") : End With
 
             ' Both warehouse code columns open the same zoom, ZOOMTABMAGA. The header filters
             ' below get an empty zoom name.
             With md_codmaga
-                .SOLNONEXSetParamZoom("ZOOMTABMAGA")
+                .NTSSetParamZoom("ZOOMTABMAGA")
             End With
             With md_ultmaga
-                .SOLNONEXSetParamZoom("ZOOMTABMAGA")
+                .NTSSetParamZoom("ZOOMTABMAGA")
             End With
 
             ' Image.FromFile throws when a file is missing or cannot be read as an image. These
@@ -776,12 +776,12 @@ Partial Public Class FRMDBDIBA
             trDiba.ImageList = ImageList1
 
             With edDb_fascialivFoglia
-                .SOLNONEXSetParamZoom("")
+                .NTSSetParamZoom("")
             End With
 
             ' The script hook runs last, so it sees every control already configured. Any
             ' exception earlier in the method skips it.
-            SOLNONEXScriptExec("InitControls", Me, Nothing)
+            NTSScriptExec("InitControls", Me, Nothing)
         Catch ex As Exception
             ret = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         End Try

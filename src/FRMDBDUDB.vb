@@ -40,8 +40,8 @@ Public Class FRMDBDUDB
 
   Public Overrides Sub InitControls()
     Try
-      edCodart.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 130600000000000201, "Duplica sull'articolo"), CLN__STD.CodartMaxLen)
-      edCodart.SOLNONEXSetParamZoom("ZOOMARTICO")
+      edCodart.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000201, "Duplica sull'articolo"), CLN__STD.CodartMaxLen)
+      edCodart.NTSSetParamZoom("ZOOMARTICO")
     Catch ex As Exception
       Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, "", False))
     End Try

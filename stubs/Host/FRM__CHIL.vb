@@ -140,7 +140,7 @@ Public Class FRM__CHIL
     Return True
   End Function
 
-  Public Overridable Function SOLNONEXScriptExec(ByVal strEvento As String, ByVal oForm As Object, ByVal oPar As Object) As Object
+  Public Overridable Function NTSScriptExec(ByVal strEvento As String, ByVal oForm As Object, ByVal oPar As Object) As Object
     Return Nothing
   End Function
 #End Region

@@ -19,7 +19,7 @@ End Class
 Public Class NTSBar
   Inherits Bar
   ' Shows each item's caption as the tooltip of its button.
-  Public Sub SOLNONEXSetToolTip()
+  Public Sub NTSSetToolTip()
     If Strip Is Nothing Then Return
     For Each v As ToolStripItem In Strip.Items
       v.ToolTipText = v.Text
@@ -67,14 +67,6 @@ Public Class NTSPanel
   Inherits PanelControl
   Public NTSActiveTrasparency As Boolean
   Public ReadOnly LookAndFeel As New DevExpress.LookAndFeel.UserLookAndFeel
-  Public Property SOLNONEXActiveTrasparency As Boolean
-    Get
-      Return NTSActiveTrasparency
-    End Get
-    Set(ByVal value As Boolean)
-      NTSActiveTrasparency = value
-    End Set
-  End Property
 End Class
 
 Public Class NTSGroupBox
@@ -109,21 +101,13 @@ Public Class NTSLabel
   Inherits Label
   Public NTSDbField As String = ""
   Public Tooltip As String = ""
-  Public Property SOLNONEXDbField As String
-    Get
-      Return NTSDbField
-    End Get
-    Set(ByVal value As String)
-      NTSDbField = value
-    End Set
-  End Property
 End Class
 
 Public Class NTSButton
   Inherits SimpleButton
   Public ImagePath As String = ""
   Public ImageText As String = ""
-  Public Property SOLNONEXContextMenu As ContextMenuStrip
+  Public Property NTSContextMenu As ContextMenuStrip
     Get
       Return ContextMenuStrip
     End Get
@@ -151,28 +135,12 @@ Public Class NTSCheckBox
       NTSText.NTSDbField = value
     End Set
   End Property
-  Public Property SOLNONEXCheckValue As String
-    Get
-      Return NTSCheckValue
-    End Get
-    Set(ByVal value As String)
-      NTSCheckValue = value
-    End Set
-  End Property
-  Public Property SOLNONEXUnCheckValue As String
-    Get
-      Return NTSUnCheckValue
-    End Get
-    Set(ByVal value As String)
-      NTSUnCheckValue = value
-    End Set
-  End Property
   ' A click of the user goes to the bound field.
   Protected Overrides Sub OnCheckedChanged(ByVal e As EventArgs)
     MyBase.OnCheckedChanged(e)
     If Focused Then ScriviBinding(Me, If(Checked, NTSCheckValue, NTSUnCheckValue))
   End Sub
-  Public Sub SOLNONEXSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strCheck As String, ByVal strUnCheck As String)
+  Public Sub NTSSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strCheck As String, ByVal strUnCheck As String)
     NTSCheckValue = strCheck
     NTSUnCheckValue = strUnCheck
   End Sub
@@ -187,39 +155,7 @@ Public Class NTSTextBox
   Public NTSForzaVisZoom As Boolean
   Public NTSZoom As String = ""
   Public NTSTabella As Integer
-  Public Property SOLNONEXDbField As String
-    Get
-      Return NTSDbField
-    End Get
-    Set(ByVal value As String)
-      NTSDbField = value
-    End Set
-  End Property
-  Public Property SOLNONEXFormat As String
-    Get
-      Return NTSFormat
-    End Get
-    Set(ByVal value As String)
-      NTSFormat = value
-    End Set
-  End Property
-  Public Property SOLNONEXOldValue As String
-    Get
-      Return NTSOldValue
-    End Get
-    Set(ByVal value As String)
-      NTSOldValue = value
-    End Set
-  End Property
-  Public Property SOLNONEXForzaVisZoom As Boolean
-    Get
-      Return NTSForzaVisZoom
-    End Get
-    Set(ByVal value As Boolean)
-      NTSForzaVisZoom = value
-    End Set
-  End Property
-  Public Sub SOLNONEXSetParamZoom(ByVal strZoom As String)
+  Public Sub NTSSetParamZoom(ByVal strZoom As String)
     NTSZoom = strZoom
   End Sub
   ' What the user types goes to the bound field.
@@ -227,14 +163,14 @@ Public Class NTSTextBox
     MyBase.OnTextChanged(e)
     If Focused Then ScriviBinding(Me, Text)
   End Sub
-  Public Sub SOLNONEXSetParamTabe(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nTabella As Integer, Optional ByVal bVuoto As Boolean = False)
+  Public Sub NTSSetParamTabe(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nTabella As Integer, Optional ByVal bVuoto As Boolean = False)
     NTSTabella = nTabella
   End Sub
 End Class
 
 Public Class NTSTextBoxStr
   Inherits NTSTextBox
-  Public Sub SOLNONEXSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nMaxLen As Integer)
+  Public Sub NTSSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nMaxLen As Integer)
     Properties.MaxLength = nMaxLen
   End Sub
 End Class
@@ -251,7 +187,7 @@ Public Class NTSTextBoxNum
       Text = value.ToString(If(NTSFormat = "", "0", NTSFormat))
     End Set
   End Property
-  Public Sub SOLNONEXSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strFormat As String, _
+  Public Sub NTSSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strFormat As String, _
                               ByVal nLen As Integer, ByVal dMinimo As Decimal, ByVal dMassimo As Decimal)
     NTSFormat = strFormat
     Properties.MaxLength = nLen
@@ -262,7 +198,7 @@ End Class
 
 Public Class NTSTextBoxData
   Inherits NTSTextBox
-  Public Sub SOLNONEXSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal bVuoto As Boolean)
+  Public Sub NTSSetParam(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal bVuoto As Boolean)
   End Sub
 End Class
 #End Region

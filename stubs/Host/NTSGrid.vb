@@ -15,38 +15,6 @@ Public Class NTSGridColumn
   Public NTSRepositoryItemMemo As NTSRepositoryItemMemo
   Public NTSRepositoryItemText As NTSRepositoryItemText
 
-  Public Property SOLNONEXRepositoryComboBox As NTSRepositoryItemComboBox
-    Get
-      Return NTSRepositoryComboBox
-    End Get
-    Set(ByVal value As NTSRepositoryItemComboBox)
-      NTSRepositoryComboBox = value
-    End Set
-  End Property
-  Public Property SOLNONEXRepositoryItemCheck As NTSRepositoryItemCheck
-    Get
-      Return NTSRepositoryItemCheck
-    End Get
-    Set(ByVal value As NTSRepositoryItemCheck)
-      NTSRepositoryItemCheck = value
-    End Set
-  End Property
-  Public Property SOLNONEXRepositoryItemMemo As NTSRepositoryItemMemo
-    Get
-      Return NTSRepositoryItemMemo
-    End Get
-    Set(ByVal value As NTSRepositoryItemMemo)
-      NTSRepositoryItemMemo = value
-    End Set
-  End Property
-  Public Property SOLNONEXRepositoryItemText As NTSRepositoryItemText
-    Get
-      Return NTSRepositoryItemText
-    End Get
-    Set(ByVal value As NTSRepositoryItemText)
-      NTSRepositoryItemText = value
-    End Set
-  End Property
 
   Private Sub SetText(ByVal strCaption As String, ByVal strFormat As String, ByVal nLen As Integer, ByVal bNum As Boolean, _
                       ByVal dMin As Decimal, ByVal dMax As Decimal)
@@ -57,47 +25,47 @@ Public Class NTSGridColumn
     ColumnEdit = NTSRepositoryItemText
   End Sub
 
-  Public Sub SOLNONEXSetParamSTR(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nLen As Integer, ByVal bVuoto As Boolean)
+  Public Sub NTSSetParamSTR(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nLen As Integer, ByVal bVuoto As Boolean)
     SetText(strCaption, "", nLen, False, 0, 0)
   End Sub
 
-  Public Sub SOLNONEXSetParamNUM(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strFormat As String, _
+  Public Sub NTSSetParamNUM(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strFormat As String, _
                                  ByVal nLen As Integer, Optional ByVal dMin As Decimal = Decimal.MinValue, _
                                  Optional ByVal dMax As Decimal = Decimal.MaxValue)
     SetText(strCaption, strFormat, nLen, True, dMin, dMax)
   End Sub
 
-  Public Sub SOLNONEXSetParamDATA(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal bVuoto As Boolean, _
+  Public Sub NTSSetParamDATA(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal bVuoto As Boolean, _
                                   Optional ByVal strTipo As String = "", Optional ByVal dtMin As Date = Nothing, _
                                   Optional ByVal dtMax As Date = Nothing)
     SetText(strCaption, "d", 10, False, 0, 0)
     NTSRepositoryItemText.bData = True
   End Sub
 
-  Public Sub SOLNONEXSetParamNUMTabe(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nTabella As Integer)
+  Public Sub NTSSetParamNUMTabe(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nTabella As Integer)
     SetText(strCaption, "0", 9, True, Decimal.MinValue, Decimal.MaxValue)
     NTSTabella = nTabella
   End Sub
 
-  Public Sub SOLNONEXSetParamSTRTabe(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nTabella As Integer, ByVal bVuoto As Boolean)
+  Public Sub NTSSetParamSTRTabe(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal nTabella As Integer, ByVal bVuoto As Boolean)
     SetText(strCaption, "", 0, False, 0, 0)
     NTSTabella = nTabella
   End Sub
 
-  Public Sub SOLNONEXSetParamCMB(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal dtt As DataTable, _
+  Public Sub NTSSetParamCMB(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal dtt As DataTable, _
                                  ByVal strDisplay As String, ByVal strValue As String)
     Caption = strCaption
     NTSRepositoryComboBox = New NTSRepositoryItemComboBox With {.DisplayMember = strDisplay, .ValueMember = strValue, .DataSource = dtt}
     ColumnEdit = NTSRepositoryComboBox
   End Sub
 
-  Public Sub SOLNONEXSetParamCHK(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strCheck As String, ByVal strUnCheck As String)
+  Public Sub NTSSetParamCHK(ByVal oMenu As CLE__MENU, ByVal strCaption As String, ByVal strCheck As String, ByVal strUnCheck As String)
     Caption = strCaption
     NTSRepositoryItemCheck = New NTSRepositoryItemCheck With {.ValueChecked = strCheck, .ValueUnchecked = strUnCheck}
     ColumnEdit = NTSRepositoryItemCheck
   End Sub
 
-  Public Sub SOLNONEXSetParamZoom(ByVal strZoom As String)
+  Public Sub NTSSetParamZoom(ByVal strZoom As String)
     NTSZoom = strZoom
   End Sub
 End Class
@@ -131,7 +99,7 @@ Public Class NTSGridView
   Public Event NTSCellEnter(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
   Public Event NTSCellLeave(ByVal sender As Object, ByVal e As BaseContainerValidateEditorEventArgs)
 
-  Public Sub SOLNONEXSetParam(ByVal Menu As CLE__MENU, ByVal strCaption As String)
+  Public Sub NTSSetParam(ByVal Menu As CLE__MENU, ByVal strCaption As String)
     oMenu = Menu
   End Sub
 
