@@ -18,9 +18,8 @@ Partial Public Class FRMDBDIBA
     Public Overridable Sub tlbZoom_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbZoom.ItemClick
 
         Dim c As Control = Nothing
-        Dim CliPap As New CLE__PATB
+        Dim oPar As New CLE__PATB
         Dim dttArti As New DataTable
-        Dim k As String = ""
 
         Try
 
@@ -30,34 +29,34 @@ Partial Public Class FRMDBDIBA
             If c.GetType.ToString.IndexOf("NTSGrid") > -1 Then
                 ' Primes the fast-zoom parameters with the text being edited, whichever grid or
                 ' column has focus.
-                SetFastZoom(CLN__STD.NTSCStr(CType(CType(c, NTSGrid).DefaultView, DevExpress.XtraGrid.Views.Grid.GridView).EditingValue), CliPap)
+                SetFastZoom(CLN__STD.NTSCStr(CType(CType(c, NTSGrid).DefaultView, DevExpress.XtraGrid.Views.Grid.GridView).EditingValue), oPar)
 
                 If grMovdis.Focused Then
-                    If CType(grvMovdis, GridView).FocusedColumn.Name.ToLower = "md_codfigli" Then
-                        NTSZOOM.strIn = NTSCStr(CType(grvMovdis, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMARTICO", DittaCorrente, CliPap)
+                    If grvMovdis.FocusedColumn.Name.ToLower = "md_codfigli" Then
+                        NTSZOOM.strIn = NTSCStr(grvMovdis.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMARTICO", DittaCorrente, oPar)
                         ' A blank result means the lookup was cancelled, so the row is left as
                         ' typed.
                         If NTSZOOM.strIn.Trim = "" Then Exit Sub
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvMovdis, GridView).EditingValue) Then grvMovdis.SetFocusedValue(NTSZOOM.strIn)
+                        If NTSZOOM.strIn <> NTSCStr(grvMovdis.EditingValue) Then grvMovdis.SetFocusedValue(NTSZOOM.strIn)
                         ' Runs whenever the lookup returned a code, even an unchanged one. The
                         ' chosen code is passed with the row's md_tctipo and replaced by what
                         ' RitornaRoot returns.
                         grvMovdis.NTSGetCurrentDataRow().Item("md_codfigli") = oCleDiba.RitornaRoot(CLN__STD.NTSCStr(grvMovdis.NTSGetCurrentDataRow().Item("md_codfigli")), CLN__STD.NTSCStr(grvMovdis.NTSGetCurrentDataRow().Item("md_tctipo")))
                         Exit Sub
-                    ElseIf CType(grvMovdis, GridView).FocusedColumn.Name.ToLower = "md_faseiniz" Then
+                    ElseIf grvMovdis.FocusedColumn.Name.ToLower = "md_faseiniz" Then
                         ' Phases offered here belong to the parent item in edDb_coddb, not to the
                         ' component.
-                        oCleDiba.GetDttArtico(CType(edDb_coddb, NTSTextBoxStr).Text, dttArti)
+                        oCleDiba.GetDttArtico(edDb_coddb.Text, dttArti)
                         ' Items whose ar_gesfasi is "N" get no phase lookup at all.
                         If CLN__STD.NTSCStr(dttArti.Rows(0).Item("ar_gesfasi")) = "N" Then Exit Sub
                         ' strTipo carries the item code whose phases the lookup lists.
-                        CliPap.strTipo = CType(edDb_coddb, NTSTextBoxStr).Text
-                        NTSZOOM.strIn = NTSCStr(CType(grvMovdis, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMARTFASI", DittaCorrente, CliPap)
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvMovdis, GridView).EditingValue) Then grvMovdis.SetFocusedRowCellValue(md_faseiniz, NTSZOOM.strIn)
+                        oPar.strTipo = edDb_coddb.Text
+                        NTSZOOM.strIn = NTSCStr(grvMovdis.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMARTFASI", DittaCorrente, oPar)
+                        If NTSZOOM.strIn <> NTSCStr(grvMovdis.EditingValue) Then grvMovdis.SetFocusedRowCellValue(md_faseiniz, NTSZOOM.strIn)
                         Exit Sub
-                    ElseIf CType(grvMovdis, GridView).FocusedColumn.Name.ToLower = "md_fasefigli" Then
+                    ElseIf grvMovdis.FocusedColumn.Name.ToLower = "md_fasefigli" Then
                         ' The component code must be present before its phases can be listed,
                         ' since they are read from that item.
                         If grvMovdis.NTSGetCurrentDataRow Is Nothing Then Exit Sub
@@ -67,117 +66,117 @@ Partial Public Class FRMDBDIBA
                         End If
                         oCleDiba.GetDttArtico(NTSCStr(grvMovdis.NTSGetCurrentDataRow().Item("md_codfigli")), dttArti)
                         If CLN__STD.NTSCStr(dttArti.Rows(0).Item("ar_gesfasi")) = "N" Then Exit Sub
-                        CliPap.strTipo = NTSCStr(grvMovdis.NTSGetCurrentDataRow().Item("md_codfigli"))
-                        NTSZOOM.strIn = NTSCStr(CType(grvMovdis, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMARTFASI", DittaCorrente, CliPap)
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvMovdis, GridView).EditingValue) Then CType(grvMovdis, GridView).SetFocusedRowCellValue(md_fasefigli, NTSZOOM.strIn)
+                        oPar.strTipo = NTSCStr(grvMovdis.NTSGetCurrentDataRow().Item("md_codfigli"))
+                        NTSZOOM.strIn = NTSCStr(grvMovdis.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMARTFASI", DittaCorrente, oPar)
+                        If NTSZOOM.strIn <> NTSCStr(grvMovdis.EditingValue) Then grvMovdis.SetFocusedRowCellValue(md_fasefigli, NTSZOOM.strIn)
                         Exit Sub
-                    ElseIf CType(grvMovdis, GridView).FocusedColumn.Name.ToLower = "md_formqta" Then
+                    ElseIf grvMovdis.FocusedColumn.Name.ToLower = "md_formqta" Then
                         ' Each formula column passes its own strTipoSezione to the configuration
                         ' lookup: 5 quantity, 6, 7 and 8 the three measures, 9 link value, B
                         ' instance. strCodart and strCodPdc are the same for all of them.
-                        CliPap.strTipoSezione = "5"
-                        CliPap.strTipo = "E"
-                        CliPap.strCodart = "APRID:"
-                        CliPap.strCodPdc = oCleDiba.strKeyNodePFSL
-                        NTSZOOM.strIn = NTSCStr(CType(grvMovdis, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, CliPap)
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvMovdis, GridView).EditingValue) Then CType(grvMovdis, GridView).SetFocusedRowCellValue(md_formqta, NTSZOOM.strIn)
+                        oPar.strTipoSezione = "5"
+                        oPar.strTipo = "E"
+                        oPar.strCodart = "APRID:"
+                        oPar.strCodPdc = oCleDiba.strKeyNodePFSL
+                        NTSZOOM.strIn = NTSCStr(grvMovdis.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, oPar)
+                        If NTSZOOM.strIn <> NTSCStr(grvMovdis.EditingValue) Then grvMovdis.SetFocusedRowCellValue(md_formqta, NTSZOOM.strIn)
                         Exit Sub
-                    ElseIf CType(grvMovdis, GridView).FocusedColumn.Name.ToLower = "md_formmis1" Then
-                        CliPap.strTipoSezione = "6"
-                        CliPap.strTipo = "E"
-                        CliPap.strCodart = "APRID:"
-                        CliPap.strCodPdc = oCleDiba.strKeyNodePFSL
-                        NTSZOOM.strIn = NTSCStr(CType(grvMovdis, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, CliPap)
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvMovdis, GridView).EditingValue) Then CType(grvMovdis, GridView).SetFocusedRowCellValue(md_formmis1, NTSZOOM.strIn)
+                    ElseIf grvMovdis.FocusedColumn.Name.ToLower = "md_formmis1" Then
+                        oPar.strTipoSezione = "6"
+                        oPar.strTipo = "E"
+                        oPar.strCodart = "APRID:"
+                        oPar.strCodPdc = oCleDiba.strKeyNodePFSL
+                        NTSZOOM.strIn = NTSCStr(grvMovdis.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, oPar)
+                        If NTSZOOM.strIn <> NTSCStr(grvMovdis.EditingValue) Then grvMovdis.SetFocusedRowCellValue(md_formmis1, NTSZOOM.strIn)
                         Exit Sub
-                    ElseIf CType(grvMovdis, GridView).FocusedColumn.Name.ToLower = "md_formmis2" Then
-                        CliPap.strTipoSezione = "7"
-                        CliPap.strTipo = "E"
-                        CliPap.strCodart = "APRID:"
-                        CliPap.strCodPdc = oCleDiba.strKeyNodePFSL
-                        NTSZOOM.strIn = NTSCStr(CType(grvMovdis, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, CliPap)
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvMovdis, GridView).EditingValue) Then CType(grvMovdis, GridView).SetFocusedRowCellValue(md_formmis2, NTSZOOM.strIn)
+                    ElseIf grvMovdis.FocusedColumn.Name.ToLower = "md_formmis2" Then
+                        oPar.strTipoSezione = "7"
+                        oPar.strTipo = "E"
+                        oPar.strCodart = "APRID:"
+                        oPar.strCodPdc = oCleDiba.strKeyNodePFSL
+                        NTSZOOM.strIn = NTSCStr(grvMovdis.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, oPar)
+                        If NTSZOOM.strIn <> NTSCStr(grvMovdis.EditingValue) Then grvMovdis.SetFocusedRowCellValue(md_formmis2, NTSZOOM.strIn)
                         Exit Sub
-                    ElseIf CType(grvMovdis, GridView).FocusedColumn.Name.ToLower = "md_formmis3" Then
-                        CliPap.strTipoSezione = "8"
-                        CliPap.strTipo = "E"
-                        CliPap.strCodart = "APRID:"
-                        CliPap.strCodPdc = oCleDiba.strKeyNodePFSL
-                        NTSZOOM.strIn = NTSCStr(CType(grvMovdis, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, CliPap)
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvMovdis, GridView).EditingValue) Then CType(grvMovdis, GridView).SetFocusedRowCellValue(md_formmis3, NTSZOOM.strIn)
+                    ElseIf grvMovdis.FocusedColumn.Name.ToLower = "md_formmis3" Then
+                        oPar.strTipoSezione = "8"
+                        oPar.strTipo = "E"
+                        oPar.strCodart = "APRID:"
+                        oPar.strCodPdc = oCleDiba.strKeyNodePFSL
+                        NTSZOOM.strIn = NTSCStr(grvMovdis.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, oPar)
+                        If NTSZOOM.strIn <> NTSCStr(grvMovdis.EditingValue) Then grvMovdis.SetFocusedRowCellValue(md_formmis3, NTSZOOM.strIn)
                         Exit Sub
-                    ElseIf CType(grvMovdis, GridView).FocusedColumn.Name.ToLower = "md_fvallegame" Then
-                        CliPap.strTipoSezione = "9"
+                    ElseIf grvMovdis.FocusedColumn.Name.ToLower = "md_fvallegame" Then
+                        oPar.strTipoSezione = "9"
                         ' Unlike the other formula columns, this one uses strTipo "F".
-                        CliPap.strTipo = "F"
-                        CliPap.strCodart = "APRID:"
-                        CliPap.strCodPdc = oCleDiba.strKeyNodePFSL
-                        NTSZOOM.strIn = NTSCStr(CType(grvMovdis, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, CliPap)
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvMovdis, GridView).EditingValue) Then CType(grvMovdis, GridView).SetFocusedRowCellValue(md_fvallegame, NTSZOOM.strIn)
+                        oPar.strTipo = "F"
+                        oPar.strCodart = "APRID:"
+                        oPar.strCodPdc = oCleDiba.strKeyNodePFSL
+                        NTSZOOM.strIn = NTSCStr(grvMovdis.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, oPar)
+                        If NTSZOOM.strIn <> NTSCStr(grvMovdis.EditingValue) Then grvMovdis.SetFocusedRowCellValue(md_fvallegame, NTSZOOM.strIn)
                         Exit Sub
-                    ElseIf CType(grvMovdis, GridView).FocusedColumn.Name.ToLower = "md_fistanza" Then
-                        CliPap.strTipoSezione = "B"
-                        CliPap.strTipo = "E"
-                        CliPap.strCodart = "APRID:"
-                        CliPap.strCodPdc = oCleDiba.strKeyNodePFSL
-                        NTSZOOM.strIn = NTSCStr(CType(grvMovdis, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, CliPap)
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvMovdis, GridView).EditingValue) Then CType(grvMovdis, GridView).SetFocusedRowCellValue(md_fistanza, NTSZOOM.strIn)
+                    ElseIf grvMovdis.FocusedColumn.Name.ToLower = "md_fistanza" Then
+                        oPar.strTipoSezione = "B"
+                        oPar.strTipo = "E"
+                        oPar.strCodart = "APRID:"
+                        oPar.strCodPdc = oCleDiba.strKeyNodePFSL
+                        NTSZOOM.strIn = NTSCStr(grvMovdis.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, oPar)
+                        If NTSZOOM.strIn <> NTSCStr(grvMovdis.EditingValue) Then grvMovdis.SetFocusedRowCellValue(md_fistanza, NTSZOOM.strIn)
                         Exit Sub
                     Else
                         NTSCallStandardZoom()
                     End If
                 ElseIf grCicli.Focused Then
                     ' The phase of a cycle row comes from the parent item, as with md_faseiniz.
-                    If CType(grvCicli, GridView).FocusedColumn.Name.ToLower = "dd_fase" Then
-                        oCleDiba.GetDttArtico(CType(edDb_coddb, NTSTextBoxStr).Text, dttArti)
+                    If grvCicli.FocusedColumn.Name.ToLower = "dd_fase" Then
+                        oCleDiba.GetDttArtico(edDb_coddb.Text, dttArti)
                         If CLN__STD.NTSCStr(dttArti.Rows(0).Item("ar_gesfasi")) = "N" Then Exit Sub
-                        CliPap.strTipo = CType(edDb_coddb, NTSTextBoxStr).Text
-                        NTSZOOM.strIn = NTSCStr(CType(grvCicli, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMARTFASI", DittaCorrente, CliPap)
+                        oPar.strTipo = edDb_coddb.Text
+                        NTSZOOM.strIn = NTSCStr(grvCicli.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMARTFASI", DittaCorrente, oPar)
                         ' This sets the editor value, so it reaches the row only when the editor
                         ' commits.
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvCicli, GridView).EditingValue) Then CType(grvCicli, GridView).EditingValue = NTSZOOM.strIn
-                    ElseIf CType(grvCicli, GridView).FocusedColumn.Name.ToLower = "dd_fvallegame" Then
+                        If NTSZOOM.strIn <> NTSCStr(grvCicli.EditingValue) Then grvCicli.EditingValue = NTSZOOM.strIn
+                    ElseIf grvCicli.FocusedColumn.Name.ToLower = "dd_fvallegame" Then
                         ' Cycle columns use sections A (link value), C (notes) and G (both times).
-                        CliPap.strTipoSezione = "A"
-                        CliPap.strTipo = "F"
-                        CliPap.strCodart = "APRID:"
-                        CliPap.strCodPdc = oCleDiba.strKeyNodePFSL
-                        NTSZOOM.strIn = NTSCStr(CType(grvCicli, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, CliPap)
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvCicli, GridView).EditingValue) Then CType(grvCicli, GridView).SetFocusedRowCellValue(dd_fvallegame, NTSZOOM.strIn)
-                    ElseIf CType(grvCicli, GridView).FocusedColumn.Name.ToLower = "dd_fdesnote" Then
-                        CliPap.strTipoSezione = "C"
-                        CliPap.strTipo = "E"
-                        CliPap.strCodart = "APRID:"
-                        CliPap.strCodPdc = oCleDiba.strKeyNodePFSL
-                        NTSZOOM.strIn = NTSCStr(CType(grvCicli, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, CliPap)
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvCicli, GridView).EditingValue) Then CType(grvCicli, GridView).SetFocusedRowCellValue(dd_fdesnote, NTSZOOM.strIn)
-                    ElseIf CType(grvCicli, GridView).FocusedColumn.Name.ToLower = "dd_ftempatt" Then
-                        CliPap.strTipoSezione = "G"
-                        CliPap.strTipo = "E"
-                        CliPap.strCodart = "APRID:"
-                        CliPap.strCodPdc = oCleDiba.strKeyNodePFSL
-                        NTSZOOM.strIn = NTSCStr(CType(grvCicli, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, CliPap)
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvCicli, GridView).EditingValue) Then CType(grvCicli, GridView).SetFocusedRowCellValue(dd_ftempatt, NTSZOOM.strIn)
-                    ElseIf CType(grvCicli, GridView).FocusedColumn.Name.ToLower = "dd_ftempese" Then
+                        oPar.strTipoSezione = "A"
+                        oPar.strTipo = "F"
+                        oPar.strCodart = "APRID:"
+                        oPar.strCodPdc = oCleDiba.strKeyNodePFSL
+                        NTSZOOM.strIn = NTSCStr(grvCicli.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, oPar)
+                        If NTSZOOM.strIn <> NTSCStr(grvCicli.EditingValue) Then grvCicli.SetFocusedRowCellValue(dd_fvallegame, NTSZOOM.strIn)
+                    ElseIf grvCicli.FocusedColumn.Name.ToLower = "dd_fdesnote" Then
+                        oPar.strTipoSezione = "C"
+                        oPar.strTipo = "E"
+                        oPar.strCodart = "APRID:"
+                        oPar.strCodPdc = oCleDiba.strKeyNodePFSL
+                        NTSZOOM.strIn = NTSCStr(grvCicli.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, oPar)
+                        If NTSZOOM.strIn <> NTSCStr(grvCicli.EditingValue) Then grvCicli.SetFocusedRowCellValue(dd_fdesnote, NTSZOOM.strIn)
+                    ElseIf grvCicli.FocusedColumn.Name.ToLower = "dd_ftempatt" Then
+                        oPar.strTipoSezione = "G"
+                        oPar.strTipo = "E"
+                        oPar.strCodart = "APRID:"
+                        oPar.strCodPdc = oCleDiba.strKeyNodePFSL
+                        NTSZOOM.strIn = NTSCStr(grvCicli.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, oPar)
+                        If NTSZOOM.strIn <> NTSCStr(grvCicli.EditingValue) Then grvCicli.SetFocusedRowCellValue(dd_ftempatt, NTSZOOM.strIn)
+                    ElseIf grvCicli.FocusedColumn.Name.ToLower = "dd_ftempese" Then
                         ' Shares section G with dd_ftempatt.
-                        CliPap.strTipoSezione = "G"
-                        CliPap.strTipo = "E"
-                        CliPap.strCodart = "APRID:"
-                        CliPap.strCodPdc = oCleDiba.strKeyNodePFSL
-                        NTSZOOM.strIn = NTSCStr(CType(grvCicli, GridView).EditingValue)
-                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, CliPap)
-                        If NTSZOOM.strIn <> NTSCStr(CType(grvCicli, GridView).EditingValue) Then CType(grvCicli, GridView).SetFocusedRowCellValue(dd_ftempese, NTSZOOM.strIn)
+                        oPar.strTipoSezione = "G"
+                        oPar.strTipo = "E"
+                        oPar.strCodart = "APRID:"
+                        oPar.strCodPdc = oCleDiba.strKeyNodePFSL
+                        NTSZOOM.strIn = NTSCStr(grvCicli.EditingValue)
+                        NTSZOOM.ZoomStrIn("ZOOMPROCEDCONFIG", DittaCorrente, oPar)
+                        If NTSZOOM.strIn <> NTSCStr(grvCicli.EditingValue) Then grvCicli.SetFocusedRowCellValue(dd_ftempese, NTSZOOM.strIn)
                     Else
                         NTSCallStandardZoom()
                     End If
@@ -272,7 +271,7 @@ Partial Public Class FRMDBDIBA
         Dim dt As New DataTable
         Dim dr As DataRow = Nothing
         Dim Result As Boolean
-        Dim coddb As String = ""
+        Dim strCodfigli As String = ""
         Dim riga As String = ""
 
         Try
@@ -287,7 +286,7 @@ Partial Public Class FRMDBDIBA
                 dt.ImportRow(CType(dcMovdis.Current, DataRowView).Row)
                 ' The component code and row number come from the copy, since they are needed
                 ' after the grid row is gone.
-                coddb = NTSCStr(dt.Rows(0).Item("md_codfigli"))
+                strCodfigli = NTSCStr(dt.Rows(0).Item("md_codfigli"))
                 riga = NTSCStr(dt.Rows(0).Item("md_riga"))
                 ' The user can decline the delete. Then nothing is removed from the grid, the
                 ' database or the tree.
@@ -298,7 +297,7 @@ Partial Public Class FRMDBDIBA
                 ' The tree key of the removed branch is built as parent node name, CR, TrovaCoddb
                 ' result, LF, row number, TAB, component code. For node "P", result "X", row "3",
                 ' component "C1" it is "P" & Cr & "X" & Lf & "3" & Tab & "C1".
-                Result = CancellaMovDis(trDiba.Nodes(0), SelNode.Name & ControlChars.Cr & oCleDiba.TrovaCoddb(coddb) & ControlChars.Lf & NTSCStr(riga) & ControlChars.Tab & NTSCStr(coddb))
+                Result = CancellaMovDis(trDiba.Nodes(0), SelNode.Name & ControlChars.Cr & oCleDiba.TrovaCoddb(strCodfigli) & ControlChars.Lf & riga & ControlChars.Tab & strCodfigli)
                 ' Collapsing and re-expanding the root redraws the tree after the change.
                 trDiba.Nodes(0).Collapse()
                 trDiba.Nodes(0).Expand()

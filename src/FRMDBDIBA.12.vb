@@ -28,8 +28,7 @@ Partial Public Class FRMDBDIBA
                 ' Pending edits are saved first only when the save button is both enabled and
                 ' visible. If that save fails, the handler stops, so the quality screen never
                 ' opens on an unsaved phase.
-                Dim bSol As Boolean = tlbSalva.Enabled And tlbSalva.Visible
-                If bSol AndAlso Not Salva() Then Exit Sub
+                If (tlbSalva.Enabled And tlbSalva.Visible) AndAlso Not Salva() Then Exit Sub
 
                 If grvCicli.NTSGetCurrentDataRow Is Nothing Then
                     oApp.MsgBoxErr(oApp.Tr(Me, 129361915486357421, "Posizionarsi su una riga di lavorazioni già esistente."))
@@ -67,8 +66,7 @@ Partial Public Class FRMDBDIBA
                                           NTSCInt(grvCicli.NTSGetCurrentDataRow("dd_fase")).ToString, ";0;", _
                                           Now.ToShortDateString, ";F;"}
 
-                Dim tmpLanc As String = String.Concat(strPar)
-                oMenu.RunChild("SytaVan", "FRMSQCOQU", oApp.Tr(Me, 128580982589945330, "Controlli di Qualità"), DittaCorrente, "", "BNSQCOQU", Nothing, tmpLanc)
+                oMenu.RunChild("SytaVan", "FRMSQCOQU", oApp.Tr(Me, 128580982589945330, "Controlli di Qualità"), DittaCorrente, "", "BNSQCOQU", Nothing, String.Concat(strPar))
             Else
                 oApp.MsgBoxInfo(oApp.Tr(Me, 129361914205966796, "Modulo Sistema Qualità non abilitato." & ChrW(13) & ChrW(10) & "Impossibile continuare."))
             End If

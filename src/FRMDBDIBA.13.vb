@@ -22,8 +22,8 @@ Partial Public Class FRMDBDIBA
     ''' </summary>
     Public Overrides Sub GestisciEventiEntity(ByVal sender As Object, ByRef e As NTSEventArgs)
         Dim b As Boolean
-        Dim frmZoom As FRMDBMSGB = Nothing
-        Dim x As New CLE__PATB
+        Dim frmNote As FRMDBMSGB = Nothing
+        Dim oPar As New CLE__PATB
 
         ' When this returns, the base handler is not called either.
         If Not IsMyThrowRemoteEvent() Then
@@ -44,15 +44,15 @@ Partial Public Class FRMDBDIBA
             End If
             ' NOTEARTIC passes the note text after its 10-character prefix, so a "|" inside the
             ' note text splits it into extra tokens.
-            Dim s() As String = e.TipoEvento.Split("|"c)
+            Dim strEventi() As String = e.TipoEvento.Split("|"c)
             'Conterrà tanti eventi quanti sono quelli arrivati per un "oDb.GestisciEventiEntity(Me, ....)"
-            For i = 0 To s.Length - 1
+            For i = 0 To strEventi.Length - 1
                 'Ogni valore sarà formato da "TIPOEVENTO:STRDATI"
-                Select Case s(i).Substring(0, 10) 'PRENDE I PRIMI 10 CARATTERI
+                Select Case strEventi(i).Substring(0, 10) 'PRENDE I PRIMI 10 CARATTERI
                     Case "NUOVARIGA:"
 
-                        oCleDiba.stredFilCodClientiForm = DirectCast(Me.edFilCodClienti, DevExpress.XtraEditors.TextEdit).Text
-                        oCleDiba.stredFilCommForm = DirectCast(Me.edFilComm, DevExpress.XtraEditors.TextEdit).Text
+                        oCleDiba.stredFilCodClientiForm = Me.edFilCodClienti.Text
+                        oCleDiba.stredFilCommForm = Me.edFilComm.Text
 
                     Case "ISCICLICO:"
                         ' The result is stored on oCleDiba for the business layer to read after
@@ -63,10 +63,10 @@ Partial Public Class FRMDBDIBA
                         'Chiamo lo zoom dalla stessa form che realmente prima lo chiamava
                         '------
                         NTSZOOM.strIn = ""
-                        ' x is created once per call and reused for every ZOOMARTIC token.
-                        x.nMagaz = 0
-                        x.nListino = 0
-                        NTSZOOM.ZoomStrIn("ZOOMARTICO", DittaCorrente, x)
+                        ' oPar is created once per call and reused for every ZOOMARTIC token.
+                        oPar.nMagaz = 0
+                        oPar.nListino = 0
+                        NTSZOOM.ZoomStrIn("ZOOMARTICO", DittaCorrente, oPar)
                         ' strIn is cleared above, so it carries no value left by an earlier zoom
                         ' into this call.
                         oCleDiba.stredCodFi = NTSZOOM.strIn
@@ -84,18 +84,18 @@ Partial Public Class FRMDBDIBA
 
                         ' The insert always starts from the root, so the tree must already hold a
                         ' root node.
-                        b = InserisciDB(DirectCast(trDiba.Nodes(0), System.Windows.Forms.TreeNode), CStr(strKey), oCleDiba.strCommAr_descr, oCleDiba.IsSemiLavorato(oCleDiba.strCommMd_codfigli))
+                        b = InserisciDB(trDiba.Nodes(0), strKey, oCleDiba.strCommAr_descr, oCleDiba.IsSemiLavorato(oCleDiba.strCommMd_codfigli))
 
                     Case "NOTEARTIC:"
-                        frmZoom = CType(NTSNewFormModal("FRMDBMSGB"), FRMDBMSGB)
-                        frmZoom.Init(oMenu, Nothing, DittaCorrente, Nothing)
-                        frmZoom.edMess.Text = s(i).Substring(10)
-                        frmZoom.cmdAnnulla.Visible = False
-                        frmZoom.cmdZoom.Visible = False
-                        frmZoom.Text = "NOTE ARTICOLO"
-                        frmZoom.cmdOk.Focus()
-                        frmZoom.ShowDialog()
-                        frmZoom.Dispose()
+                        frmNote = CType(NTSNewFormModal("FRMDBMSGB"), FRMDBMSGB)
+                        frmNote.Init(oMenu, Nothing, DittaCorrente, Nothing)
+                        frmNote.edMess.Text = strEventi(i).Substring(10)
+                        frmNote.cmdAnnulla.Visible = False
+                        frmNote.cmdZoom.Visible = False
+                        frmNote.Text = "NOTE ARTICOLO"
+                        frmNote.cmdOk.Focus()
+                        frmNote.ShowDialog()
+                        frmNote.Dispose()
                 End Select
             Next
 
@@ -344,7 +344,7 @@ Partial Public Class FRMDBDIBA
                 ' the walk reaches its direct child. Recursion stops at the root, which has no
                 ' parent.
                 strCatena = strCatena & oNode.Parent.Name & "§"
-                TrovaPadre(CType(oNode.Parent, System.Windows.Forms.TreeNode))
+                TrovaPadre(oNode.Parent)
             End If
         Catch ex As Exception
             Dim strErr As String
@@ -476,15 +476,15 @@ Partial Public Class FRMDBDIBA
                     Me.lbXx_Descr.Text = NodeName
                 End If
 
-                Dim Key As String
-                Key = NTSCStr(oCleDiba.strDibaCoddb) & " - " & NTSCStr(Me.lbXx_Descr.Text)
+                Dim strTestoNodo As String
+                strTestoNodo = oCleDiba.strDibaCoddb & " - " & Me.lbXx_Descr.Text
                 ' This is the same key layout Riapri builds: code, vbLf, vbTab, code. The node
                 ' text is "code - description", e.g. "A100 - Frame".
-                TreeView_rootStr = NTSCStr(oCleDiba.strDibaCoddb) & vbLf & vbTab
+                TreeView_rootStr = oCleDiba.strDibaCoddb & vbLf & vbTab
                 TreeView_rootStr &= oCleDiba.strDibaCoddb
                 TreeNode = New System.Windows.Forms.TreeNode
                 TreeNode.Name = "!" & TreeView_rootStr
-                TreeNode.Text = Key
+                TreeNode.Text = strTestoNodo
 
                 TreeNode.ImageIndex = 1
                 TreeNode.SelectedImageIndex = 2

@@ -8,7 +8,7 @@ Imports DevExpress.XtraBars
 Partial Public Class FRMDBDIBA
     Inherits SytaVan.FRM__CHIL
 
-#Region " Metodi generati "
+#Region " Albero e griglie "
 
     Public Overridable Sub AbbinamentoColori()
         Dim frmDBAbtc As FRMDBABTC = Nothing
@@ -303,7 +303,7 @@ Partial Public Class FRMDBDIBA
                 tnApp.Text = NTSCInt(dr("dd_codlavo")) & " - " & NTSCStr(dr("xx_codlavo"))
                 ' The key is SelNode's name, then "CICLI" between CRs, then the shown text, so
                 ' cycle nodes are told apart from component nodes. Image 3 is used in both states.
-                tnApp.Name = SelNode.Name & Chr(13) & "CICLI" & Chr(13) & tnApp.Text
+                tnApp.Name = SelNode.Name & vbCr & "CICLI" & vbCr & tnApp.Text
                 tnApp.ImageIndex = 3
                 tnApp.SelectedImageIndex = 3
                 nodeP.Nodes.Add(tnApp)
@@ -449,7 +449,7 @@ Partial Public Class FRMDBDIBA
                 ' article code when it has none), an LF, md_riga, a TAB and md_codfigli.
                 ' CancellaDB and CancellaMovDis match on parts of this key, so keep the separators
                 ' in step with them.
-                strRiga = NodoPadre.Name & Chr(13) & NTSCStr(IIf(NTSCStr(dsApp.Tables("DISTBAS").Rows(i)("ar_coddb")) = "", NTSCStr(dsApp.Tables("DISTBAS").Rows(i)("md_codfigli")), NTSCStr(dsApp.Tables("DISTBAS").Rows(i)("ar_coddb")))) & Chr(10) & NTSCStr(dsApp.Tables("DISTBAS").Rows(i)("md_riga")) & Chr(9) & NTSCStr(dsApp.Tables("DISTBAS").Rows(i)("md_codfigli"))
+                strRiga = NodoPadre.Name & vbCr & NTSCStr(IIf(NTSCStr(dsApp.Tables("DISTBAS").Rows(i)("ar_coddb")) = "", NTSCStr(dsApp.Tables("DISTBAS").Rows(i)("md_codfigli")), NTSCStr(dsApp.Tables("DISTBAS").Rows(i)("ar_coddb")))) & vbLf & NTSCStr(dsApp.Tables("DISTBAS").Rows(i)("md_riga")) & vbTab & NTSCStr(dsApp.Tables("DISTBAS").Rows(i)("md_codfigli"))
 
                 strDescArt = NTSCStr(dsApp.Tables("DISTBAS").Rows(i)("md_codfigli")) & " - " & NTSCStr(dsApp.Tables("DISTBAS").Rows(i)("ar_descr"))
                 tnApp = New TreeNode
@@ -537,7 +537,7 @@ Partial Public Class FRMDBDIBA
             ' Compares this node's key segment with segment 1 of strKeyCanc. The node to remove is
             ' named as this node's name plus a CR plus segment 0 of strKeyCanc.
             If (oCleDiba.EstraiDaNome(oCleDiba.EstraiDaKey(NodoPadre.Name, 0, True), 1) = oCleDiba.EstraiDaNome(oCleDiba.EstraiDaKey(strKeyCanc, 1, True), 1)) Then
-                NodoPadre.Nodes.RemoveByKey(NodoPadre.Name & Chr(13) & oCleDiba.EstraiDaKey(strKeyCanc, 0, True))
+                NodoPadre.Nodes.RemoveByKey(NodoPadre.Name & vbCr & oCleDiba.EstraiDaKey(strKeyCanc, 0, True))
             End If
             ' As in CancellaDB, only expanded branches are walked.
             If Not NodoPadre.IsExpanded Then Return False

@@ -22,7 +22,7 @@ Partial Public Class FRMDBDIBA
     Public Overridable Sub CompilaDatiAggiuntiviMateriaPrima(ByVal strCodart As String, ByVal lFase As Integer)
         Dim dt As System.Data.DataTable = Nothing
         Dim strForn As String
-        Dim strTipoMagProd As String
+        Dim strMakeBuy As String
 
         Try
             ' Skip the lookup when the same article and phase are already shown, because this runs
@@ -51,14 +51,14 @@ Partial Public Class FRMDBDIBA
                                 NTSCStr(dt.Rows(0).Item("ar_descr"))
 
             lbMakeBuy.Text = oApp.Tr(Me, 130380681446581757, "Make\Buy: ")
-            strTipoMagProd = NTSCStr(dt.Rows(0).Item("ar_makebuy"))
+            strMakeBuy = NTSCStr(dt.Rows(0).Item("ar_makebuy"))
             ' A single blank means make or buy is taken from the structure. Any value other than
             ' blank, M or B leaves only the prefix in the label.
-            If strTipoMagProd = " " Then
+            If strMakeBuy = " " Then
                 lbMakeBuy.Text &= oApp.Tr(Me, 130380507410588989, "da dist.")
-            ElseIf strTipoMagProd = "M" Then
+            ElseIf strMakeBuy = "M" Then
                 lbMakeBuy.Text &= oApp.Tr(Me, 130380507753436549, "Make")
-            ElseIf strTipoMagProd = "B" Then
+            ElseIf strMakeBuy = "B" Then
                 lbMakeBuy.Text &= oApp.Tr(Me, 130380507776990193, "Buy")
             End If
 
@@ -185,14 +185,14 @@ Partial Public Class FRMDBDIBA
     ''' failed check or an exception returns False and opens nothing.
     ''' </summary>
     Public Overridable Function ControlliDB(ByVal lProcedura As Integer) As Boolean
-        Dim strCodices As String = ""
+        Dim strFile As String = ""
 
         Try
-            If Not oCleDiba.ControlliDB(lProcedura, strCodices) Then
+            If Not oCleDiba.ControlliDB(lProcedura, strFile) Then
                 Return False
             End If
-            ' Whatever the check returns in strCodices is passed to notepad as its argument.
-            NTSProcessStart("notepad", strCodices)
+            ' Whatever the check returns in strFile is passed to notepad as its argument.
+            NTSProcessStart("notepad", strFile)
 
             Return True
         Catch ex As Exception

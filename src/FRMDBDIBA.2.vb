@@ -35,7 +35,7 @@ Partial Public Class FRMDBDIBA
         strCellEnterXxtesecmo = ""
         ' Upper bounds are inclusive, so this is a 101 by 5 array (0 to 100, 0 to 4) whose
         ' elements all start as Nothing.
-        strCopy = New String(100, 4) {}
+        strCopy = New String(100, CAMPI) {}
         strArtPrec = ""
         lFasePrec = 0
     End Sub

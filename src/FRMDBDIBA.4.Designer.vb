@@ -4,7 +4,7 @@ Imports DevExpress.XtraGrid
 Partial Public Class FRMDBDIBA
     Inherits FRM__CHIL
 
-    Private Sub InitializeComponentPart5()
+    Private Sub InitializeComponentCicliTestata()
         Me.dd_note.VisibleIndex = 17
         Me.dd_indfraz.AppearanceCell.Options.UseBackColor = True
         Me.dd_indfraz.AppearanceCell.Options.UseTextOptions = True

@@ -10,7 +10,7 @@ Partial Public Class FRMDBDIBA
 
 #Region " Codice generato dal Designer "
 
-    Private Sub InitializeComponentPart2()
+    Private Sub InitializeComponentMovdis()
 
 
         'grvMovdis

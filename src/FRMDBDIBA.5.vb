@@ -3,7 +3,7 @@ Partial Public Class FRMDBDIBA
 
 #Region "Designer"
 
-    Private Sub InitializeComponentPart3()
+    Private Sub InitializeComponentMovdisDatiAgg()
         Me.md_misura1.OptionsFilter.AllowFilter = False
         Me.md_misura2.AppearanceCell.Options.UseBackColor = True
         Me.md_misura2.AppearanceCell.Options.UseTextOptions = True

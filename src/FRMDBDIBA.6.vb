@@ -16,7 +16,7 @@ Imports DevExpress.XtraEditors.Repository
 Imports DevExpress.XtraGrid.Views.BandedGrid
 Imports DevExpress.XtraTab
 Imports DevExpress.XtraGrid.Views.Base
-Imports DevExpress.XtraGrid.LookAndFeel
+Imports DevExpress.LookAndFeel
 Imports DevExpress.XtraTabbedMdi.TabbedMdiManager
 Imports System.Drawing.Printing
 Imports NTSPrint
@@ -31,7 +31,7 @@ Partial Public Class FRMDBDIBA
 
 #Region " Codice generato dalla Progettazione Windows Form "
 
-    Private Sub InitializeComponentPart4()
+    Private Sub InitializeComponentCicli()
         '
         'lbMakeBuy
         '

@@ -12,7 +12,7 @@ Partial Public Class FRMDBDIBA
 
     Inherits SytaVan.FRM__CHIL
 
-    Private Sub InitializeComponentPart6()
+    Private Sub InitializeComponentFiltriAlbero()
         '
         'edFilComm
         '

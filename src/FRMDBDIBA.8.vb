@@ -8,13 +8,12 @@ Imports SytaVan.CLN__STD
 Partial Public Class FRMDBDIBA
     Inherits SytaVan.FRM__CHIL
     Public Overridable Sub InitControls()
-        Dim ret As String
         ' Opens the init bracket for the whole form. The matching closing call is at the end of
         ' the method, outside the Try.
         InitControlsBeginEndInit(Me, False)
 
 
-        Dim dttLavotipo As New DataTable
+        Dim dttProven As New DataTable
         Dim dttSpeTipoCompon As New DataTable
         Dim dttReltip As New DataTable
         Dim dttLavopera As New DataTable
@@ -48,16 +47,16 @@ Partial Public Class FRMDBDIBA
 
             'Definisce del datatable per la combo provenienza della griglia dei componenti (md_)
             'e lo carica con gli elementi previsti
-            dttLavotipo.Columns.Add("cod", GetType(String))
-            dttLavotipo.Columns.Add("val", GetType(String))
-            dttLavotipo.Rows.Add("M", "Magazzino")
-            dttLavotipo.Rows.Add("T", "Terzista")
-            dttLavotipo.Rows.Add("C", "Cliente")
-            dttLavotipo.Rows.Add("F", "Fornitore")
-            dttLavotipo.Rows.Add("U", "Forn.da terzista")
+            dttProven.Columns.Add("cod", GetType(String))
+            dttProven.Columns.Add("val", GetType(String))
+            dttProven.Rows.Add("M", "Magazzino")
+            dttProven.Rows.Add("T", "Terzista")
+            dttProven.Rows.Add("C", "Cliente")
+            dttProven.Rows.Add("F", "Fornitore")
+            dttProven.Rows.Add("U", "Forn.da terzista")
             ' AcceptChanges sets the added rows to Unchanged, so the table carries no pending
             ' additions.
-            dttLavotipo.AcceptChanges()
+            dttProven.AcceptChanges()
 
             'Definisce del datatable per la combo funzione della griglia dei componenti (md_)
             'e lo carica con gli elementi previsti
@@ -173,7 +172,7 @@ Partial Public Class FRMDBDIBA
             End With
 
             With md_proven
-                .NTSSetParamCMB(oMenu, oApp.Tr(Me, 128787477380486597, "Proven."), dttLavotipo, "val", "cod")
+                .NTSSetParamCMB(oMenu, oApp.Tr(Me, 128787477380486597, "Proven."), dttProven, "val", "cod")
             End With
 
             ' The range admits -1 as well as codes 0 to 9999. md_ultmaga uses the same bounds.
@@ -783,7 +782,7 @@ Partial Public Class FRMDBDIBA
             ' exception earlier in the method skips it.
             NTSScriptExec("InitControls", Me, Nothing)
         Catch ex As Exception
-            ret = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
+            GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
         End Try
 
         ' This closing call sits after the outer Try, so it also runs when setup fails and

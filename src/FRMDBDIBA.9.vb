@@ -150,22 +150,22 @@ Partial Public Class FRMDBDIBA
 
       Dim csOrd As String
       ' The sort order defaults to "R". An unrecognised stored value checks no item and leaves
-      ' strOrder as the entity had it. The DirectCast needs each item to be a BarCheckItem.
+      ' strOrder as the entity had it.
       csOrd = oMenu.GetSettingBus("BSDBDIBA", "RECENT", ".", "Ordinamento", "R", " ", "R")
       If csOrd = "R" Then    'RIGA 
-        DirectCast(tlbOrdRiga, DevExpress.XtraBars.BarCheckItem).Checked = True
+        tlbOrdRiga.Checked = True
         oCleDiba.strOrder = "R"
       ElseIf csOrd = "T" Then    'TIPO COMPONENTE
-        DirectCast(tlbOrdTipComp, DevExpress.XtraBars.BarCheckItem).Checked = True
+        tlbOrdTipComp.Checked = True
         oCleDiba.strOrder = "T"
       ElseIf csOrd = "A" Then    'ARTICOLO 
-        DirectCast(tlbOrdArt, DevExpress.XtraBars.BarCheckItem).Checked = True
+        tlbOrdArt.Checked = True
         oCleDiba.strOrder = "A"
       ElseIf csOrd = "D" Then    'DATA GEST COMP
-        DirectCast(tlbOrdData, DevExpress.XtraBars.BarCheckItem).Checked = True
+        tlbOrdData.Checked = True
         oCleDiba.strOrder = "D"
       ElseIf csOrd = "F" Then    'FASE 
-        DirectCast(tlbOrdFase, DevExpress.XtraBars.BarCheckItem).Checked = True
+        tlbOrdFase.Checked = True
         oCleDiba.strOrder = "F"
       End If
 
@@ -551,7 +551,7 @@ Partial Public Class FRMDBDIBA
   Public Overridable Sub tlbRipristina_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbRipristina.ItemClick
 
       Dim bResetta As Boolean = False
-      Dim db As DialogResult
+      Dim dlgResult As DialogResult
 
       Try
 
@@ -559,11 +559,11 @@ Partial Public Class FRMDBDIBA
 
           ' A call with no sender, made from code, restores without asking.
           If sender IsNot Nothing Then
-              db = oApp.MsgBoxInfoYesNo_DefYes(oApp.Tr(Me, 128550728308134760, "Ripristinare le modifiche apportate?"))
+              dlgResult = oApp.MsgBoxInfoYesNo_DefYes(oApp.Tr(Me, 128550728308134760, "Ripristinare le modifiche apportate?"))
           Else
-              db = DialogResult.Yes
+              dlgResult = DialogResult.Yes
           End If
-          Select Case db
+          Select Case dlgResult
               Case DialogResult.Yes
 
                   '====================================================================================
@@ -594,11 +594,11 @@ Partial Public Class FRMDBDIBA
   '========================================================================================
   Public Overridable Sub tlbCancella_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbCancella.ItemClick
 
-      Dim db As DialogResult
+      Dim dlgResult As DialogResult
       Dim strCodart As String = ""
       Dim CoddbDaCanc As String = ""
       Dim bResetta As Boolean = False
-      Dim CoddbDiba1 As String = ""
+      Dim CoddbRadice As String = ""
       Try
 
           ' Pending changes are saved first. If saving fails, nothing is deleted.
@@ -618,22 +618,22 @@ Partial Public Class FRMDBDIBA
           CoddbDaCanc = NTSCStr(IIf(Strings.Left(strCodart, 1) = "!", Mid(strCodart, 2), strCodart))
           CoddbDaCanc = oCleDiba.TrovaCoddb(CoddbDaCanc)
 
-          db = oApp.MsgBoxInfoYesNo_DefYes(oApp.Tr(Me, 128783869311001537, "Si conferma la cancellazione della Distinta Base, dei Materiali e dei Cicli associati?"))
+          dlgResult = oApp.MsgBoxInfoYesNo_DefYes(oApp.Tr(Me, 128783869311001537, "Si conferma la cancellazione della Distinta Base, dei Materiali e dei Cicli associati?"))
 
-          Select Case db
+          Select Case dlgResult
               Case DialogResult.Yes
 
                   ' The root code is taken with its leading "!" removed, so Riapri can reopen the
                   ' root after a sub-bill is deleted.
-                  CoddbDiba1 = oCleDiba.EstraiDaNome(oCleDiba.EstraiDaKey(trDiba.Nodes(0).Name, 0, True), 1)
+                  CoddbRadice = oCleDiba.EstraiDaNome(oCleDiba.EstraiDaKey(trDiba.Nodes(0).Name, 0, True), 1)
 
-                  If CoddbDiba1.Substring(0, 1) = "!" Then
-                    CoddbDiba1 = CoddbDiba1.Substring(1)
+                  If CoddbRadice.Substring(0, 1) = "!" Then
+                    CoddbRadice = CoddbRadice.Substring(1)
                   End If
 
 
                   ' The bill being deleted is compared with the loaded bill in row 0. A different
-                  ' one is a sub-bill: it is removed and saved, and then the root (CoddbDiba1) is
+                  ' one is a sub-bill: it is removed and saved, and then the root (CoddbRadice) is
                   ' reopened. Otherwise the main bill itself is deleted and the screen goes back
                   ' through Ritorna.
                   If NTSCStr(dsDiba.Tables("DISTBAS").Rows(0)("db_coddb")) <> CoddbDaCanc Then
@@ -649,7 +649,7 @@ Partial Public Class FRMDBDIBA
                       ' and the resolved code.
                       oCleDiba.Salva(True, SelNode.Name, CoddbDaCanc)
 
-                      oCleDiba.strDibaCoddb = CoddbDiba1
+                      oCleDiba.strDibaCoddb = CoddbRadice
 
                       Riapri()
                   Else

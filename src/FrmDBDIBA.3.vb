@@ -835,11 +835,11 @@ Partial Public Class FRMDBDIBA
         Me.grvMovdis.OptionsNavigation.UseTabKey = False
         Me.grvMovdis.OptionsSelection.EnableAppearanceFocusedRow = False
         Me.grvMovdis.OptionsView.ColumnAutoWidth = False
-        InitializeComponentPart2()
-        InitializeComponentPart3()
-        InitializeComponentPart4()
-        InitializeComponentPart5()
-        InitializeComponentPart6()
+        InitializeComponentMovdis()
+        InitializeComponentMovdisDatiAgg()
+        InitializeComponentCicli()
+        InitializeComponentCicliTestata()
+        InitializeComponentFiltriAlbero()
     End Sub
 
     ''TAG:FINE-PARTEFISSA

@@ -177,7 +177,7 @@ Partial Public Class FRMDBDIBA
     Public Overridable Function NuovaDB(ByVal NodoPadre As TreeNode _
                                         , ByVal strNomeNuovo As String) As Boolean
         Dim strkeysub As String = ""
-        Dim dcodice As String = ""
+        Dim strCoddb As String = ""
         Dim bReturnValue As Boolean
         Dim NodoAtt As TreeNode
         Dim nFigli As Integer
@@ -213,7 +213,7 @@ Partial Public Class FRMDBDIBA
 
     Public Overridable Function NuovaTestata(ByRef Nodo As TreeNode) As Boolean
         Dim strK As String = ""
-        Dim dcodice As String
+        Dim strCoddb As String
 
         Try
             ' Images 0 and 3 mark nodes that have no bill to edit. The grids are still reopened so
@@ -230,14 +230,14 @@ Partial Public Class FRMDBDIBA
             EnabledControlli(True)
 
             '11176 coddb preceduto da "!"
-            dcodice = NTSCStr(IIf(Microsoft.VisualBasic.Left(strK, 1) = "!", Mid(strK, 2), strK))
+            strCoddb = NTSCStr(IIf(Microsoft.VisualBasic.Left(strK, 1) = "!", Mid(strK, 2), strK))
             ' The code keeps the "!"-stripped value here. The value shown and passed on is the one
             ' returned by TrovaCoddb.
-            oCleDiba.strDibaCoddb = dcodice
-            dcodice = oCleDiba.TrovaCoddb(dcodice)
-            Me.edDb_coddb.Text = dcodice
+            oCleDiba.strDibaCoddb = strCoddb
+            strCoddb = oCleDiba.TrovaCoddb(strCoddb)
+            Me.edDb_coddb.Text = strCoddb
 
-            oCleDiba.NuovaTestata(dcodice)
+            oCleDiba.NuovaTestata(strCoddb)
 
             Call Stato(1)
 
@@ -251,7 +251,7 @@ Partial Public Class FRMDBDIBA
             Call MovdisApri()
 
             Me.edFilCodArtPad.Text = sCodartPadre
-            Me.edDb_coddb.Text = dcodice
+            Me.edDb_coddb.Text = strCoddb
 
             Me.edDb_coddb.Enabled = False : trDiba.Focus()
             Me.edFilCodArtPad.Text = sCodartPadre

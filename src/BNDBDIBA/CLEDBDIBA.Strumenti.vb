@@ -283,8 +283,8 @@ Partial Public Class CLEDBDIBA
       "select m.md_coddb, m.md_riga, m.md_codfigli from movdis m where m.codditt=@ditta and m.md_tctipo in ('D','E','G') and not exists " & _
       "(select 1 from movdistc t where t.codditt=m.codditt and t.mc_coddb=m.md_coddb and t.mc_riga=m.md_riga)"}
 
-  'Controllo 100..109: elenco delle distinte che non lo superano in un file di testo (strCodices = percorso).
-  Public Overridable Function ControlliDB(ByVal lProcedura As Integer, ByRef strCodices As String) As Boolean
+  'Controllo 100..109: elenco delle distinte che non lo superano in un file di testo, il cui percorso torna in strFile.
+  Public Overridable Function ControlliDB(ByVal lProcedura As Integer, ByRef strFile As String) As Boolean
     Try
       Dim a() As String = aControlli(lProcedura - 100).Split("|"c)
       Dim lRighe As New List(Of String) From {oApp.Tr(Me, 130500000000000050 + lProcedura, a(0)), ""}
@@ -292,8 +292,8 @@ Partial Public Class CLEDBDIBA
         lRighe.Add(String.Join(" - ", dr.ItemArray.Select(Function(o) NTSCStr(o).Trim)))
       Next
       If lRighe.Count = 2 Then lRighe.Add(oApp.Tr(Me, 130500000000000060, "Nessuna distinta base trovata."))
-      strCodices = IO.Path.Combine(IO.Path.GetTempPath(), "CKDB" & lProcedura & "_" & strDittaCorrente & ".txt")
-      IO.File.WriteAllLines(strCodices, lRighe)
+      strFile = IO.Path.Combine(IO.Path.GetTempPath(), "CKDB" & lProcedura & "_" & strDittaCorrente & ".txt")
+      IO.File.WriteAllLines(strFile, lRighe)
       Return True
     Catch ex As Exception
       Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, "", False))
