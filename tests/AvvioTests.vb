@@ -10,7 +10,7 @@ Public Class AvvioTests
       Dim dttUnita As DataTable = f.App.ApriQuery("SELECT tb_codumis FROM tabumis WHERE codditt = @p0 ORDER BY 1", f.App.Ditta)
       Dim dttCombo As DataTable = CType(f.Form.md_unmis.ColumnEdit, NTSRepositoryItemComboBox).DataSource
       Assert.Equal(dttUnita.AsEnumerable().Select(Function(r) r(0).ToString()).ToList(), dttCombo.AsEnumerable().Select(Function(r) r("tb_codumis").ToString()).OrderBy(Function(s) s).ToList())
-      Assert.True(DirectCast(f.Form.tlbOrdArt, DevExpress.XtraBars.BarCheckItem).Checked)
+      Assert.True(f.Form.tlbOrdArt.Checked)
       Assert.False(f.Form.tlbOrdRiga.Checked)
       Assert.Equal("A", f.Form.oCleDiba.strOrder)
     End Using

@@ -1,4 +1,4 @@
-' Jobs 2 to 7 and 9: open, new and save, restore, delete, callers, moving in the tree.
+' Open, new and save, restore, delete, callers, moving in the tree.
 Public Class DistintaTests
 
   Public Sub New()

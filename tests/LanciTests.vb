@@ -1,4 +1,4 @@
-' Jobs 12, 22 to 25 and 27: lookups, launches of the suite's other programs, exit.
+' Lookups, launches of the suite's other programs, exit.
 Public Class LanciTests
 
   Public Sub New()

@@ -1,4 +1,4 @@
-' The rules the open and tree jobs rest on: node keys, the validity and parent filters.
+' The rules that opening a bill and the tree rest on: node keys, the validity and parent filters.
 Public Class RegoleTests
 
   Private Shared Function Righe(ByVal e As BNDBDIBA.CLEDBDIBA, ByVal strNodo As String, ByVal strData As String, _

@@ -1,4 +1,4 @@
-' Jobs 10, 11, 13 and 16: material and cycle rows, sort orders, row notes.
+' Material and cycle rows, sort orders, row notes.
 Public Class RigheTests
 
   Public Sub New()

@@ -1,12 +1,12 @@
-' Jobs 8, 14, 15, 17 to 20: duplicate, filters, version notes, rows from a bill or a job order,
+' Duplicate, filters, version notes, rows from a bill or a job order,
 ' phases, path keys.
 Public Class StrumentiTests
 
   ' The dialog of type T, when it opens, gets the action and then Ok.
-  Private Shared Sub ConfermaCon(Of T As Form)(ByVal f As Finestra, ByVal azione As Action(Of T))
+  Private Shared Sub ConfermaCon(Of T As FRMDBDIAL)(ByVal f As Finestra, ByVal azione As Action(Of T))
     f.Rispondi(Of T)(Sub(d)
                        azione(d)
-                       DirectCast(CObj(d), FRMDBDIAL).cmdOk.PerformClick()
+                       d.cmdOk.PerformClick()
                      End Sub)
   End Sub
 

@@ -1,4 +1,4 @@
-' Jobs 21 and 26: size and colour pairings, configurator and size columns, the bill checks.
+' Size and colour pairings, configurator and size columns, the bill checks.
 Public Class TaglieTests
 
   Public Sub New()

@@ -284,7 +284,7 @@ Namespace DevExpress.XtraBars
     Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
       If oForm Is Nothing Then Return
       Dim docks() As DockStyle = {DockStyle.Top, DockStyle.Bottom, DockStyle.Left, DockStyle.Right}
-      For i As Integer = 0 To Math.Min(DockControls.Count, 4) - 1
+      For i As Integer = 0 To Math.Min(DockControls.Count, docks.Length) - 1
         DockControls(i).Dock = docks(i)
         DockControls(i).Size = New Size(0, 0)
       Next

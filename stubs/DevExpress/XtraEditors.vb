@@ -78,7 +78,7 @@ Namespace DevExpress.XtraEditors.Repository
   Public Class RepositoryItemComboBox
     Inherits RepositoryItem
     ' The grid columns that show this combo follow a new list.
-    Public ReadOnly Views As New List(Of DataGridViewComboBoxColumn)
+    Public ReadOnly Colonne As New List(Of DataGridViewComboBoxColumn)
     Private oDataSource As Object
     Public Property DataSource As Object
       Get
@@ -86,7 +86,7 @@ Namespace DevExpress.XtraEditors.Repository
       End Get
       Set(ByVal value As Object)
         oDataSource = value
-        For Each c As DataGridViewComboBoxColumn In Views : c.DataSource = value : Next
+        For Each c As DataGridViewComboBoxColumn In Colonne : c.DataSource = value : Next
       End Set
     End Property
     Public DisplayMember As String = ""

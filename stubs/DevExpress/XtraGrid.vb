@@ -23,7 +23,7 @@ Namespace DevExpress.XtraGrid
     Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
     End Sub
 
-    Public Const InvalidRowHandle As Integer = -2147483648
+    Public Const InvalidRowHandle As Integer = Integer.MinValue
     Public ReadOnly Grid As New Griglia
     Public ReadOnly ViewCollection As New List(Of Views.Base.BaseView)
     Public ReadOnly EmbeddedNavigator As New EmbeddedNavigatorInfo
@@ -212,7 +212,7 @@ Namespace DevExpress.XtraGrid.Columns
         Dim cc As New DataGridViewComboBoxColumn With {.CellTemplate = New CellaCombo, .DisplayMember = r.DisplayMember, .ValueMember = r.ValueMember, _
                                                        .DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing, .MaxDropDownItems = Math.Max(1, r.DropDownRows)}
         If r.DataSource IsNot Nothing Then cc.DataSource = r.DataSource
-        r.Views.Add(cc)
+        r.Colonne.Add(cc)
         c = cc
       ElseIf TypeOf oEdit Is RepositoryItemCheckEdit Then
         Dim r As RepositoryItemCheckEdit = DirectCast(oEdit, RepositoryItemCheckEdit)

@@ -94,8 +94,8 @@ Public Class FRM__CHIL
       Dim b As Binding = Nothing
       If TypeOf c Is NTSCheckBox Then
         Dim ck As NTSCheckBox = DirectCast(c, NTSCheckBox)
-        If ck.NTSDbField = "" Then Continue For
-        b = New Binding("Checked", dc, Campo(ck.NTSDbField), True, DataSourceUpdateMode.Never)
+        If ck.NTSText.NTSDbField = "" Then Continue For
+        b = New Binding("Checked", dc, Campo(ck.NTSText.NTSDbField), True, DataSourceUpdateMode.Never)
         AddHandler b.Format, Sub(s, e) e.Value = (NTSCStr(e.Value) = ck.NTSCheckValue)
         AddHandler b.Parse, Sub(s, e) e.Value = If(CBool(e.Value), ck.NTSCheckValue, ck.NTSUnCheckValue)
       ElseIf TypeOf c Is NTSTextBox AndAlso DirectCast(c, NTSTextBox).NTSDbField <> "" Then

@@ -127,14 +127,6 @@ Public Class NTSCheckBox
   Public NTSCheckValue As String = "S"
   Public NTSUnCheckValue As String = "N"
   Public ReadOnly NTSText As New NTSDbFieldInfo
-  Public Property NTSDbField As String
-    Get
-      Return NTSText.NTSDbField
-    End Get
-    Set(ByVal value As String)
-      NTSText.NTSDbField = value
-    End Set
-  End Property
   ' A click of the user goes to the bound field.
   Protected Overrides Sub OnCheckedChanged(ByVal e As EventArgs)
     MyBase.OnCheckedChanged(e)
